@@ -1,0 +1,14 @@
+using System;
+namespace GpsViewNET
+{
+[Serializable]
+public struct Color
+{
+  /// <summary>
+  /// Channels are kept as short values; their range is not enforced here.
+  /// </summary>
+  public short Red;
+  public short Green;
+  public short Blue;
+}
+}

@@ -1,0 +1,38 @@
+#region Using directives
+
+using System;
+
+#endregion
+
+namespace GpsViewNET {
+
+/// <summary>
+/// Summary description for gtIterator.
+/// </summary>
+internal class gtIterator : gtObject {
+	private gt_node m_node;
+
+	///////////////////////////////////////////////////////////////////////////	
+	/// <param name="gtIterator" version="3.0">
+	///		node of the linked list to which to attach the iterator
+	///	</param>
+	///////////////////////////////////////////////////////////////////////////	
+	///		
+	public gtIterator( gt_node node_root ) {
+		bool bExTmp = false;
+		try {
+			// The root node is stored without adding a reference.
+			m_node = node_root;
+			bExTmp = true;
+		} finally {
+			if (!bExTmp) nw();
+		}
+	}
+
+	public void Destroy() {
+		GC.SuppressFinalize(this);
+		nw();
+	}
+} //class gtIterator - v3.0
+
+} //namespace GpsViewNET

@@ -1,0 +1,65 @@
+Option Compare Text
+
+Friend Class EditFenceData
+	Inherits System.Windows.Forms.Form
+
+	Private TheLayer As String
+	Private TheIcon As String
+	Private TheIconIndex As Short
+	Private TheFenceID As Integer
+	
+	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
+		' Hiding keeps this instance and its fields for the next edit.
+		Me.Hide()
+		frmMain.Activate()
+	End Sub
+	
+	Public Sub SetupEditing(ByVal dr As DataRow)
+		Dim myMapLib As GpsViewNET.MapLib
+		If dr IsNot Nothing Then
+
+			' A missing column or null value stops setup here without an error.
+			Try
+				myMapLib = frmMain.Map1.MapLib
+
+				TheLayer = dr("Layer")
+				TheIcon = dr("Type")
+				TheFenceID = dr.Item("ID")
+
+				' Option Compare Text makes these matches case-insensitive, so "points" also
+				' matches; any other layer leaves the title and name box unchanged.
+				Select Case TheLayer
+					Case "Fences"
+						Me.Text = "Edit Fence Data"
+						Me.NameLabel.Text = "Fence Name"
+						Me.NameBox.Text = dr("name")
+						ddIcons.Visible = False
+					Case "Points"
+						Me.Text = "Edit POI Data"
+						Me.NameLabel.Text = "POI Name"
+						Me.NameBox.Text = dr("name")
+						ddIcons.Visible = True
+						Me.TheIconIndex = Sub1.PositionCombo(Me.ddIcons, TheIcon)
+						Me.ddIcons.SelectedIndex = Me.TheIconIndex
+				End Select
+			Catch ex As Exception
+			End Try
+		End If
+
+		Me.Refresh()
+
+	End Sub
+
+	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+		Me.Hide()
+	End Sub
+
+	Private Sub EditFenceData_Activated(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
+
+	End Sub
+
+	Private Sub EditFenceData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+	End Sub
+
+End Class
