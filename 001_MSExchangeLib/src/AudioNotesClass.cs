@@ -13,5 +13,7 @@ namespace MSExchangeLib
     {
         [MethodImpl(MethodImplOptions.InternalCall), DispId(3)]
         public virtual extern void SetFocusOnNotes();
+
+        public virtual extern event _IAudioNotesEvents_OnChangeEventHandler OnChange;
     }
 }

@@ -18,5 +18,7 @@ namespace MSExchangeLib
         public virtual extern void SetButtonLabel([In, ComAliasName("MSExchangeLib.BUTTON_ID")] BUTTON_ID ButtonId, [In, MarshalAs(UnmanagedType.BStr)] string pButtonLabel);
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void SetButtonDisabled([In, ComAliasName("MSExchangeLib.BUTTON_ID")] BUTTON_ID ButtonId, [In] bool bDisabled);
+
+        public virtual extern event _IButtonBarEvents_OnClickEventHandler OnClick;
     }
 }

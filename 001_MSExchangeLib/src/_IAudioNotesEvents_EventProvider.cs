@@ -106,7 +106,6 @@ namespace MSExchangeLib
 
         public void Dispose()
         {
-            Finalize();
             GC.SuppressFinalize(this);
         }
     }

@@ -101,7 +101,6 @@ namespace MSExchangeLib
 
         public void Dispose()
         {
-            this.Finalize();
             GC.SuppressFinalize(this);
         }
 
