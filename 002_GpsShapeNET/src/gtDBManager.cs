@@ -83,7 +83,7 @@ namespace GpsShapeNET
             gtDBChunk val4 = null;
 
             int i = 0;
-            val4 = m_pChunkList.First();
+            val4 = (gtDBChunk)m_pChunkList.First();
             if (val4 != null)
             {
                 do
@@ -115,7 +115,7 @@ namespace GpsShapeNET
                     {
                         val4.oj();
                     }
-                    val4 = m_pChunkList.Next();
+                    val4 = (gtDBChunk)m_pChunkList.Next();
                 }
                 while (val4 != null);
             }
@@ -254,7 +254,7 @@ namespace GpsShapeNET
                 }
                 if (index == 0)
                 {
-                    val = m_pChunkList.First();
+                    val = (gtDBChunk)m_pChunkList.First();
                     if (val == null)
                     {
                         return false;
@@ -271,7 +271,7 @@ namespace GpsShapeNET
                 // last used slot of the last chunk.
                 if (index == m_iTotalUsedRecord)
                 {
-                    val = m_pChunkList.Last();
+                    val = (gtDBChunk)m_pChunkList.Last();
                     if (val == null)
                     {
                         return false;
@@ -288,7 +288,7 @@ namespace GpsShapeNET
                 }
                 if (index > num3)
                 {
-                    val = m_pChunkList.GetByIndex(m_iActiveChunkIndex + 1 + 1);
+                    val = (gtDBChunk)m_pChunkList.GetByIndex(m_iActiveChunkIndex + 1 + 1);
                     if (val != null)
                     {
                         num6 = val.GetUsedCount();
@@ -315,7 +315,7 @@ namespace GpsShapeNET
                 }
                 if (index < index2)
                 {
-                    val = m_pChunkList.GetByIndex(m_iActiveChunkIndex);
+                    val = (gtDBChunk)m_pChunkList.GetByIndex(m_iActiveChunkIndex);
                     if (val != null)
                     {
                         index2 -= val.GetUsedCount();
@@ -340,7 +340,7 @@ namespace GpsShapeNET
                 // The scan adds used counts until the running sum passes index. The record
                 // position is then the index minus the records in earlier chunks, so with counts 4
                 // and 6, index 7 gives chunk 1, position 3.
-                val = m_pChunkList.First();
+                val = (gtDBChunk)m_pChunkList.First();
                 if (val != null)
                 {
                     int num7, num8;
@@ -357,7 +357,7 @@ namespace GpsShapeNET
                         {
                             val.oj();
                         }
-                        val = m_pChunkList.Next();
+                        val = (gtDBChunk)m_pChunkList.Next();
                         if (val == null)
                         {
                             return result;
@@ -409,9 +409,9 @@ namespace GpsShapeNET
             m_pChunkList.Insert(val, chunkindex + 1 + 1, false);
             checked
             {
-                // A full chunk with the record position on its boundary takes the record as the
+                // A full chunk with the record position at its end takes the record as the
                 // first record of the new chunk, so no records are moved.
-                if (recordindex % pDBChunk.GetTotalCount() == 0)
+                if (recordindex == pDBChunk.GetTotalCount())
                 {
                     val.InsertRecord(0, data);
                     m_set_active_chunk(chunkindex + 1, val, 0);

@@ -5,8 +5,8 @@ using GpsToolsNET;
 namespace GpsShapeNET
 {
 	/// <summary>
-	/// Holds one attribute value; the setters also record the field type, 2 for number and 3 for
-	/// logical.
+	/// Holds one attribute value; the setters also record the field type, 1 for string, 2 for
+	/// number, 3 for logical and 4 for date.
 	/// </summary>
 	internal class gtDbfDataField : gtObject
 	{
@@ -31,6 +31,14 @@ namespace GpsShapeNET
 			gtString strField = m_strField;
 			if(strField != null) strField.AddReference();
 			return m_strField;
+		}
+
+		public void SetStrField(gtString str)
+		{
+			if(m_err_num != 0) m_clear_err0();
+			if(str != null) str.AddReference();
+			m_strField = str;
+			m_gtDbfFieldType = 1;
 		}
 
 		public double GetNumberField()
@@ -69,6 +77,14 @@ namespace GpsShapeNET
 				return m_dtField;
 			}
 			else return (null);
+		}
+
+		public void SetDateField(gtDateTime date)
+		{
+			if(m_err_num != 0) m_clear_err0();
+			if(date != null) date.AddReference();
+			m_dtField = date;
+			m_gtDbfFieldType = 4;
 		}
 
 		public void Destroy()

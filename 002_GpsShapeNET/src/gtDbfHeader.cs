@@ -79,6 +79,14 @@ namespace GpsShapeNET
 			}
 			m_columns.Insert(column, -1, false);
 		}
+		/// <summary>
+		/// The column at the 0-based index, with an added reference, or null.
+		/// </summary>
+		public gtDbfDataColumn GetColumnByIndex(int index)
+		{
+			if (m_err_num != 0) m_clear_err0();
+			return m_columns != null ? (gtDbfDataColumn)m_columns.GetByIndex(index + 1) : null;
+		}
 		public int GetRecordCount()
 		{
 			if (m_err_num != 0) m_clear_err0();

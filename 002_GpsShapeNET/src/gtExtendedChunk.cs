@@ -76,7 +76,7 @@ namespace GpsShapeNET
 				if(m_pChunkList.ReleaseObject()==0)
 				{
 					gtLinkedListEx dummyproperty = m_pChunkList;
-					if(dummyproperty != null) dummyproperty.Destroy();
+					if(dummyproperty != null) dummyproperty.DestroyListEx();
 				}
 				m_pChunkList = null;
 			}

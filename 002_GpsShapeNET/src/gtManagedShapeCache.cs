@@ -72,7 +72,7 @@ internal class gtManagedShapeCache : gtObject
 		gtShape result = null;
 		if (index < this.m_shapeList.GetLength() && index >= 0)
 		{
-			result = this.m_shapeList.Get(index);
+			result = (gtShape)this.m_shapeList.Get(index);
 		}
 		return result;
 	}
@@ -108,7 +108,7 @@ internal class gtManagedShapeCache : gtObject
 			{
 				do
 				{
-					gtShape gtShape = this.m_shapeList.Get(num);
+					gtShape gtShape = (gtShape)this.m_shapeList.Get(num);
 					if (gtShape != null)
 					{
 						if (!clean_all)

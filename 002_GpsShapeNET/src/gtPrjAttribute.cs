@@ -112,6 +112,11 @@ namespace GpsShapeNET
 			return m_attributeType;
 		}
 
+		public int GetDecimals()
+		{
+			return m_iDecimals;
+		}
+
 		#endregion // get methods
 
 		#region unused methods

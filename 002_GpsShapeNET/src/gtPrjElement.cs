@@ -129,7 +129,61 @@ namespace GpsShapeNET
 			if(tmp != null) count = tmp.Count();
 			return count;
 		}
+		/// GetAttribute method
+		/// <summary>
+		/// <para> Get the attribute at the 0-based index, with an added reference, or null. </para>
+		/// </summary>
+		public gtPrjAttribute GetAttribute(int index)
+		{
+			return m_llAttributes != null ? (gtPrjAttribute)m_llAttributes.GetByIndex(index + 1) : null;
+		}
 	#endregion // element attribute methods
+
+	#region write methods
+		/// WriteTree method
+		/// <summary>
+		/// <para> Writes the element as NAME[attributes,children], strings quoted and numbers with
+		/// their decimals; an element without a name writes only its children. </para>
+		/// </summary>
+		/// <param name="file">The projection file written to.</param>
+		public void WriteTree(gtPrjFile file)
+		{
+			if (m_err_num!=0) m_clear_err0();
+			System.Text.StringBuilder text = new System.Text.StringBuilder();
+			if (m_strElementName != null)
+				text.Append(m_strElementName.NETGetString()).Append('[');
+			for (int i=0; i<GetAttributeCount(); i++)
+			{
+				gtPrjAttribute attribute = GetAttribute(i);
+				if (i > 0) text.Append(',');
+				if (attribute.GetAttributeType() == 2)
+				{
+					string number = attribute.GetNumberAttribute().ToString("F" + attribute.GetDecimals(), System.Globalization.CultureInfo.InvariantCulture);
+					if (number.Contains(".")) number = number.TrimEnd('0');
+					text.Append(number.EndsWith(".") ? number + "0" : number);
+				}
+				else
+				{
+					gtString str = attribute.GetStrAttribute();
+					text.Append('"').Append(str != null ? str.NETGetString() : "").Append('"');
+					str?.ReleaseObject();
+				}
+				attribute.ReleaseObject();
+			}
+			gtString head = new gtString(text.ToString());
+			file.Write(head);
+			for (int i=1; i<=GetChildCount(); i++)
+			{
+				gtPrjElement child = (gtPrjElement)m_llChildren.GetByIndex(i);
+				if (m_strElementName != null && (i > 1 || GetAttributeCount() > 0)) file.Write(new gtString(","));
+				child.WriteTree(file);
+				m_copy_err(child);
+				child.ReleaseObject();
+			}
+			if (m_strElementName != null) file.Write(new gtString("]"));
+			m_copy_err(file);
+		}
+	#endregion // write methods
 
 	#region tree search methods
 
@@ -175,7 +229,7 @@ namespace GpsShapeNET
 					if (m_llChildren != null)
 						for(int i=1; i<=m_llChildren.Count(); i++)
 						{
-							gtPrjElement tmp = m_llChildren.GetByIndex(i);
+							gtPrjElement tmp = (gtPrjElement)m_llChildren.GetByIndex(i);
 							if(tmp != null)
 							{
 								nextElement = tmp.m_getFirstElementByName(elementName, depth-1);
@@ -216,7 +270,7 @@ namespace GpsShapeNET
 					if (m_llChildren != null)
 						for(int i=1; i<=m_llChildren.Count(); i++)
 						{
-							gtPrjElement tmp = m_llChildren.GetByIndex(i);
+							gtPrjElement tmp = (gtPrjElement)m_llChildren.GetByIndex(i);
 							if (tmp != null)
 							{
 								nextElement = tmp.GetNextElementByName(elementName, depth-1);
@@ -243,7 +297,7 @@ namespace GpsShapeNET
 			if(m_llChildren != null)
 				for (int iIndex=1; iIndex<=m_llChildren.Count(); iIndex++)
 				{
-					tmpNext = m_llChildren.GetByIndex(iIndex);
+					tmpNext = (gtPrjElement)m_llChildren.GetByIndex(iIndex);
 					// The child is used before its null check, so every child in the list must be
 					// non-null.
 					tmpNext.ClearVisited();

@@ -13,8 +13,7 @@ internal partial class gtShapeBinaryTree : gtObject
 	private int m_iCount;
 
 	/// <summary>
-	/// Nodes are 12 bytes in the chunk, with the gtShapeCacheNode pointer at offset 8 stored as a
-	/// 32-bit int.
+	/// Nodes are gt_shapebinarynode records in the chunk, each pointing to its gtShapeCacheNode.
 	/// </summary>
 	private unsafe gt_shapebinarynode* m_nodeRoot;
 
@@ -35,8 +34,7 @@ internal partial class gtShapeBinaryTree : gtObject
 
 	public unsafe gtShapeCacheNode* GetRoot()
 	{
-		// The pointer is read as a 32-bit int, which holds only in a 32-bit process.
-		return (gtShapeCacheNode*)(*(int*)((byte*)this.m_nodeRoot + 8));
+		return this.m_nodeRoot->m_pShapeNode;
 	}
 
 	public int GetCount()
@@ -76,8 +74,8 @@ internal partial class gtShapeBinaryTree : gtObject
 		this.m_chunkManager = chunk;
 		if (chunk != null)
 		{
-			// Node count comes from used bytes at 12 bytes a node: 120 used bytes give 10 nodes.
-			this.m_iCount = (int)((uint)chunk.GetUsedMemory() / 12u);
+			// Node count comes from used bytes at one gt_shapebinarynode a node.
+			this.m_iCount = chunk.GetUsedMemory() / sizeof(gt_shapebinarynode);
 			this.m_nodeRoot = (gt_shapebinarynode*)chunk.MemoryAt(0);
 		}
 	}
@@ -90,7 +88,7 @@ internal partial class gtShapeBinaryTree : gtObject
 		gt_shapebinarynode* ptr = (gt_shapebinarynode*)this.m_chunkManager.MemoryAt(0);
 		if (ptr != null)
 		{
-			return (gtShapeCacheNode*)(*(int*)((byte*)ptr + 8));
+			return ptr->m_pShapeNode;
 		}
 		return null;
 	}
@@ -119,14 +117,14 @@ internal partial class gtShapeBinaryTree : gtObject
 			do
 			{
 				gtStackNode next;
-				gtStackNode first = stack.First();
+				gtStackNode first = (gtStackNode)stack.First();
 				// Every node gets one release before Clear; the outer loop repeats while any
 				// remain.
 				if (first != null && !System.Environment.HasShutdownStarted && 0 == first.ReleaseObject())
 				{
 					first.DestroyNode();
 				}
-				next = stack.Next();
+				next = (gtStackNode)stack.Next();
 				if (next != null)
 				{
 					do
@@ -135,7 +133,7 @@ internal partial class gtShapeBinaryTree : gtObject
 						{
 							next.DestroyNode();
 						}
-						next = stack.Next();
+						next = (gtStackNode)stack.Next();
 					}
 					while (next != null);
 				}

@@ -128,7 +128,7 @@ namespace GpsShapeNET
 			gtShapeCacheNode* ptr;
 			gtShapeCachePart pResult = null;
 			m_iPartIndex = 1;
-			pPart = m_pCachePartList.GetByIndex(1);
+			pPart = (gtShapeCachePart)m_pCachePartList.GetByIndex(1);
 			m_dMinX = minX;
 			m_dMaxX = maxX;
 			m_dMinY = minY;
@@ -194,7 +194,7 @@ namespace GpsShapeNET
 					int cached = m_iPartIndex;
 					if (cached <= m_pCachePartList.Count())
 					{
-						pPart = m_pCachePartList.GetByIndex(cached);
+						pPart = (gtShapeCachePart)m_pCachePartList.GetByIndex(cached);
 						findFirstNode = true;
 					}
 					else
@@ -218,6 +218,63 @@ namespace GpsShapeNET
 			return pResult;
 		}
 		/// <summary>
+		/// Goes on with the scan FindFirstShape began: the part holding the next shape node whose box
+		/// overlaps the query box, or null once every part has been visited.
+		/// </summary>
+		public unsafe gtShapeCachePart FindNextShape()
+		{
+			if (m_iPartIndex < 1)
+			{
+				return null;
+			}
+			gtShapeCachePart pPart = (gtShapeCachePart)m_pCachePartList.GetByIndex(m_iPartIndex);
+			bool findFirstNode = false;
+			double dMinXPart = 0.0;
+			double dMaxXPart = 0.0;
+			double dMinYPart = 0.0;
+			double dMaxYPart = 0.0;
+			while (pPart != null)
+			{
+				gtShapeCacheNode* ptr = null;
+				pPart.GetBoundingBox(ref dMinXPart, ref dMaxXPart, ref dMinYPart, ref dMaxYPart);
+				if (!findFirstNode)
+				{
+					ptr = pPart.FindNextShapeNode();
+				}
+				else if (gtShapeFileParent.IsPartiallyInside(m_dMinX, m_dMaxX, m_dMinY, m_dMaxY, dMinXPart, dMaxXPart, dMinYPart, dMaxYPart))
+				{
+					ptr = pPart.FindFirstShapeNode(m_dResolutionSquared);
+				}
+				findFirstNode = false;
+				if (ptr != null)
+				{
+					if (gtShapeFileParent.IsPartiallyInside(ptr->m_dMinX, ptr->m_dMaxX, ptr->m_dMinY, ptr->m_dMaxY, m_dMinX, m_dMaxX, m_dMinY, m_dMaxY))
+					{
+						// The reference from GetByIndex goes to the caller.
+						return pPart;
+					}
+					continue;
+				}
+				if (!Environment.HasShutdownStarted && pPart.ReleaseObject() == 0)
+				{
+					pPart.ou();
+				}
+				++m_iPartIndex;
+				if (m_iPartIndex <= m_pCachePartList.Count())
+				{
+					pPart = (gtShapeCachePart)m_pCachePartList.GetByIndex(m_iPartIndex);
+					findFirstNode = true;
+				}
+				else
+				{
+					m_iPartIndex = -1;
+					pPart = null;
+				}
+			}
+			return null;
+		}
+
+		/// <summary>
 		/// With clean_all every part is fully cleaned; otherwise parts wholly outside the given box
 		/// are fully cleaned and overlapping parts are cleaned against the box.
 		/// </summary>
@@ -228,7 +285,7 @@ namespace GpsShapeNET
 			double dMinYPart = 0.0;
 			double dMaxXPart = 0.0;
 			double dMinXPart = 0.0;
-			pPart = m_pCachePartList.First();
+			pPart = (gtShapeCachePart)m_pCachePartList.First();
 			while (true)
 			{
 				if (!(pPart == null))
@@ -259,7 +316,7 @@ namespace GpsShapeNET
 						}
 					}
 				}
-				pPart = m_pCachePartList.Next();
+				pPart = (gtShapeCachePart)m_pCachePartList.Next();
 				if (pPart != null)
 					continue;
 				break;
@@ -277,7 +334,7 @@ namespace GpsShapeNET
 			if (m_pCachePartList != null)
 			{
 				result = new gtShapeCache(m_iPartSize);
-				pPart = m_pCachePartList.First();
+				pPart = (gtShapeCachePart)m_pCachePartList.First();
 				while (pPart != null)
 				{
 					pCopy = pPart.Copy();
@@ -302,7 +359,7 @@ namespace GpsShapeNET
 							pCopy.ou();
 						}
 					}
-					pPart = m_pCachePartList.Next();
+					pPart = (gtShapeCachePart)m_pCachePartList.Next();
 				}
 			}
 			return result;

@@ -71,6 +71,19 @@ internal class gtShapeCachePart : gtObject
 		}
 	}
 
+	/// <summary>
+	/// The smallest node of at least the given size, which starts a walk by size with
+	/// FindNextShapeNode.
+	/// </summary>
+	public unsafe gtShapeCacheNode* FindFirstShapeNode(double resolution)
+	{
+		this.m_dResolution = resolution;
+		gtShapeCacheNode* ptr = this.m_binaryTreeShapeList.FindFirstLarger(resolution);
+		this.m_pSmallestNode = ptr;
+		this.m_nodeCurrent = ptr;
+		return ptr;
+	}
+
 	public unsafe gtShapeCacheNode* FindNextShapeNode()
 	{
 		gtShapeCacheNode* ptr = this.m_binaryTreeShapeList.FindNextLarger();

@@ -159,6 +159,8 @@ namespace GpsShapeNET
 		public override unsafe void Close()
 		{
 			if(m_err_num != 0) m_clear_err0();
+			// A file open to write gets its final lengths and bounding box in both headers.
+			if(m_iFileMode > 1 && m_bMainFileOpen) m_write_headers();
 			if( m_bMainFileOpen == true)
 			{
 				gtFile dummyproperty = m_pMainFile;
@@ -343,6 +345,7 @@ namespace GpsShapeNET
 
 		public bool IsCacheInitialized()
 		{
+			if(m_err_num != 0) m_clear_err0();
 			return m_bCacheInitialized;
 		}
 
@@ -351,6 +354,7 @@ namespace GpsShapeNET
 		/// </summary>
 		public gtDbfDataRecord GetAttributeByID(int iID)
 		{
+			if(m_err_num != 0) m_clear_err0();
 			gtDbfDataRecord attribute = null;
 			gtDbfFile tmp = m_gtDbfFile;
 			if(tmp != null)
@@ -363,6 +367,7 @@ namespace GpsShapeNET
 		// is it still open?
 		public bool IsOpen()
 		{
+			if(m_err_num != 0) m_clear_err0();
 			return (m_bMainFileOpen);
 		}
 

@@ -16,6 +16,47 @@ internal class gtSimpleChunk : gtObject
 
 	private unsafe byte* m_cChunkMemory;
 
+	public unsafe gtSimpleChunk(int size)
+	{
+		bool flag = false;
+		try
+		{
+			this.m_iCurrent = 0;
+			this.m_iTotalChunkSize = size;
+			this.m_cChunkMemory = (byte*)Module1.@new((uint)size);
+			flag = true;
+		}
+		finally
+		{
+			if (!flag)
+			{
+				this.oc();
+			}
+		}
+	}
+
+	/// <summary>
+	/// Hands out the next size bytes of the chunk, zeroed, or null when they do not fit.
+	/// </summary>
+	public unsafe void* GetMemoryChunk(int size)
+	{
+		if (this.m_err_num != 0)
+		{
+			this.m_clear_err0();
+		}
+		if (this.m_iCurrent + size > this.m_iTotalChunkSize)
+		{
+			return null;
+		}
+		byte* result = this.m_cChunkMemory + this.m_iCurrent;
+		for (int i = 0; i < size; i++)
+		{
+			result[i] = 0;
+		}
+		this.m_iCurrent = this.m_iCurrent + size;
+		return result;
+	}
+
 	/// <summary>
 	/// Resets the current use position of the object.
 	/// Chunk size remains as before.

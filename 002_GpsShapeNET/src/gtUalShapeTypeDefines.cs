@@ -18,6 +18,7 @@ namespace GpsShapeNET
 	public enum FileMode
 	{
 		FILE_READ = 0x1, // Open(ReadOnly)
+		ReadOnly = FILE_READ,
 		FILE_WRITE = 0x2, // Open(ReadWrite) -> starts writing from the beginning
 		FILE_APPEND = 0x3 // Open(ReadWrite) -> starts writing at the end
 	}

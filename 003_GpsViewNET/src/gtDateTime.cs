@@ -58,6 +58,20 @@ internal class gtDateTime : gtObject
 	}
 
 
+	public gtDateTime(int year, int month, int day, int hour, int minute, int second, int milisecond)
+	{
+		try
+		{
+			m_date_time = new DateTime(year, month, day, hour, minute, second, milisecond);
+		}
+		catch
+		{
+			base.delete();
+			throw;
+		}
+	}
+
+
 	/// This is the gtDateTime constructor.
 	/// @ingroup CoreModule
 	///

@@ -29,6 +29,23 @@ internal class gtIterator : gtObject {
 		}
 	}
 
+	/// <summary>
+	/// The object of the current node, with an added reference, or null past either end.
+	/// </summary>
+	public gtObject GetObject() {
+		gtObject obj = m_node != null ? m_node.@object : null;
+		if (obj != null) obj.AddReference();
+		return obj;
+	}
+
+	public void Next() {
+		if (m_node != null) m_node = m_node.next;
+	}
+
+	public void Prev() {
+		if (m_node != null) m_node = m_node.prev;
+	}
+
 	public void Destroy() {
 		GC.SuppressFinalize(this);
 		nw();

@@ -220,6 +220,7 @@ namespace GpsViewNET
     public void DestroyObject()
     {
         GC.SuppressFinalize(this);
+        Finalize();
     }
 }
 }

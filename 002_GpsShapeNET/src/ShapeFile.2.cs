@@ -1,0 +1,17 @@
+using GpsViewNET;
+
+namespace GpsShapeNET
+{
+	public partial class ShapeFile
+	{
+		/// <summary>
+		/// Throws the error that the last call left on the object behind this one.
+		/// </summary>
+		private unsafe void m_check_error()
+		{
+			int err = m_gtShapeFile.GetErrNum();
+			if (err != 0)
+				throw new GpsException(err, new string(m_gtShapeFile.GetErrDesc()));
+		}
+	}
+}
