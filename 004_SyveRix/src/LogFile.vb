@@ -112,7 +112,7 @@ Module LogFile
         DataSet10 = New DataSet()
 
         Try
-            da10 = New OleDbDataAdapter(s, oleLogConn)
+            da10 = New OleDb.OleDbDataAdapter(s, oleLogConn)
             da10.Fill(DataSet10, "LogCount")
             tempDR = DataSet10.Tables(0).Rows(0)
             If Not IsDBNull(tempDR.ItemArray(0)) Then
@@ -128,7 +128,7 @@ Module LogFile
         DataSet10 = New DataSet()
 
         Try
-            da10 = New OleDbDataAdapter(s, oleLogConn)
+            da10 = New OleDb.OleDbDataAdapter(s, oleLogConn)
             da10.Fill(DataSet10, "LogCount")
             tempDR = DataSet10.Tables(0).Rows(0)
             If Not IsDBNull(tempDR.ItemArray(0)) Then
