@@ -82,6 +82,26 @@ namespace MapPoint
         }
 
         private double PixelsPerMile => Height / altitude;
+
+        private readonly List<Pushpin> pushpins = new List<Pushpin>();
+
+        /// <summary>The pin of that name on this map; null where there is none.</summary>
+        public Pushpin FindPushpin(string Name)
+        {
+            return pushpins.Find(pin => pin.Name == Name);
+        }
+
+        public Pushpin AddPushpin(Location AtLocation, string Name)
+        {
+            Pushpin pin = new Pushpin(this, AtLocation, Name);
+            pushpins.Add(pin);
+            return pin;
+        }
+
+        internal void RemovePushpin(Pushpin pin)
+        {
+            pushpins.Remove(pin);
+        }
     }
 
     public class MapClass : Map
@@ -112,15 +132,30 @@ namespace MapPoint
         public string Name { get; }
     }
 
-    /// <summary>A pin on the map. The stand-in makes none, so there is never one to delete.</summary>
+    /// <summary>A named pin on a map, at a location.</summary>
     public class Pushpin
     {
-        internal Pushpin()
+        private readonly Map map;
+
+        internal Pushpin(Map map, Location location, string name)
+        {
+            this.map = map;
+            Location = location;
+            Name = name;
+        }
+
+        public string Name { get; }
+
+        public Location Location { get; set; }
+
+        /// <summary>The stand-in keeps pins by map, not by data set, so moving one to a set changes nothing.</summary>
+        public void MoveTo(DataSet DataSet)
         {
         }
 
         public void Delete()
         {
+            map.RemovePushpin(this);
         }
     }
 
