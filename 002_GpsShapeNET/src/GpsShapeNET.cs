@@ -21,11 +21,4 @@ namespace GpsShapeNET
         SHAPE_TYPE_POINT    = 1,
         SHAPE_NULL_SHAPE    = 0,
     }
-    /// <summary>
-    /// Comparison contract for two gtObject instances.
-    /// </summary>
-    interface gtICompare
-    {
-        int Compare(gtObject obj1, gtObject obj2);
-    }
 }

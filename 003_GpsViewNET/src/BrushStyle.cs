@@ -13,6 +13,10 @@ public enum BrushStyle
   FDiagonal = 3,
   Vertical = 2,
   Horizontal = 1,
-  Solid = 0
+  Solid = 0,
+  /// <summary>
+  /// A plain brush without a hatch; whether it fills at all is the brush's Transparent.
+  /// </summary>
+  gvNoBrush = 0
 }
 }

@@ -2,7 +2,7 @@ using System;
 namespace GpsViewNET
 {
 [Serializable]
-public struct Color
+internal struct Color
 {
   /// <summary>
   /// Channels are kept as short values; their range is not enforced here.

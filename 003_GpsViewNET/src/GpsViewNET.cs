@@ -65,7 +65,7 @@ namespace GpsViewNET {
     /// Returns a new Color built from the pen's current channels; changing that Color afterwards
     /// does not change the pen.
     /// </summary>
-    public Color Color {
+    internal Color Color {
       get {
         gtPen color = m_gtPen;
         Color r_color = new Color ();

@@ -208,7 +208,7 @@ namespace GpsViewNET
       // The HDC must be released from the draw handle before Graphics.ReleaseHdc and before Save,
       // because GDI+ cannot use the bitmap while the HDC is held.
       hdc = g.GetHdc();
-      draw_handle.SetHDC((int)hdc);
+      draw_handle.SetHDC(hdc);
       draw_handle.SetDrawArea(window);
       gt_viewer.DrawToScreen();
       draw_handle.ReleaseHDC();
@@ -883,7 +883,7 @@ namespace GpsViewNET
             Bitmap b = new Bitmap(w, h);
             g = Graphics.FromImage(b);
             IntPtr hdc = g.GetHdc();
-            draw_handle.SetHDC((int)hdc);
+            draw_handle.SetHDC(hdc);
             draw_handle.SetDrawArea(window);
             gt_viewer.DrawToScreen();
             g.ReleaseHdc(hdc);
@@ -899,7 +899,7 @@ namespace GpsViewNET
         else
         {
             IntPtr hdc = e.Graphics.GetHdc();
-            draw_handle.SetHDC((int)hdc);
+            draw_handle.SetHDC(hdc);
             draw_handle.SetDrawArea(window);
             gt_viewer.DrawToScreen();
             draw_handle.ReleaseHDC();

@@ -24,7 +24,7 @@ namespace GpsViewNET
 		/// <summary>
 		/// Only the red, green and blue parts are taken from the color.
 		/// </summary>
-		public Brush(Color color)
+		internal Brush(Color color)
 		{
 			m_gtBrush=new gtBrush(color.Red,color.Green,color.Blue);
 		}
@@ -97,7 +97,7 @@ namespace GpsViewNET
 			}
 		}
 
-		public Color Color
+		internal Color Color
 		{
 			set
 			{
@@ -1132,7 +1132,7 @@ namespace GpsViewNET
 		/// <summary>
 		/// Write-only; only the red, green and blue parts are sent to the layer.
 		/// </summary>
-		public Color TransparentColor
+		internal Color TransparentColor
 		{
 			set
 			{

@@ -5,9 +5,6 @@ using System.Runtime.InteropServices;
 
 using GpsToolsNET;
 
-public delegate void PeriodicUpdate();
-public delegate void OnDrawCompleted();
-
 internal class gtRefresh : gtObject
 {
 

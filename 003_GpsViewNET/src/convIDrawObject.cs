@@ -13,7 +13,7 @@ internal class convIDrawObject
   {
     if (gt_draw_object != null)
     {
-      switch (gt_draw_object.GetType())
+      switch ((ObjectType)gt_draw_object.GetType())
       {
         case ObjectType.DOBJECT_ICON: return new Icon(gt_draw_object as gtIcon);
         case ObjectType.DOBJECT_LINE: return new Line(gt_draw_object as gtLine);

@@ -34,8 +34,8 @@ internal partial class gtDrawHandle : gtObject
       bool done = false;
       try
       {
-        m_back_hdc = CreateCompatibleDC(0);
-        m_hdc = 0;
+        m_back_hdc = CreateCompatibleDC(IntPtr.Zero);
+        m_hdc = IntPtr.Zero;
         m_drawarea = null;
         m_offset = null;
         m_back_bm = 0;
@@ -143,7 +143,7 @@ internal partial class gtDrawHandle : gtObject
       old_pen = SelectObject(m_back_hdc, new_pen);
       old_brush = SelectObject(m_back_hdc, new_brush);
 
-      Ellipse(m_back_hdc, left, top, right, bottom);
+      Module1.Ellipse(m_back_hdc, left, top, right, bottom);
 
       // The previous objects are selected back before deletion, because GDI objects still selected
       // into a DC are not deleted.
@@ -201,7 +201,7 @@ internal partial class gtDrawHandle : gtObject
       old_pen = SelectObject(m_back_hdc, new_pen);
       old_brush = SelectObject(m_back_hdc, new_brush);
 
-      Rectangle(m_back_hdc, left, top, right, bottom);
+      Module1.Rectangle(m_back_hdc, left, top, right, bottom);
 
       SelectObject(m_back_hdc, old_brush);
       SelectObject(m_back_hdc, old_pen);
@@ -248,7 +248,7 @@ internal partial class gtDrawHandle : gtObject
   /// <summary>
   /// The back DC is created here only if it is still 0, for example after SetBuffer(false).
   /// </summary>
-  public void SetHDC(int hdc)
+  public void SetHDC(IntPtr hdc)
   {
     m_hdc = hdc;
     if (m_back_hdc == 0)
@@ -261,7 +261,7 @@ internal partial class gtDrawHandle : gtObject
 
   public void ReleaseHDC()
   {
-    m_hdc = 0;
+    m_hdc = IntPtr.Zero;
   }
 
   public unsafe byte* GetStreamBuffer()
@@ -391,7 +391,7 @@ internal partial class gtDrawHandle : gtObject
       newPen = CreatePen(GT_PS_NULL, 0, 0);
       lastPen = SelectObject(m_back_hdc, newPen);
 
-      Rectangle(m_back_hdc, 0, 0, m_width, m_height);
+      Module1.Rectangle(m_back_hdc, 0, 0, m_width, m_height);
 
       SelectObject(m_back_hdc, lastPen);
       SelectObject(m_back_hdc, lastBrush);
@@ -475,7 +475,8 @@ internal partial class gtDrawHandle : gtObject
         case GT_BRUSHS_STYLE_BDIAGONAL:
         case GT_BRUSHS_STYLE_CROSS:
         case GT_BRUSHS_STYLE_DIAGCROSS:
-          hBrush = CreateHatchBrush(brush.GetStyle(), color);
+          // The brush styles count from 1, the hatch styles from 0.
+          hBrush = CreateHatchBrush(brush.GetStyle() - 1, color);
           break;
 
         default:
@@ -521,7 +522,7 @@ internal partial class gtDrawHandle : gtObject
     System.GC.SuppressFinalize(this);
     Finalize();
   }
-  private int m_hdc;
+  private IntPtr m_hdc;
 
   private int m_back_hdc;
 

@@ -40,6 +40,12 @@ namespace GpsViewNET
 			return ((y * y) / (ymid * ymid) + (x * x) / (xmid * xmid) <= 1) ? true : false;
 		}
 
+		public override void Draw(gtDrawHandle a, gtWindow b, gtThreadDrawing c)
+		{
+			System.Drawing.Rectangle rect = m_draw_rect(b);
+			a.DrawEllipse(new gtPoint(rect.Left, rect.Top), new gtPoint(rect.Right, rect.Bottom), m_pen, m_brush);
+		}
+
 		public override bool Overlaps(gtDrawObject draw_object)
 		{
 			if (!HasPosition())

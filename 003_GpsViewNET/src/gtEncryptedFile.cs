@@ -19,6 +19,19 @@ internal abstract class gtEncryptedFile : gtFile
 	}
 
 
+	/// <summary>
+	/// Reads as gtFile does and decrypts what was read, by its offset in the file.
+	/// </summary>
+	unsafe public new int Read(void* data, int len)
+	{
+		int offset = Tell();
+		int read = base.Read(data, len);
+		if (read > 0)
+			Decrypt((uint)offset, data, read);
+		return read;
+	}
+
+
 	public new void delete()
 	{
 		System.GC.SuppressFinalize(this);

@@ -103,7 +103,7 @@ internal class gtEventList : gtObject {
 		// The linked list is indexed from 1 and the handle array from 0, so list item i goes into
 		// slot i-1.
 		for (i=1; i<=event_cnt; i++) {
-			e = m_events.GetByIndex(i); //Does AddRef on gtObject
+			e = (gtEvent)m_events.GetByIndex(i); //Does AddRef on gtObject
 			// Only the .NET wait handle is kept. The reference taken by GetByIndex is given back
 			// right away.
 			waitHandles[i-1] = e.GetNETObject();
@@ -127,7 +127,7 @@ internal class gtEventList : gtObject {
 			// WaitAny returns a 0-based index; adding 1 maps it back to the list. The event
 			// returned carries a reference the caller must release. If the list changed during the
 			// wait, the index may point to a different event.
-			e = m_events.GetByIndex(code+1); //Does AddRef on gtObject - use this since index starts at 1
+			e = (gtEvent)m_events.GetByIndex(code+1); //Does AddRef on gtObject - use this since index starts at 1
 		}
 		return e;
 	} //WaitTimeout() - v4.1

@@ -48,7 +48,7 @@ internal class gtHashTable : gtObject {
 		m_iBuckets = this.m_iBuckets;
 		// The bucket head is returned with a reference, which is released below. Add returns true
 		// when the key was already present.
-		node = m_listBuckets.Get( (int)(hash % (uint)m_iBuckets) );
+		node = (gtHashNode)m_listBuckets.Get( (int)(hash % (uint)m_iBuckets) );
 		if( node != null )
 			rv = node.Add(key, @object);
 		else
@@ -76,7 +76,7 @@ internal class gtHashTable : gtObject {
 		
 		uint hash = m_DJB2hash(key);
 		m_iBuckets = this.m_iBuckets;
-		node = m_listBuckets.Get( (int)(hash % (uint)m_iBuckets) );
+		node = (gtHashNode)m_listBuckets.Get( (int)(hash % (uint)m_iBuckets) );
 		gtObject rv;
 		if( node != null )
 			rv = node.GetByKey(key);
@@ -106,7 +106,7 @@ internal class gtHashTable : gtObject {
 			
 			uint hash = m_DJB2hash(key);
 			m_iBuckets = this.m_iBuckets;
-			node = m_listBuckets.Get( (int)(hash % (uint)m_iBuckets) );
+			node = (gtHashNode)m_listBuckets.Get( (int)(hash % (uint)m_iBuckets) );
 			found = false;
 			last = previous = null;
 			if( node != null ) {
@@ -229,7 +229,7 @@ internal class gtHashTable : gtObject {
 		uint hash = m_DJB2hash(key);
 		int m_iBuckets;
 		m_iBuckets = this.m_iBuckets;
-		return m_listBuckets.Get((int)(hash % (uint)m_iBuckets));
+		return (gtHashNode)m_listBuckets.Get((int)(hash % (uint)m_iBuckets));
 	} //m_getNodeByKey() - v2.1
 
 	///////////////////////////////////////////////////////////////////////////

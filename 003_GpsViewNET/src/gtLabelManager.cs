@@ -77,6 +77,10 @@ namespace GpsViewNET
 
         [MarshalAs(UnmanagedType.U1)]
         private bool m_bDevSet;
+        // centre of the bounding box and the largest distance from it
+        private double m_dCenterX;
+        private double m_dCenterY;
+        private double m_dMaxDeviance;
 
         #endregion //Private Fields
 
@@ -288,6 +292,18 @@ namespace GpsViewNET
             m_bAbort = v;
         }
         
+        private void m_calcCenterPoint()
+        {
+            m_dCenterX = (m_dMinX + m_dMaxX) / 2;
+            m_dCenterY = (m_dMinY + m_dMaxY) / 2;
+        }
+
+        // half the diagonal of the bounding box
+        private void m_calcMaxDeviance()
+        {
+            m_dMaxDeviance = Math.Sqrt((m_dMaxX - m_dMinX) * (m_dMaxX - m_dMinX) + (m_dMaxY - m_dMinY) * (m_dMaxY - m_dMinY)) / 2;
+        }
+
         /// <summary>
         /// destructor
         /// </summary>

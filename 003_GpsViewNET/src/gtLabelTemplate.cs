@@ -90,6 +90,33 @@ namespace GpsViewNET
         /// </summary>
         public int GetColumnIndex() { return m_iFieldIndex; }
 
+        /// <summary>
+        /// The template keeps the brush, pen or font it is given, shared, not copied.
+        /// </summary>
+        public void SetBackground(gtBrush brush)
+        {
+            if (brush != null) brush.AddReference();
+            if (m_gtBrush != null && !System.Environment.HasShutdownStarted && m_gtBrush.ReleaseObject() == 0) m_gtBrush.DestroyBrush();
+            m_gtBrush = brush;
+            m_modified_count++;
+        }
+
+        public void SetBorder(gtPen pen)
+        {
+            if (pen != null) pen.AddReference();
+            if (m_gtPen != null && !System.Environment.HasShutdownStarted && m_gtPen.ReleaseObject() == 0) m_gtPen.DestroyPen();
+            m_gtPen = pen;
+            m_modified_count++;
+        }
+
+        public void SetTextFont(gtTextFont font)
+        {
+            if (font != null) font.AddReference();
+            if (m_gtTextFont != null && !System.Environment.HasShutdownStarted && m_gtTextFont.ReleaseObject() == 0) m_gtTextFont.DestroyTextFont();
+            m_gtTextFont = font;
+            m_modified_count++;
+        }
+
         public gtBrush GetBackground()
         {
             if (m_err_num != 0)

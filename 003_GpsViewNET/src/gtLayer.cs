@@ -76,24 +76,24 @@ namespace GpsViewNET
 
 		public gtDrawObject GetLastObject()
 		{
-			return m_objects.Last();
+			return (gtDrawObject)m_objects.Last();
 		}
 
 		public gtDrawObject GetPrevObject()
 		{
-			return m_objects.Prev();
+			return (gtDrawObject)m_objects.Prev();
 		}
 
 
 		public gtDrawObject GetFirstObject()
 		{
-			return m_objects.First();
+			return (gtDrawObject)m_objects.First();
 		}
 
 
 		public gtDrawObject GetNextObject()
 		{
-			return m_objects.Next();
+			return (gtDrawObject)m_objects.Next();
 		}
 
 
@@ -151,13 +151,13 @@ namespace GpsViewNET
 
 		public gtDrawObject GetObjectByHandle(int handle)
 		{
-			return m_objects.GetByHandle(handle);
+			return (gtDrawObject)m_objects.GetByHandle(handle);
 		}
 
 
 		public gtDrawObject GetObjectByIndex(int index)
 		{
-			return m_objects.GetByIndex(index);
+			return (gtDrawObject)m_objects.GetByIndex(index);
 		}
 
 		/// <summary>

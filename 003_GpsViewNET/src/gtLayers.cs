@@ -28,6 +28,96 @@ namespace GpsViewNET
 		/// </summary>
 		private gtCriticalSection m_layersLock;
 
+		public gtLayers(gtThreadDrawing thread)
+		{
+			this.m_list = new gtLinkedList();
+			this.m_active_layer = null;
+			this.m_dirty = false;
+			this.m_layersLock = new gtCriticalSection();
+			if (thread != null)
+			{
+				thread.AddReference();
+			}
+			this.m_thread = thread;
+		}
+
+		/// <summary>
+		/// Appends a new layer, drawn over the earlier ones; the first layer becomes the active
+		/// one. The caller receives the layer with a reference.
+		/// </summary>
+		public gtLayer NewLayer(gtString name)
+		{
+			gtLayer layer = new gtLayer(name, this.m_thread);
+			this.m_layersLock.Lock();
+			this.m_list.Insert(layer, -1, false);
+			if (this.m_active_layer == null)
+			{
+				layer.AddReference();
+				this.m_active_layer = layer;
+			}
+			this.m_dirty = true;
+			this.m_layersLock.Unlock();
+			return layer;
+		}
+
+		/// <summary>
+		/// Removes the layer and its objects; when it was the active layer, the last layer left
+		/// becomes the active one.
+		/// </summary>
+		public void DeleteLayer(gtLayer layer)
+		{
+			this.m_layersLock.Lock();
+			if (layer != null && this.m_list.Remove(layer.GetHandle()))
+			{
+				layer.Clear();
+				if (this.m_active_layer == layer)
+				{
+					gtLayer last = this.m_list.Last() as gtLayer;
+					this.SetActiveLayer(last);
+					if (last != null && !System.Environment.HasShutdownStarted && last.ReleaseObject() == 0)
+					{
+						last.qf();
+					}
+				}
+				this.m_dirty = true;
+			}
+			this.m_layersLock.Unlock();
+		}
+
+		/// <summary>
+		/// Makes the layer of that name the active one, where new objects go, and creates it when
+		/// there is none. The caller receives the layer with a reference.
+		/// </summary>
+		public gtLayer ActiveLayer(gtString name)
+		{
+			this.m_layersLock.Lock();
+			gtLayer layer = this.GetLayerByName(name);
+			if (layer == null)
+			{
+				layer = this.NewLayer(name);
+			}
+			this.SetActiveLayer(layer);
+			this.m_layersLock.Unlock();
+			return layer;
+		}
+
+		/// <summary>
+		/// Sets the active layer; the collection holds a reference to it. The reference passed in
+		/// stays with the caller.
+		/// </summary>
+		private void SetActiveLayer(gtLayer layer)
+		{
+			if (layer != null)
+			{
+				layer.AddReference();
+			}
+			if (this.m_active_layer != null && !System.Environment.HasShutdownStarted && this.m_active_layer.ReleaseObject() == 0)
+			{
+				this.m_active_layer.qf();
+			}
+			this.m_active_layer = layer;
+		}
+
 		public int GetCount()
 		{
 			this.m_layersLock.Lock();

@@ -121,6 +121,12 @@ namespace GpsViewNET
 			return bInside;
 		}
 
+		public override void Draw(gtDrawHandle a, gtWindow b, gtThreadDrawing c)
+		{
+			a.DrawLine(new gtPoint(m_point1.GetX() - b.GetLeft(), m_point1.GetY() - b.GetTop()),
+				new gtPoint(m_point2.GetX() - b.GetLeft(), m_point2.GetY() - b.GetTop()), m_pen);
+		}
+
 		public override bool Overlaps(gtDrawObject draw_object)
 		{
 			if (!HasPosition())

@@ -101,7 +101,7 @@ public void RemoveMap(int handle)
 	gtMap map;
 	if (this.m_maps != null)
 	{
-		map = this.m_maps.GetByHandle(handle);
+		map = (gtMap)this.m_maps.GetByHandle(handle);
 	}
 	else
 	{
@@ -137,7 +137,7 @@ public void RemoveIcon(int handle)
 	{
 		this.m_clear_err0();
 	}
-	gtIcon icon = this.m_icons.GetByHandle(handle);
+	gtIcon icon = (gtIcon)this.m_icons.GetByHandle(handle);
 	if (this.m_err_num != 0)
 	{
 		this.m_clear_err0();
@@ -162,7 +162,7 @@ public gtMap GetMapByHandle(int handle)
 	{
 		this.m_clear_err0();
 	}
-	return this.m_maps.GetByHandle(handle);
+	return (gtMap)this.m_maps.GetByHandle(handle);
 }
 
 public gtMap GetMapByName(gtString a)
@@ -179,7 +179,7 @@ if (1 <= numItems)
 	// List indexes run from 1 to Count inclusive.
 	for (int i = 1; i <= numItems; i++)
 	{
-		retVal = this.m_maps.GetByIndex(i);
+		retVal = (gtMap)this.m_maps.GetByIndex(i);
 		gtString mapName = retVal.GetName();
 		bool bRet = mapName.Compare(a);
 		if (mapName != null && !System.Environment.HasShutdownStarted)
@@ -224,7 +224,7 @@ public gtIcon GetIconByHandle(int handle)
 	{
 		this.m_clear_err0();
 	}
-	return this.m_icons.GetByHandle(handle);
+	return (gtIcon)this.m_icons.GetByHandle(handle);
 }
 
 public gtIcon GetIconByName(gtString iconName)
@@ -240,7 +240,7 @@ if (1 <= numItems)
 {
 	for (int i = 1; i <= numItems; i++)
 	{
-		retVal = this.m_icons.GetByIndex(i);
+		retVal = (gtIcon)this.m_icons.GetByIndex(i);
 		gtString name = retVal.GetName();
 		bool bRet = name.Compare(iconName);
 		if (name != null && !System.Environment.HasShutdownStarted)

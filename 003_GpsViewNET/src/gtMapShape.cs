@@ -135,7 +135,7 @@ namespace GpsViewNET
                 return null;
             // getting node object
 
-            gtMessage pMessage = m_pNodeObjectList.GetByHandle(Index);
+            gtMessage pMessage = (gtMessage)m_pNodeObjectList.GetByHandle(Index);
 
             if (pMessage == null)
                 return null;
@@ -393,7 +393,7 @@ namespace GpsViewNET
             if (m_bNodeObjectUsed)
             {
                 int iID = m_pGtShape.GetNodeID();
-                gtMessage pMessage = m_pNodeObjectList.GetByHandle(iID);
+                gtMessage pMessage = (gtMessage)m_pNodeObjectList.GetByHandle(iID);
 
                 if (pMessage != null)
                 {

@@ -429,6 +429,132 @@ namespace GpsViewNET
                 m_iLastAskedModifications = m_iModifications;
             }
         }
+        // sets the smallest size, in pixels, that a shape is drawn at
+        public void SetResolution(double v)
+        {
+            if (m_err_num!=0)
+            {
+                m_clear_err0();
+            }
+            m_dResolution = v;
+            m_bResolutionIsDirty = true;
+            m_iModifications = (m_iModifications) + 1;
+        }
+        // sets the label template; the layer holds a reference
+        public void SetLabelTemplate(gtLabelTemplate v)
+        {
+            if (m_err_num!=0)
+            {
+                m_clear_err0();
+            }
+            if (v != null)
+            {
+                v.AddReference();
+            }
+            if (m_pLabelTemplate != null && !System.Environment.HasShutdownStarted && m_pLabelTemplate.ReleaseObject()==0)
+            {
+                m_pLabelTemplate.DestroyLabelTemplate();
+            }
+            m_pLabelTemplate = v;
+            m_pLabelManager.SetLabelTemplate(v);
+            m_iModifications = (m_iModifications) + 1;
+        }
+        // sets the object drawn at the nodes of point shapes
+        public void SetNodeTemplate(gtDrawObject v)
+        {
+            if (m_err_num!=0)
+            {
+                m_clear_err0();
+            }
+            if (v != null)
+            {
+                v.AddReference();
+            }
+            if (m_pNodeTemplate != null && !System.Environment.HasShutdownStarted && m_pNodeTemplate.ReleaseObject()==0)
+            {
+                m_pNodeTemplate.py();
+            }
+            m_pNodeTemplate = v;
+            m_iModifications = (m_iModifications) + 1;
+        }
+        /// <summary>
+        /// Draws every shape of the file whose box lies in the window and is at least the
+        /// resolution in pixels (a single point always), with this layer's pen, brush and node
+        /// template; an abort stops between shapes.
+        /// </summary>
+        public override void Draw(gtDrawHandle a, gtWindow b, gtThreadDrawing c)
+        {
+            if (!m_bInitialized)
+            {
+                m_recalculateDimensions();
+            }
+            gtMapShape pMapShape = m_pMapShape;
+            pMapShape.SetMap(m_map);
+            pMapShape.SetPen(m_pen);
+            pMapShape.SetBrush(m_brush);
+            pMapShape.SetNodeTemplate(m_pNodeTemplate);
+            m_pShapeFile.Seek(0);
+            gtShape pShape;
+            while (!GetAbortDraw() && (pShape = m_pShapeFile.Read()) != null)
+            {
+                pMapShape.SetShape(pShape);
+                pMapShape.MapRescaled();
+                if ((pMapShape.GetWidth() >= m_dResolution || pMapShape.GetHeight() >= m_dResolution || pShape.GetTotalNodeCount() == 1) && pMapShape.OverlapsSegWin(b))
+                {
+                    pMapShape.Draw(a, b, c);
+                }
+                if (!System.Environment.HasShutdownStarted && pShape.ReleaseObject()==0)
+                {
+                    pShape.DestroyShape();
+                }
+            }
+        }
+        /// <summary>
+        /// The layer's place and size are the box of the shape file in the map's pixels, and its
+        /// pixel resolution the shape file's units per pixel.
+        /// </summary>
+        private void m_recalculateDimensions()
+        {
+            gtPosition pTemplate = m_pShapeFile.GetDatumGridTemplate();
+            if (m_map == null || pTemplate == null)
+            {
+                return;
+            }
+            m_pShapeFile.GetBoundingBox(ref m_dMinX, ref m_dMaxX, ref m_dMinY, ref m_dMaxY, ref m_dMinZ, ref m_dMaxZ, ref m_dMinM, ref m_dMaxM);
+            int left = int.MaxValue, top = int.MaxValue, right = int.MinValue, bottom = int.MinValue;
+            double[] corners = { m_dMinX, m_dMinY, m_dMaxX, m_dMinY, m_dMinX, m_dMaxY, m_dMaxX, m_dMaxY };
+            for (int i = 0; i < 8; i += 2)
+            {
+                gtPosition pCorner = pTemplate.Copy();
+                if (pTemplate.GetGrid() != 0)
+                {
+                    pCorner.SetEasting(corners[i]);
+                    pCorner.SetNorthing(corners[i + 1]);
+                }
+                else
+                {
+                    pCorner.SetLongitudeDecDeg(corners[i]);
+                    pCorner.SetLatitudeDecDeg(corners[i + 1]);
+                }
+                gtPoint pPoint = m_map.ToPoint(pCorner);
+                if (pPoint == null)
+                {
+                    return;
+                }
+                left = Math.Min(left, pPoint.GetX());
+                top = Math.Min(top, pPoint.GetY());
+                right = Math.Max(right, pPoint.GetX());
+                bottom = Math.Max(bottom, pPoint.GetY());
+            }
+            SetLeft(left + GetOffsetX());
+            SetTop(top + GetOffsetY());
+            SetWidth(right - left);
+            SetHeight(bottom - top);
+            m_dPixelResolution = right > left ? (m_dMaxX - m_dMinX) / (right - left) : 0.0;
+            m_pLabelManager.SetMap(m_map);
+            m_bInitialized = true;
+            m_iModifications = (m_iModifications) + 1;
+        }
         public gtShapeFile GetShapeFile()
         {
             gtShapeFile instance = m_pShapeFile;

@@ -188,7 +188,7 @@ namespace GpsViewNET
 		/// Reads two 4-byte integers into the header. On a read error both fields are set to -1 so
 		/// callers can detect a bad header.
 		/// </summary>
-		private unsafe gt_meta_chunk_header* m_readHeader(gt_meta_chunk_header* pHeader,gtFile file)
+		private unsafe gt_meta_chunk_header* m_readHeader(gt_meta_chunk_header* pHeader,gtEncryptedFile file)
 		{
 			if(this.m_err_num!=0)this.m_clear_err0();
 
@@ -204,6 +204,38 @@ namespace GpsViewNET
 			}
 		
 			return pHeader;
+		}
+
+		/// <summary>
+		/// Reads the entries as a map library stores them: their count, then for each its header,
+		/// its name and its value.
+		/// </summary>
+		public unsafe void Read(gtEncryptedFile file)
+		{
+			if(this.m_err_num!=0)this.m_clear_err0();
+
+			int iCount=0;
+			file.Read(&iCount,4);
+			for(int i=0;i<iCount;i++)
+			{
+				gt_meta_chunk_header header;
+				m_readHeader(&header,file);
+				if(header.name_size<0 || header.value_size<0 || header.name_size>65535)
+				{
+					this.m_set_err(GT_ERR_FORMAT,"bad metadata");
+					return;
+				}
+				sbyte[] name=new sbyte[header.name_size+1];
+				sbyte[] value=new sbyte[header.value_size+1];
+				fixed(sbyte* pName=name, pValue=value)
+				{
+					file.Read(pName,header.name_size);
+					file.Read(pValue,header.value_size);
+					gtString strName=new gtString(pName,header.name_size);
+					SetMetaData(strName,pValue,header.value_size);
+					if(!Environment.HasShutdownStarted && strName.ReleaseObject()==0)strName.Destroy();
+				}
+			}
 		}
 
 		/// <summary>

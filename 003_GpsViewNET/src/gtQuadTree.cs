@@ -204,7 +204,7 @@ namespace GpsViewNET
         gtQuadTreeObject curr;
         bool over;
 
-        curr = m_listObjects.First();
+        curr = (gtQuadTreeObject)m_listObjects.First();
         over = false;
 
         while( (curr!=null) && (over==false) )
@@ -231,7 +231,7 @@ namespace GpsViewNET
               }
             }
           }
-          curr = m_listObjects.Next();
+          curr = (gtQuadTreeObject)m_listObjects.Next();
         }
 
         // The entry reached by break still holds its reference; it is released here and nulled so
@@ -319,7 +319,7 @@ namespace GpsViewNET
         gtQuadTreeObject curr;
         bool over;
 
-        curr = m_listObjects.First();
+        curr = (gtQuadTreeObject)m_listObjects.First();
         over = false;
 
         while( curr!=null )
@@ -341,7 +341,7 @@ namespace GpsViewNET
               }
             }
           }
-          curr = m_listObjects.Next();
+          curr = (gtQuadTreeObject)m_listObjects.Next();
         }
 
         if( over==true )
@@ -428,7 +428,7 @@ namespace GpsViewNET
       if( m_listObjects!=null )
       {
         gtQuadTreeObject curr;
-        curr = m_listObjects.First();
+        curr = (gtQuadTreeObject)m_listObjects.First();
         if( curr!=null )
         {
           do 
@@ -446,7 +446,7 @@ namespace GpsViewNET
               }
             }
 
-            curr=m_listObjects.Next();
+            curr=(gtQuadTreeObject)m_listObjects.Next();
           }
           while( curr!=null );
         }

@@ -21,6 +21,12 @@ namespace GpsViewNET
 			return base.IsInside(a);
 		}
 
+		public override void Draw(gtDrawHandle a, gtWindow b, gtThreadDrawing c)
+		{
+			System.Drawing.Rectangle rect = m_draw_rect(b);
+			a.DrawRectangle(new gtPoint(rect.Left, rect.Top), new gtPoint(rect.Right, rect.Bottom), m_pen, m_brush);
+		}
+
 		public override bool Overlaps(gtDrawObject draw_object)
 		{
 			if (!HasPosition())

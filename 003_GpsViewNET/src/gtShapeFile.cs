@@ -14,6 +14,14 @@ namespace GpsViewNET
 		private GpsShapeNET.ShapeFile m_pNetShapeFile = null;
 	#endregion
 
+		/// <summary>
+		/// Wraps the library shape file; the calls go to it.
+		/// </summary>
+		public gtShapeFile(GpsShapeNET.ShapeFile pNetShapeFile)
+		{
+			m_pNetShapeFile = pNetShapeFile;
+		}
+
 	#region Public Methods
 		public int GetShapeFileType()
 		{

@@ -194,7 +194,7 @@ namespace GpsViewNET
                         for (int i = 1; i <= paint_list.Count(); i++)
                         {
                             /* Remove the object and set the abort draw flag to false for it */
-                            draw_object = paint_list.GetByIndex(i);
+                            draw_object = (gtDrawObject)paint_list.GetByIndex(i);
                             draw_object.SetAbortDraw(false);
                             if (draw_object != null)
                             {
@@ -287,7 +287,7 @@ namespace GpsViewNET
             }
 
             /* Abort all the Draw objects */
-            draw_object = paint_list.First();
+            draw_object = (gtDrawObject)paint_list.First();
             if (draw_object != null)
             {
                 do
@@ -299,7 +299,7 @@ namespace GpsViewNET
                         if (draw_object.ReleaseObject() == 0)
                             draw_object.py();
                 }
-                while ((draw_object = paint_list.Next()) != null);
+                while ((draw_object = (gtDrawObject)paint_list.Next()) != null);
             }
 
             m_classLock.Unlock();
@@ -357,7 +357,7 @@ namespace GpsViewNET
             m_bTerminated = true;
 
             /* Abort all the Draw objects */
-            gtDrawObject draw_object = paint_list.First();
+            gtDrawObject draw_object = (gtDrawObject)paint_list.First();
             if (draw_object != null)
             {
                 do
@@ -367,7 +367,7 @@ namespace GpsViewNET
                         if (draw_object.ReleaseObject() == 0)
                             draw_object.py();
                 }
-                while ((draw_object = paint_list.Next()) != null);
+                while ((draw_object = (gtDrawObject)paint_list.Next()) != null);
             }
             m_classLock.Unlock();
 
@@ -559,10 +559,10 @@ namespace GpsViewNET
                     m_viewer.ThreadSetZoom(m_dZoomQueued);
 
                 if (m_bOffsetxChanged == true)
-                    m_viewer.SetOffsetX(m_iOffsetxQueued);
+                    m_viewer.ThreadSetOffsetX(m_iOffsetxQueued);
 
                 if (m_bOffsetyChanged == true)
-                    m_viewer.SetOffsetY(m_iOffsetyQueued);
+                    m_viewer.ThreadSetOffsetY(m_iOffsetyQueued);
 
                 if (m_pPositionQueued != null)
                     m_viewer.ThreadSetPosition(m_pPositionQueued);

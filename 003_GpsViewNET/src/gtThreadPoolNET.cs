@@ -257,9 +257,9 @@ namespace GpsViewNET {
       m_pCriticalSection.Lock ();
       gtAssignment assignment;
       gtAssignment assignment_alt = null;
-      // The list is indexed from 1, hence i+1.
+      // The list counts from 0.
       for (int i = 0, ie = m_listAssignments.Count ();(assignment_alt==null)&&(i<ie);++i) {
-        assignment = m_listAssignments.GetByIndex (i+1);
+        assignment = (gtAssignment)m_listAssignments.GetByIndex (i);
         if (assignment!=null) {
           if (!m_pipeline_busy (assignment.GetPipeline ())) {
             // Keeps an extra reference on the chosen job because the one from GetByIndex is
@@ -306,7 +306,7 @@ namespace GpsViewNET {
         // i only advances when nothing was removed, because a removal shifts the later items down
         // into slot i+1.
         for (int i = 0; i<m_listAssignments.Count ();) {
-          assignment = m_listAssignments.GetByIndex (i+1);
+          assignment = (gtAssignment)m_listAssignments.GetByIndex (i);
           if (assignment.GetPipeline ()==iPipeline) {
             if (assignment!=null)
               m_listAssignments.Remove (assignment.GetHandle ());
@@ -331,7 +331,7 @@ namespace GpsViewNET {
       int result = 0;
       m_pCriticalSection.Lock ();
       for (int i = 0, ie = m_listAssignments.Count ();i<ie;++i) {
-        assignment = m_listAssignments.GetByIndex (i+1);
+        assignment = (gtAssignment)m_listAssignments.GetByIndex (i);
         if (assignment.GetPipeline ()==iPipeline)
           ++result;
         if ((assignment!=null)&&(!Environment.HasShutdownStarted))
@@ -411,7 +411,7 @@ namespace GpsViewNET {
         //at the end of worker execution it will check if queue is not empty
         //if empty, the workers goes asleep until new request initiates execution
         for (int i = 0, ie = m_listWorkers.GetLength ();(worker_alt==null)&&(i<ie);++i) {
-          worker = m_listWorkers.GetByIndex (i+1);
+          worker = (gtWorker)m_listWorkers.GetByIndex (i);
           worker.Lock ();
           if ((worker.IsPassive ())&&
               (worker.IsAlive ())&&
@@ -465,7 +465,7 @@ namespace GpsViewNET {
       m_pCriticalSection.Lock ();
       gtWorker worker;
       for (int i = 0; i<m_listWorkers.Count (); ++i) {
-        worker = m_listWorkers.GetByIndex (i+1);
+        worker = (gtWorker)m_listWorkers.GetByIndex (i);
         if (!worker.IsAlive ()) {
           worker.Close ();
           if (worker!=null)
@@ -487,7 +487,7 @@ namespace GpsViewNET {
       gtWorker worker = null;
       if (pipeline!=-1)
         for (int i = 0, ie = m_listWorkers.Count ();i<ie;++i) {
-          worker = m_listWorkers.GetByIndex (i+1);
+          worker = (gtWorker)m_listWorkers.GetByIndex (i);
           if (worker.GetExclusiveToPipeline ()==pipeline)
             break;
 
@@ -510,7 +510,7 @@ namespace GpsViewNET {
       if (pipeline!=-1) {
         gtWorker worker;
         for (int i = 0, ie = m_listWorkers.Count (); !result&&(i<ie);++i) {
-          worker = m_listWorkers.GetByIndex (i+1);
+          worker = (gtWorker)m_listWorkers.GetByIndex (i);
           if (worker.GetActivePipeline ()==pipeline)
             result = true;
           if ((worker!=null)&&(!Environment.HasShutdownStarted))

@@ -179,7 +179,7 @@ internal partial class gtTimer : gtObject
         m_csTimer.Lock();
         // The list index starts at 1. A removed entry shifts the later ones down, so the index is
         // stepped back here and the same position is read again on the next pass.
-        gtTimerEvent pEvent = ((gtLinkedList)m_listTimerEvents).GetByIndex(1);
+        gtTimerEvent pEvent = (gtTimerEvent)((gtLinkedList)m_listTimerEvents).GetByIndex(1);
         if (pEvent != null)
         {
             System.Int32 iTimerEvent = 1;
@@ -205,7 +205,7 @@ internal partial class gtTimer : gtObject
                     pEvent.oa();
 
                 ++iTimerEvent;
-                pEvent = ((gtLinkedList)m_listTimerEvents).GetByIndex(iTimerEvent);
+                pEvent = (gtTimerEvent)((gtLinkedList)m_listTimerEvents).GetByIndex(iTimerEvent);
             }
             while (pEvent != null);
             // Wakes the worker only when something was removed, so it can re-read the head event.
@@ -238,7 +238,7 @@ internal partial class gtTimer : gtObject
             do
             {
                 m_csTimer.Lock();
-                pEvent = m_listTimerEvents.First();
+                pEvent = (gtTimerEvent)m_listTimerEvents.First();
                 if (pEvent == null)
                     m_bThreadInTimer = false;
 

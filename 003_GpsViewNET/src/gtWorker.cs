@@ -46,6 +46,38 @@ namespace GpsViewNET {
       m_pCriticalSection.Unlock ();
       return result;
     }
+    /// <summary>
+    /// How long, in milliseconds, a worker of no pipeline waits for work before it ends.
+    /// </summary>
+    public void SetLifeSpan (int life_span) {
+      if (m_err_num!=0) m_clear_err0 ();
+      m_nLifeSpan = life_span;
+    }
+
+    /// <summary>
+    /// Wakes the worker to take the pool's pending assignments.
+    /// </summary>
+    public void AssignPending () {
+      if (m_err_num!=0) m_clear_err0 ();
+      m_pCriticalSection.Lock ();
+      m_bPassive = false;
+      m_pCriticalSection.Unlock ();
+      m_evLock.Set ();
+    }
+
+    /// <summary>
+    /// Queues an assignment of the worker's own pipeline and wakes it; the queue takes a
+    /// reference.
+    /// </summary>
+    public void AssignExclusive (gtAssignment assignment) {
+      if (m_err_num!=0) m_clear_err0 ();
+      m_pCriticalSection.Lock ();
+      m_pExclusiveQueue.Insert (assignment);
+      m_bPassive = false;
+      m_pCriticalSection.Unlock ();
+      m_evLock.Set ();
+    }
+
     public int GetLifeSpan () {
       if (m_err_num!=0) m_clear_err0 ();
 
@@ -242,7 +274,7 @@ namespace GpsViewNET {
         } else {
           gtAssignment assignment;
           m_pCriticalSection.Lock ();
-          m_pCurrentAssignment = m_pExclusiveQueue.Get ();
+          m_pCurrentAssignment = (gtAssignment)m_pExclusiveQueue.Get ();
           m_pCriticalSection.Unlock ();
           if (m_pCurrentAssignment!=null)
             while (m_bAlive) {
@@ -263,7 +295,7 @@ namespace GpsViewNET {
               // Keeps taking jobs from the dedicated queue until it is empty, so the jobs of this
               // pipeline run one at a time, in order.
               m_pCriticalSection.Lock ();
-              m_pCurrentAssignment = m_pExclusiveQueue.Get ();
+              m_pCurrentAssignment = (gtAssignment)m_pExclusiveQueue.Get ();
               m_pCriticalSection.Unlock ();
               if (m_pCurrentAssignment==null)
                 break;

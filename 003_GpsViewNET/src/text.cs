@@ -235,6 +235,57 @@ namespace GpsViewNET
 			this.m_recalc_size();
 		}
 
+		/// <summary>
+		/// The text, with a reference for the caller.
+		/// </summary>
+		public gtString GetText()
+		{
+			gtString text = this.m_text;
+			if (text != null)
+			{
+				text.AddReference();
+			}
+			return this.m_text;
+		}
+
+		/// <summary>
+		/// AlignType of the text in the label: centre, left or right.
+		/// </summary>
+		public void SetTextHAlign(int v)
+		{
+			this.m_text_halign = v;
+			this.SetDirty(true);
+		}
+
+		/// <summary>
+		/// AlignType of the text in the label: centre, top or bottom.
+		/// </summary>
+		public void SetTextVAlign(int v)
+		{
+			this.m_text_valign = v;
+			this.SetDirty(true);
+		}
+
+		/// <summary>
+		/// The first draw handle measures the label; then its box is drawn with the text.
+		/// </summary>
+		public override void Draw(gtDrawHandle a, gtWindow b, gtThreadDrawing c)
+		{
+			if (this.m_draw_handle == null)
+			{
+				a.AddReference();
+				this.m_draw_handle = a;
+				this.m_recalc_size();
+			}
+			System.Drawing.Rectangle rect = this.m_draw_rect(b);
+			gtWindow win = new gtWindow(rect.Left, rect.Top, rect.Width, rect.Height);
+			a.DrawLabel(win, this.m_text, this.m_text_font, this.m_text_halign, this.m_text_valign, this.m_pen, this.m_brush, true);
+			if (!Environment.HasShutdownStarted && win.ReleaseObject() == 0)
+			{
+				win.pq();
+			}
+		}
+
 		public int GetTextHAlign()
 		{
 			return this.m_text_halign;
