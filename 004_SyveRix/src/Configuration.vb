@@ -17,6 +17,7 @@ Module Configuration
     Public Const MIN_LEY_LEN As Short = 10
     Public Const MAX_FILTERS As Short = 50
     Public Const MAX_PROGRAM_USERS As Short = 20
+    Public Const USER_INDEX_ADMIN As Short = 1   'Slot 0 means no user was found (FindAUserNameIndex)
     Public Const MAX_NEARBY_OBJECTS As Integer = 1000        'Max number of object we can checl for being near
     Public Const MAX_NEARBY_DISPLAYED As Integer = 20        'Max number of object we can checl for being near
     Public Const DEFAULT_LAST_MOVEMENT As String = "12:00:00 1/1/2000" 'Default last movement time
@@ -497,6 +498,7 @@ Module Configuration
     Public Const Draw_Polygon As Short = 6
     Public Const Draw_Route As Short = 7
     Public Const MAX_POLY_POINTS As Short = 16  'Number of points allowed in drawing a polygon
+    Public Const MAXNODES As Short = MAX_POLY_POINTS
     Public Const MAX_ROUTE_WPTS As Integer = 1001
     Public Const SHAPE_LINE As String = "LINE"
     Public Const SHAPE_RECTANGLE As String = "RECTANGE"
@@ -1739,6 +1741,15 @@ Module Configuration
         DEGREES
         DEGMIN
         DEGMINSEC
+        Decimal_Degrees = DEGREES
+        [Decimal] = DEGREES
+        DecDegrees = DEGREES
+        Degrees_Minutes = DEGMIN
+        DMM = DEGMIN
+        MinutesDecimal = DEGMIN
+        Degrees_Minutes_Seconds = DEGMINSEC
+        DMS = DEGMINSEC
+        DegreeMinSec = DEGMINSEC
     End Enum
 
     Public Enum M7INDEX
@@ -1848,6 +1859,7 @@ Module Configuration
     Public Enum ReverseGeodocers
         NONE
         MP1020
+        MAPPOINT2010 = MP1020
     End Enum
 
     ''' <summary>
@@ -1862,6 +1874,63 @@ Module Configuration
         WAITING
         RUNNING
         REFUSED
+        NOT_STARTED = NONEXISTANT
+        CONNECTING = WAITING
+        CONNECTED = RUNNING
+        LISTENING = WAITFORDATA
+        CONNECT_REFUSED = REFUSED
+        RESTARTING = RESTART
+        STOPPING = STOPPED
+    End Enum
+
+    ' Device drivers (GpsDevice().DeviceDriver) and channel types (DataChannel().Type) by the
+    ' names the radio and channel code uses.
+    Public Enum DEVICES
+        TORNETO
+        BASE_OR_MOBILE_RADIO = DEVICE_RVM7UC_38400
+    End Enum
+
+    Public Enum GpsReceiverDriver
+        GPSGATE = DEVICE_GPSGATE
+    End Enum
+
+    Public Enum CHANTYPES
+        COM_PORT = CHAN_RS232
+        BLUETOOTH
+        EXTERNAL
+    End Enum
+
+    Public Enum SerialOrTCP
+        RS232 = CHAN_RS232
+        TCP_Server = CHAN_TCP
+        TCP_Client = CHAN_TCP_TALK
+    End Enum
+
+    ' States of OutBoundMessage (MESSAGE_NULL, MESSAGE_READYTOSEND)
+    Public Enum MSGS
+        FREE = MESSAGE_NULL
+        QUEUED = MESSAGE_READYTOSEND
+    End Enum
+
+    Public Enum MeasureTypes
+        ctDistance = C_MODE_MEASURE_DX
+    End Enum
+
+    Public Enum LicenseTypes
+        SingleUser = LICENSE_LIMITED
+        MultiUser = LICENSE_UNLIMITED
+    End Enum
+
+    Public Enum LicenseRestrictions
+        ViewOnlyLicense = LICENSE_INVALID
+    End Enum
+
+    Public Enum GROUP_INDEX
+        EVERYONE = 0
+    End Enum
+
+    Public Enum RuleType
+        GeneralPlaceHolder = RULE_TYPE_NOPARM
     End Enum
 
     Structure TrackedObjectOnMap

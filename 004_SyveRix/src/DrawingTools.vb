@@ -137,10 +137,10 @@ Friend Class DrawingTools
 		' item data is set.
 		DrawTypes.SelectedIndex = 1
 		
-        SetItemData(DrawTypes, 0, 0)
-        SetItemData(DrawTypes, 1, 1)
-        SetItemData(DrawTypes, 2, 2)
-        SetItemData(DrawTypes, 3, 3)
+        Microsoft.VisualBasic.Compatibility.VB6.SetItemData(DrawTypes, 0, 0)
+        Microsoft.VisualBasic.Compatibility.VB6.SetItemData(DrawTypes, 1, 1)
+        Microsoft.VisualBasic.Compatibility.VB6.SetItemData(DrawTypes, 2, 2)
+        Microsoft.VisualBasic.Compatibility.VB6.SetItemData(DrawTypes, 3, 3)
 		' Must stay within the box's range of 1 to 5.
 		LineWidthBox.Value = 2
 		

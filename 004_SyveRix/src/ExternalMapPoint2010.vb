@@ -132,6 +132,28 @@ Public Class ExternalMapPoint2010
             MapPointItems.userMapOK = False
         End Try
     End Sub
+    ''' <summary>
+    ''' Puts the object on the external map as a pushpin in the GaldaVik set, named "Name (ID)" as
+    ''' GetMPID reads it back. A pin of that name already there is moved to the new position.
+    ''' </summary>
+    Public Sub ExternalMapPutObjectOn(ByVal dr As DataRow)
+        Dim PinName As String
+        Dim Loc As MapPoint.Location
+        Try
+            If ((Not MapPointItems.userMPmap Is Nothing) And MapPointItems.MP2010Enabled And MapPointItems.userMapOK) Then
+                PinName = dr("Name") & " (" & dr("ID") & ")"
+                Loc = MapPointItems.userMPmap.GetLocation(dr("Latitude"), dr("Longitude"))
+                LastPin = MapPointItems.userMPmap.FindPushpin(PinName)
+                If LastPin Is Nothing Then
+                    LastPin = MapPointItems.userMPmap.AddPushpin(Loc, PinName)
+                    LastPin.MoveTo(GaldaVikPushPins)
+                Else
+                    LastPin.Location = Loc
+                End If
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
     Public Function ExternalMoveObjectPostion(ByVal dr As DataRow) As Integer
  
     End Function

@@ -393,9 +393,9 @@ Module GeoCoder
                                 ' connection opened for a flush, so this measures the time since
                                 ' the last flush attempt.
                                 If xSpan.TotalSeconds > Configuration.DBrefreshInterval Then
-                                    Dim SQLConnection4 As System.Data.OleDb.OleDbConnection
-                                    Dim LocAdapterUpdate As System.Data.OleDb.OleDbDataAdapter
-                                    Dim ThisCommandBuilder As System.Data.OleDb.OleDbCommandBuilder
+                                    Dim SQLConnection4 As OleDb.OleDbConnection
+                                    Dim LocAdapterUpdate As OleDb.OleDbDataAdapter
+                                    Dim ThisCommandBuilder As OleDb.OleDbCommandBuilder
 
                                     Try
                                         SQLConnection4 = New OleDb.OleDbConnection

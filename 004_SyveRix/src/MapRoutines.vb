@@ -4,7 +4,6 @@ Imports GpsToolsNET.Position
 Imports GpsViewNET.MapShape
 Imports GpsViewNET.Map
 Imports GpsViewNET.Icon
-Imports GpsViewNET.IDrawObject
 Imports GpsViewNET.Label
 Imports GpsToolsNET
 Imports GpsViewNET.ObjectType

@@ -389,6 +389,55 @@ Class RadioCommunications : Inherits System.Windows.Forms.Form
         ' never left locked.
         DataChannel(I).Locked = False
     End Function
+    '________________________________________________________________________________________
+    ''' <summary>
+    ''' Reads a framed radio (OTA) message: SOH, the header "SourceID,DestID,Sequence,Status" in
+    ''' comma fields as the sentences use, SOT, the message text, ETX; CheckForMessage has already
+    ''' cut the EOT. A control character within is sent as DLE followed by the character plus
+    ''' WMX_TX. The message is kept in InBoundMessage. A Status above 0 reports on the outbound
+    ''' message of that Sequence (2 sent to 6 failed, as MessageForm shows it). Returns False, and
+    ''' counts a format error, for a frame it cannot read.
+    ''' </summary>
+    Public Function ProcessWMX(ByRef M As String, ByRef I As Short) As Boolean
+        Dim ISOT As Integer = InStr(M, Chr(WMX_SOT))
+        Dim IETX As Integer = InStr(M, Chr(WMX_ETX))
+        Dim Header As String
+        If Len(M) > MAX_WMX_LEN Or ISOT = 0 Or IETX < ISOT Then
+            DataChannel(I).FormatErrors = DataChannel(I).FormatErrors + 1
+            Return False
+        End If
+        Header = WMXunstuff(Mid(M, 2, ISOT - 2))
+        With InBoundMessage
+            .SourceID = GetCSWord(Header, 1)
+            .DestID = GetCSWord(Header, 2)
+            .Sequence = GetCSInt(Header, 3)
+            .Status = GetCSInt(Header, 4)
+            .MessageText = WMXunstuff(Mid(M, ISOT + 1, IETX - ISOT - 1))
+            .Port = I
+            If .Status > 0 And .Sequence = OutBoundMessage.Sequence Then OutBoundMessage.Status = .Status
+        End With
+        DataChannel(I).Messages += 1
+        DataChannel(I).LastMsg = "WMX"
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Undoes the DLE escapes of a frame's part: DLE and "A" (1 + WMX_TX) give Chr(1).
+    ''' </summary>
+    Private Function WMXunstuff(ByVal S As String) As String
+        Dim Result As String = ""
+        Dim IX As Integer = 1
+        Do While IX <= Len(S)
+            If Asc(Mid(S, IX, 1)) = WMX_DLE And IX < Len(S) Then
+                IX += 1
+                Result &= Chr(Asc(Mid(S, IX, 1)) - WMX_TX)
+            Else
+                Result &= Mid(S, IX, 1)
+            End If
+            IX += 1
+        Loop
+        Return Result
+    End Function
     '_______________________________________________________________________
     Public Function PutMessageInOneQueue(ByRef MsgText As String, ByRef ChannelNum As Integer, ByRef UID As Long) As Integer
         Try

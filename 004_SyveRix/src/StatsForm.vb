@@ -209,9 +209,9 @@ Friend Class StatsForm
                 ' Long messages are cut to 10 characters plus "...", so a 14-character message
                 ' shows as 13 characters.
                 If Len(DataChannel(loopC).LastMsg) > 10 Then
-                    ChannelGrid.Rows(Row).Cells("LastMsg").Value = Left(DataChannel(loopC).LastMsg, 10) & "..."
+                    ChannelGrid.Rows(Row).Cells("LastMsg").Value = Strings.Left(DataChannel(loopC).LastMsg, 10) & "..."
                 Else
-                    ChannelGrid.Rows(Row).Cells("LastMsg").Value = Left(DataChannel(loopC).LastMsg, 10)
+                    ChannelGrid.Rows(Row).Cells("LastMsg").Value = Strings.Left(DataChannel(loopC).LastMsg, 10)
                 End If
 
                 If DataChannel(loopC).Enabled Then

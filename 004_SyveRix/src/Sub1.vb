@@ -3008,9 +3008,9 @@ L0:     Return 0
     Public Sub Delay(ByRef D As Single)
 
         Dim TimeLeave As Integer
-        TimeLeave = CInt(Timer)
-        Do While (Timer - TimeLeave) < D
-            If Timer > TimeLeave Then   ' handle roll-over
+        TimeLeave = CInt(DateAndTime.Timer)
+        Do While (DateAndTime.Timer - TimeLeave) < D
+            If DateAndTime.Timer > TimeLeave Then   ' handle roll-over
                 Exit Sub
             End If
         Loop
@@ -3316,11 +3316,11 @@ L0:     Return 0
         ' Sounds are spaced at least 5 s apart unless Now_Renamed forces one, and Timer <
         ' LastSound catches the reset of Timer at midnight. LastSound is updated even when the
         ' file is absent or the player is busy, so a skipped sound still starts a new 5 s window.
-        If Timer > (LastSound + 5) Or Timer < (LastSound) Or Now_Renamed Then
+        If DateAndTime.Timer > (LastSound + 5) Or DateAndTime.Timer < (LastSound) Or Now_Renamed Then
             If FileExists(Sfile) And frmMain.MySounds.Busy = False Then
                 frmMain.MySounds.PlayThisSound(Sfile)
             End If
-            LastSound = Timer
+            LastSound = DateAndTime.Timer
         End If
 
     End Sub

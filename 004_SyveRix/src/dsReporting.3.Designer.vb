@@ -8,6 +8,266 @@ Partial Public Class dsReporting
     Partial Public Class LogDataTable
         Inherits Global.System.Data.TypedTableBase(Of LogRow)
         
+        Private columnMessagePriority As Global.System.Data.DataColumn
+        
+        Private columnDescription As Global.System.Data.DataColumn
+        
+        Private columnRuleName As Global.System.Data.DataColumn
+        
+        Private columnComment As Global.System.Data.DataColumn
+        
+        Private columnLongitude As Global.System.Data.DataColumn
+        
+        Private columnLatitude As Global.System.Data.DataColumn
+        
+        Private columnEntryTime As Global.System.Data.DataColumn
+        
+        Private columnSpeed As Global.System.Data.DataColumn
+        
+        Private columnSatellites As Global.System.Data.DataColumn
+        
+        Private columnUTCtime As Global.System.Data.DataColumn
+        
+        Private columnInputs As Global.System.Data.DataColumn
+        
+        Private columnOutputs As Global.System.Data.DataColumn
+        
+        Private columnAltitude As Global.System.Data.DataColumn
+        
+        Private columnDirection As Global.System.Data.DataColumn
+        
+        Private columnVoltage As Global.System.Data.DataColumn
+        
+        Private columnTemperature As Global.System.Data.DataColumn
+        
+        Private columnRSSI As Global.System.Data.DataColumn
+        
+        Private columnLocation As Global.System.Data.DataColumn
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "Log"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+            If (table.CaseSensitive <> table.DataSet.CaseSensitive) Then
+                Me.CaseSensitive = table.CaseSensitive
+            End If
+            If (table.Locale.ToString <> table.DataSet.Locale.ToString) Then
+                Me.Locale = table.Locale
+            End If
+            If (table.Namespace <> table.DataSet.Namespace) Then
+                Me.Namespace = table.Namespace
+            End If
+            Me.Prefix = table.Prefix
+            Me.MinimumCapacity = table.MinimumCapacity
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property MessagePriorityColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnMessagePriority
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property DescriptionColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnDescription
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property RuleNameColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnRuleName
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property CommentColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnComment
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property LongitudeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnLongitude
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property LatitudeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnLatitude
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property EntryTimeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnEntryTime
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property SpeedColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnSpeed
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property SatellitesColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnSatellites
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property UTCtimeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnUTCtime
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property InputsColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnInputs
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property OutputsColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnOutputs
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property AltitudeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnAltitude
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property DirectionColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnDirection
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property VoltageColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnVoltage
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property TemperatureColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnTemperature
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property RSSIColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnRSSI
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property LocationColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnLocation
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Friend Sub InitVars()
+            Me.columnMessagePriority = MyBase.Columns("MessagePriority")
+            Me.columnDescription = MyBase.Columns("Description")
+            Me.columnRuleName = MyBase.Columns("RuleName")
+            Me.columnComment = MyBase.Columns("Comment")
+            Me.columnLongitude = MyBase.Columns("Longitude")
+            Me.columnLatitude = MyBase.Columns("Latitude")
+            Me.columnEntryTime = MyBase.Columns("EntryTime")
+            Me.columnSpeed = MyBase.Columns("Speed")
+            Me.columnSatellites = MyBase.Columns("Satellites")
+            Me.columnUTCtime = MyBase.Columns("UTCtime")
+            Me.columnInputs = MyBase.Columns("Inputs")
+            Me.columnOutputs = MyBase.Columns("Outputs")
+            Me.columnAltitude = MyBase.Columns("Altitude")
+            Me.columnDirection = MyBase.Columns("Direction")
+            Me.columnVoltage = MyBase.Columns("Voltage")
+            Me.columnTemperature = MyBase.Columns("Temperature")
+            Me.columnRSSI = MyBase.Columns("RSSI")
+            Me.columnLocation = MyBase.Columns("Location")
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Private Sub InitClass()
+            Me.columnMessagePriority = New Global.System.Data.DataColumn("MessagePriority", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnMessagePriority)
+            Me.columnDescription = New Global.System.Data.DataColumn("Description", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnDescription)
+            Me.columnRuleName = New Global.System.Data.DataColumn("RuleName", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnRuleName)
+            Me.columnComment = New Global.System.Data.DataColumn("Comment", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnComment)
+            Me.columnLongitude = New Global.System.Data.DataColumn("Longitude", GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnLongitude)
+            Me.columnLatitude = New Global.System.Data.DataColumn("Latitude", GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnLatitude)
+            Me.columnEntryTime = New Global.System.Data.DataColumn("EntryTime", GetType(Date), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnEntryTime)
+            Me.columnSpeed = New Global.System.Data.DataColumn("Speed", GetType(Single), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnSpeed)
+            Me.columnSatellites = New Global.System.Data.DataColumn("Satellites", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnSatellites)
+            Me.columnUTCtime = New Global.System.Data.DataColumn("UTCtime", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnUTCtime)
+            Me.columnInputs = New Global.System.Data.DataColumn("Inputs", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnInputs)
+            Me.columnOutputs = New Global.System.Data.DataColumn("Outputs", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnOutputs)
+            Me.columnAltitude = New Global.System.Data.DataColumn("Altitude", GetType(Single), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnAltitude)
+            Me.columnDirection = New Global.System.Data.DataColumn("Direction", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnDirection)
+            Me.columnVoltage = New Global.System.Data.DataColumn("Voltage", GetType(Single), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnVoltage)
+            Me.columnTemperature = New Global.System.Data.DataColumn("Temperature", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnTemperature)
+            Me.columnRSSI = New Global.System.Data.DataColumn("RSSI", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnRSSI)
+            Me.columnLocation = New Global.System.Data.DataColumn("Location", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnLocation)
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New LogRow(builder)
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(LogRow)
+        End Function
+        
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Shared Function GetTypedTableSchema(ByVal xs As Global.System.Xml.Schema.XmlSchemaSet) As Global.System.Xml.Schema.XmlSchemaComplexType
             Dim type As Global.System.Xml.Schema.XmlSchemaComplexType = New Global.System.Xml.Schema.XmlSchemaComplexType()

@@ -11,6 +11,12 @@ Partial Public Class dsReporting
         Private tableLog As LogDataTable
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+            Me.tableLog = CType(Me.Table,LogDataTable)
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub SetMessagePriorityNull()
             Me(Me.tableLog.MessagePriorityColumn) = Global.System.Convert.DBNull
         End Sub

@@ -154,7 +154,7 @@ Partial Friend Class frmMain
         AlarmForm.Focus()
     End Sub
 
-    Private Sub CHbutton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub CHbutton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles stCHbutton.Click
         StatsForm.Show()
         StatsForm.Focus()
     End Sub
@@ -249,6 +249,13 @@ Partial Friend Class frmMain
                     'Closeing MapPoint - Throws error if user manually closed already.
                 End Try
 
+                ' Under Mono a closed message box stays in Application.OpenForms, owned by the form
+                ' it was shown over. Left to the finalizers that End runs, it lays that form out
+                ' after its fonts are gone and the exit fails, so the hidden forms go first.
+                For Each HiddenForm As Form In New ArrayList(Application.OpenForms)
+                    If Not HiddenForm.Visible Then HiddenForm.Dispose()
+                Next
+
                 ' Everything needed at shutdown must run before End, which stops the process
                 ' at once. FormClosed does not run on this path, so its "Program closed."
                 ' entry is not written.
@@ -273,7 +280,7 @@ Partial Friend Class frmMain
         End Try
     End Sub
     'UPGRADE_WARNING: Event Me.Click may fire when form is initialized. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="88B12AE1-6DE0-48A0-86F1-60C0686C026A"'
-    Private Sub Main_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Click
+    Private Sub Main_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Click, Map1.Click
         Try
             'Try closing any popup forms
             CloseForms()

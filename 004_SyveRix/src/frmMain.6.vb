@@ -542,7 +542,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Public Sub ShowMyGPSInfo()
+    Public Sub ShowMyGPSInfo() Handles GPSbutton.Click
         Dim tKey1 As String = "?"
 
         Dim MyPosition As New Position

@@ -13,7 +13,6 @@ Imports GpsViewNET.CDrawingObject
 Imports System.Collections.Generic
 Imports GpsToolsNET.FileFilters.SpFilters
 Imports MapPoint
-Imports GpsViewNET.IDrawObject
 Imports System.Drawing
 Imports System.Drawing.Imaging
 Imports System.Drawing.Drawing2D

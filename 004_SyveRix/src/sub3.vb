@@ -61,7 +61,7 @@ Module sub3
                 .Columns("UserGroup").HeaderText = "User Group"
                 .Columns("LastUpdateTime").HeaderText = "Time & Date"
                 .Columns("LastUpdateTime").Width = 100
-                .Columns("Lastupdatetime").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                .Columns("LastUpdateTime").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                 .Columns("Latitude").HeaderText = "Latitude"
                 .Columns("Longitude").HeaderText = "Longitude"
                 .Columns("Altitude").HeaderText = "Alt."

@@ -1,0 +1,6 @@
+''' <summary>
+''' The report viewer: ReportBuilder hands its report to CrystalReportViewer1.
+''' </summary>
+Public Class Reporting
+
+End Class
