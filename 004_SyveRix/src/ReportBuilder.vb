@@ -1360,7 +1360,7 @@ Partial Public Class ReportBuilder
         If InputLowAlarmMask > 0 Then Ftext = Sub1.ListInputs(InputLowAlarmMask, InputLowAlarmMask)
         If InputHighAlarmMask > 0 Then
             If Ftext.Length > 0 Then
-                Ftext = Ftext & ", " & Sub1.ListInputs(InputHighAlarmMask, InputHighAlarmMask)
+                Ftext = Ftext & ", " & Sub1.ListInputs(0, InputHighAlarmMask)
             Else
                 Ftext = Sub1.ListInputs(0, InputHighAlarmMask)
             End If
