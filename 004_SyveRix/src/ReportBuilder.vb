@@ -1100,7 +1100,7 @@ Partial Public Class ReportBuilder
                         UseDrow("Name") = Dr("Name")
                         UseDrow("ID") = Dr("ID")
                         UseDrow("Date") = Tester
-                        UseDrow("Reports") = 1
+                        UseDrow("Reports") = 0
                         UseDrow("MaxSpeed") = Dr("Speed")
                         UseDrow("MaxAltitude") = Dr("Altitude")
                         UseDrow("TotalTimeMoving") = 0
