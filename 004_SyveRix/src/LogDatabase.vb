@@ -323,7 +323,9 @@ Friend Class LogDatabase
                     End If
                 Case "DELETE"
                     If MsgBox("Are you sure you want to delete these tables?", MsgBoxStyle.YesNoCancel) = MsgBoxResult.Yes Then
-                        For Each dr In MyLogList.Items
+                        ' A copy of the items: removing an item from the list itself ends Mono's
+                        ' walk over it at the next one.
+                        For Each dr In New ArrayList(MyLogList.Items)
                             ' Each selected row is checked again here, since the Opening check
                             ' only looks at the first selection.
                             If dr.Selected And (dr.Text.ToUpperInvariant <> "Log") And (dr.Text.ToUpperInvariant <> "ObjectData") Then

@@ -40,9 +40,9 @@ Public Class LogReplay
 
         ObjectArray = New ArrayList
         Try
-            ' Only X from 0 to Rows.Count - 2 is handled. Any other X clears the current item
+            ' Only X from 0 to the last row is handled. Any other X clears the current item
             ' fields, yet X still becomes CurrentRowPlaying below.
-            If (X >= 0) And (X < dgLogView.Rows.Count - 1) Then
+            If (X >= 0) And (X < dgLogView.Rows.Count) Then
                 ' InitializeLogView sets Maximum to Rows.Count - 2. With 10 rows, Maximum is 8.
                 ' When X reaches 8, Maximum is raised to 9 and Value is set to 8.
                 If X < TimeSlider.Maximum Then
@@ -163,6 +163,9 @@ Public Class LogReplay
 
                 Try
                     Y = dgLogView.Rows(CInt(X))
+                    ' Row X is the one selected row, which SelectionChanged reads as the first:
+                    ' Mono's grid keeps the rows selected before, whatever MultiSelect says.
+                    dgLogView.ClearSelection()
                     Y.Selected = True
                     'now make sure displayed row is near the current row
                     I = X - dgLogView.DisplayedRowCount(False)
