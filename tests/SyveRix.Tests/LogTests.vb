@@ -4,6 +4,10 @@ Imports SyveRix
 Imports Xunit
 
 Public Class LogTests
+    ''' <summary>
+    ''' A report on channel 1 is read by Timer2's receive path into dtLog; Timer1 hands it to the log
+    ''' worker, which saves it in the Log table, and then drops it from dtLog.
+    ''' </summary>
     <Fact>
     Public Sub AReportOnAChannelIsSavedInTheLogTable()
         NewLogFolder()
@@ -27,6 +31,9 @@ Public Class LogTests
         Assert.Equal(2.35, Row("Longitude"), 6)
     End Sub
 
+    ''' <summary>
+    ''' View, Display System Event Log File shows the event log file that EventLogHandler writes.
+    ''' </summary>
     <Fact>
     Public Sub TheEventLogFileOpensInTheFileViewer()
         NewLogFolder()
@@ -39,6 +46,9 @@ Public Class LogTests
         Viewer.CloseButton.PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' LoadLog's Begin queries the Update reports of one day and one object, and shows them in LogReplay.
+    ''' </summary>
     <Fact>
     Public Sub ALogQueryOverATimeRangeAndAnObjectReturnsJustItsRows()
         NewLogFolder({#12/1/2026 9:00:00 AM#, 7, 48.8, 2.3}, {#12/14/2026 10:00:00 AM#, 7, 48.85, 2.35}, {#12/14/2026 10:00:10 AM#, 9, 48.86, 2.3},
@@ -57,6 +67,10 @@ Public Class LogTests
         Query.Command2.PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' A day with no reports finds none and opens no replay; a log without its Log table is reported as
+    ''' no records, its database error caught by LogQuery.
+    ''' </summary>
     <Fact>
     Public Sub AnEmptyRangeOrAMissingTableFindsNoRows()
         NewLogFolder({#12/14/2026 10:00:00 AM#, 7, 48.85, 2.35})
@@ -80,6 +94,9 @@ Public Class LogTests
         Query.Command2.PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Play moves Truck 7's icon through each logged position in turn, and stops at the last.
+    ''' </summary>
     <Fact>
     Public Sub AReplayMovesTheIconThroughTheLoggedPositions()
         Dim Replay As LogReplay = NewReplay()
@@ -95,6 +112,9 @@ Public Class LogTests
         Assert.Equal({48.85, 48.86, 48.87, 48.88}, Visited)
     End Sub
 
+    ''' <summary>
+    ''' Paused, the replay stays put; the step buttons move the icon one row or ten, within the rows.
+    ''' </summary>
     <Fact>
     Public Sub PausedTheReplayStepsOneRowOrTen()
         Dim Replay As LogReplay = NewReplay()
@@ -114,6 +134,10 @@ Public Class LogTests
         Replay.Close()
     End Sub
 
+    ''' <summary>
+    ''' The Manage Log Table window: Backup Now copies Log into Log_<date>, Execute deletes the entries
+    ''' older than its days, Compact Now compacts the file, Save and Exit keeps the settings.
+    ''' </summary>
     <Fact>
     Public Sub TheLogDatabaseWindowBacksUpPrunesAndCompacts()
         NewLogFolder({Now.AddDays(-30), 7, 48.8, 2.3, New String("x"c, 100000)}, {Now.AddDays(-20), 9, 48.8, 2.3, New String("x"c, 100000)},
@@ -151,6 +175,9 @@ Public Class LogTests
         Manager.Close()
     End Sub
 
+    ''' <summary>
+    ''' The table list's menu renames a backup table and deletes the selected ones, here two.
+    ''' </summary>
     <Fact>
     Public Sub TheTableListRenamesAndDeletesLogTables()
         NewLogFolder({#12/14/2026 10:00:00 AM#, 7, 48.85, 2.35})
@@ -179,6 +206,9 @@ Public Class LogTests
         Manager.Close()
     End Sub
 
+    ''' <summary>
+    ''' Execute with no entries that old deletes none; without a Log table it reports the error as -1.
+    ''' </summary>
     <Fact>
     Public Sub PruningAnEmptyRangeOrAMissingTable()
         NewLogFolder({Now.AddDays(-2), 7, 48.85, 2.35})
@@ -194,6 +224,10 @@ Public Class LogTests
         Manager.Close()
     End Sub
 
+    ''' <summary>
+    ''' With a daily backup a day overdue and pruning 12 hours overdue, the log worker backs up the
+    ''' Log table and then deletes its entries older than MaxLogDays, unasked.
+    ''' </summary>
     <Fact>
     Public Sub TheLogManagerBacksUpAndPrunesOnItsSchedule()
         NewLogFolder({Now.AddDays(-30), 7, 48.8, 2.3}, {Now.AddHours(-1), 7, 48.85, 2.35})
