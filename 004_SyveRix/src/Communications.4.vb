@@ -140,7 +140,7 @@ Partial Friend Class Communications
     Private Sub EnabledCheck1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub EnabledCheck3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnabledCheck6.CheckedChanged, EnabledCheck5.CheckedChanged, EnabledCheck4.CheckedChanged, EnabledCheck3.CheckedChanged, EnabledCheck2.CheckedChanged
+    Private Sub EnabledCheck3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnabledCheck6.CheckedChanged, EnabledCheck5.CheckedChanged, EnabledCheck4.CheckedChanged, EnabledCheck3.CheckedChanged, EnabledCheck2.CheckedChanged, EnabledCheck1.CheckedChanged
         Dim i As Int16
         Try
             ' Channels are numbered 1 to 6 from the selected tab, so tab index 0 maps to channel

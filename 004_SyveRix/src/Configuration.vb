@@ -1894,9 +1894,11 @@ Module Configuration
         GPSGATE = DEVICE_GPSGATE
     End Enum
 
+    ' The message queue's channels (BLUETOOTH) are the TCP talkers, the relays whose task sends
+    ' what ForwardMessages hands it.
     Public Enum CHANTYPES
         COM_PORT = CHAN_RS232
-        BLUETOOTH
+        BLUETOOTH = CHAN_TCP_TALK
         EXTERNAL
     End Enum
 

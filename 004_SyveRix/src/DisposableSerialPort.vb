@@ -36,6 +36,28 @@ Public Class DisposableSerialPort
 
         'disabling it will prevent Dispose on m_SerialStreammust 
         GC.SuppressFinalize(m_SerialStream)
+
+        ' Mono's SerialPort never raises DataReceived, so there a worker thread raises the handling
+        ' while the port stays open.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            Dim Watcher As New Threading.Thread(AddressOf WatchForData)
+            Watcher.IsBackground = True
+            Watcher.Start()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Does DataReceived's work under Mono: polls the port every 10 ms and hands waiting bytes to
+    ''' the handler. Ends when the port closes.
+    ''' </summary>
+    Private Sub WatchForData()
+        Try
+            Do While IsOpen
+                If BytesToRead > 0 Then EventHandler(Me, CType(Nothing, SerialDataReceivedEventArgs))
+                Threading.Thread.Sleep(10)
+            Loop
+        Catch ex As Exception
+        End Try
     End Sub
 
     ''' <summary>

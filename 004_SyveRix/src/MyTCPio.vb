@@ -107,15 +107,6 @@ Friend Class MyTCPio
 
 
             MyState = TCPIOstates.RESTART
-            Try
-                ' A configured address is kept. Otherwise the first IPv4 address of the host is
-                ' used.
-                If MyIPaddress Is Nothing Then
-                    MyIPaddress = FindMyIPv4()
-                End If
-
-            Catch ex As Exception
-            End Try
             IsConnected = False
 
 
@@ -133,6 +124,8 @@ Friend Class MyTCPio
         Do While ObjMyTCPio.ForceStop = False
             Select Case ObjMyTCPio.TaskJob
                 Case TaskFunction.TASK_SERVER
+                    ' A configured address is kept. Otherwise the first IPv4 address of the host is
+                    ' used. MyTCPioStart sets the address after this thread has started.
                     Try
                         If MyIPaddress Is Nothing Then MyIPaddress = FindMyIPv4()
                     Catch ex As Exception
@@ -575,19 +568,17 @@ Friend Class MyTCPio
         AddHandler ClientConnected, AddressOf ClientConnectionChange
         AddHandler ClientDataSent, AddressOf MyDataSent
         AddHandler ClientSendThisData, AddressOf MyDataToSend
+        ' TCPListen, on the same task, subscribes MyDataRx as it starts and then sets ServerHandle.
+        ' Waiting for it keeps it from undoing the removal below for a GpsGate channel.
+        Do While ServerHandle = 0 And Not ForceStop
+            System.Threading.Thread.Sleep(5)
+        Loop
         ' Remove before add, so MyDataRx is subscribed once however often this starts.
         RemoveHandler MyTCPioDataReceived, AddressOf MyDataRx
         AddHandler MyTCPioDataReceived, AddressOf MyDataRx
         ObjMyTCPioX.IsConnected = False
         ObjMyTCPioX.ClientHandle = System.Threading.Thread.CurrentThread.ManagedThreadId
         ForwardMessage = ""
-        Try
-            If ObjMyTCPioX.MyIPaddress Is Nothing Then
-                ObjMyTCPioX.MyIPaddress = FindMyIPv4()
-            End If
-
-        Catch ex As Exception
-        End Try
         ObjMyTCPioX.ClientState = SyveRix.TCPIOstates.RESTART
         RaiseEvent ClientConnected(Me, ObjMyTCPio)
         Do While ObjMyTCPioX.ForceStop = False
