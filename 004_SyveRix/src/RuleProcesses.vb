@@ -621,9 +621,9 @@ Module RuleProcesses
                             End If
                             Try
                                 If RuleRows("shell1") = True Then
-                                    If ShellPrograms(0) <> "" Then
+                                    If ShellPrograms(1) <> "" Then
                                         ' The program is started without waiting, so other processing is not held up.
-                                        RuleUserAction = Shell(ShellPrograms(0), AppWinStyle.NormalFocus, False, -1) = 1
+                                        RuleUserAction = Shell(ShellPrograms(1), AppWinStyle.NormalFocus, False, -1) = 1
                                     End If
                                 End If
                             Catch ex As Exception
@@ -631,9 +631,9 @@ Module RuleProcesses
                             End Try
                             Try
                                 If RuleRows("shell2") = True Then
-                                    If ShellPrograms(1) <> "" Then
+                                    If ShellPrograms(2) <> "" Then
                                         ' The program is started without waiting, so other processing is not held up.
-                                        RuleUserAction = Shell(ShellPrograms(1), AppWinStyle.NormalFocus, False, -1) = 1
+                                        RuleUserAction = Shell(ShellPrograms(2), AppWinStyle.NormalFocus, False, -1) = 1
                                     End If
                                 End If
                             Catch ex As Exception
@@ -1085,13 +1085,13 @@ Module RuleProcesses
                                         MyAlertForm.Show()
                                     End If
                                     If Convert.ToBoolean(RuleRows("shell1")) Then
-                                        If ShellPrograms(0) <> "" Then
-                                            RuleUserAction = Shell(ShellPrograms(0), AppWinStyle.NormalFocus, False, -1) = 1
+                                        If ShellPrograms(1) <> "" Then
+                                            RuleUserAction = Shell(ShellPrograms(1), AppWinStyle.NormalFocus, False, -1) = 1
                                         End If
                                     End If
                                     If Convert.ToBoolean(RuleRows("shell2")) Then
-                                        If ShellPrograms(1) <> "" Then
-                                            RuleUserAction = Shell(ShellPrograms(1), AppWinStyle.NormalFocus, False, -1) = 1
+                                        If ShellPrograms(2) <> "" Then
+                                            RuleUserAction = Shell(ShellPrograms(2), AppWinStyle.NormalFocus, False, -1) = 1
                                         End If
                                     End If
                                     If Convert.ToBoolean(RuleRows("PlaySound")) Then
