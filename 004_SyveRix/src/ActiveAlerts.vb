@@ -439,7 +439,9 @@ Public Class ActiveAlerts
         ' for admins.
         If Me.AlertViewer.SelectedRows.Count > 0 Then
             If Me.AlertViewer.SelectedRows.Count = 1 Then
-                Me.AlertViewer.Rows.Remove(AlertViewer.SelectedRows.Item(0))
+                ' The alert is deleted from its table, which takes its row off the grid; Mono's grid
+                ' drops only its own row when a bound row is removed from it.
+                CType(AlertViewer.SelectedRows.Item(0).DataBoundItem, DataRowView).Delete()
 
             End If
         End If

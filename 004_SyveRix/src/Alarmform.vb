@@ -265,9 +265,7 @@ Friend Class AlarmForm
 
         If dtRules Is Nothing Then Exit Function
 
-        ' The search runs only when the table has rows and stops at the first free ID. If none is
-        ' found, j keeps -1.
-        If dtRules.Rows.Count > 0 Then
+        ' The search stops at the first free ID. If none is found, j keeps -1.
 
             While i < 100 And j = -1
 
@@ -286,7 +284,6 @@ Friend Class AlarmForm
 
                 i = i + 1
             End While
-        End If
 
 
         NewRow = dtRules.NewRow
@@ -495,13 +492,14 @@ Friend Class AlarmForm
 
                     Next
 
-                    ' The new form goes into the slot at index Count, just past the entries
+                    ' The new form goes into a slot added at index Count, just past the entries
                     ' scanned above.
                     a = Configuration.RuleMonitorForms.Count
-
+                    ReDim Preserve Configuration.RuleMonitorForms(a)
 
                 Else
                     a = 0
+                    ReDim Configuration.RuleMonitorForms(a)
                 End If
 
                 If Configuration.RuleMonitorForms IsNot Nothing Then

@@ -592,7 +592,7 @@ Partial Class RuleEditForm
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.CloseButton
-        Me.ClientSize = New System.Drawing.Size(582, 419)
+        Me.ClientSize = New System.Drawing.Size(630, 419)
         Me.Controls.Add(Me.CloseButton)
         Me.Controls.Add(Me.SaveButton)
         Me.Controls.Add(Me.Shell2Check)

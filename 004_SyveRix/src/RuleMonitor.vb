@@ -17,4 +17,12 @@ Public Class RuleMonitor
         Catch ex As Exception
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Empties its slot of RuleMonitorForms, so AlarmForm can open the rule's monitor again.
+    ''' </summary>
+    Private Sub RuleMonitor_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Dim i As Integer = Array.IndexOf(Configuration.RuleMonitorForms, Me)
+        If i >= 0 Then Configuration.RuleMonitorForms(i) = Nothing
+    End Sub
 End Class

@@ -195,10 +195,10 @@ Public Class RuleTests
     End Sub
 
     ''' <summary>
-    ''' The fence DEPOT, an ellipse 2 km across around 59.9 N 10.7 E, drawn on the map as the start
-    ''' draws the fences.
+    ''' The world map as the start opens it, centred on 59.9 N 10.7 E at 2000 times (behind the
+    ''' licence check), where 2 km are about 140 pixels.
     ''' </summary>
-    Friend Shared Sub DrawTheDepot()
+    Friend Shared Function OpenTheMapAtTheDepot() As GpsToolsNET.Position
         Dim Map As GpsViewNET.Map = Global.SyveRix.My.MyProject.Forms.frmMain.Map1
         Dim Centre As New GpsToolsNET.Position
         Centre.Latitude = 59.9
@@ -207,10 +207,18 @@ Public Class RuleTests
         Sub1.OpenMapFile("worldmap2.maplib")
         MapRoutines.CreateLayers(Map)
         MapRoutines.CenterMapOnPosition(Centre)
-        ' 2000 times the world map, behind the licence check: 2 km are about 140 pixels.
         MapRoutines.NewZoomVal(200000)
-        ' The map's drawing thread takes up the new view; the fences are drawn on it.
+        ' The map's drawing thread takes up the new view; what is drawn next is drawn on it.
         Receivers.WaitFor(Function() If(Math.Abs(Map.Position2Point(LatLonCalculations.MovePosition(Centre, 2000, 90)).X - Map.Position2Point(Centre).X) > 100, {"zoomed"}, New String() {}))
+        Return Centre
+    End Function
+
+    ''' <summary>
+    ''' The fence DEPOT, an ellipse 2 km across around the map's centre, drawn as the start draws
+    ''' the fences.
+    ''' </summary>
+    Friend Shared Sub DrawTheDepot()
+        Dim Centre As GpsToolsNET.Position = OpenTheMapAtTheDepot()
         Dim Depot As DataRow = DataBases.dtFences.Rows.Add(1)
         Depot("Name") = "DEPOT"
         Depot("Layer") = "Fences"
@@ -404,5 +412,37 @@ Public Class RuleTests
             Assert.Contains("(Truck 7) {" & Rule("Rule_Name") & "}", Tweet)
             Popup.Hide()
         End Using
+    End Sub
+End Class
+
+''' <summary>
+''' Answers the message boxes that come up with the button of this text, until disposed.
+''' </summary>
+Friend Class MessageBoxAnswer
+    Implements IDisposable
+
+    Private ReadOnly Answer As New Timer With {.Interval = 200}
+    Public ReadOnly Boxes As New List(Of Form)
+
+    Public Sub New(ByVal ButtonText As String)
+        AddHandler Answer.Tick, Sub()
+                                    For Each Box As Form In New ArrayList(Application.OpenForms)
+                                        If Box.Visible AndAlso Box.GetType.Name = "MessageBoxForm" Then
+                                            Boxes.Add(Box)
+                                            For Each Pressed As Button In Box.Controls.OfType(Of Button)().Where(Function(b) b.Text.Replace("&", "") = ButtonText)
+                                                Pressed.PerformClick()
+                                            Next
+                                        End If
+                                    Next
+                                End Sub
+        Answer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Answer.Dispose()
+        ' A box left to the finalizers would lay out its owner after the fonts are gone.
+        For Each Box As Form In Boxes
+            Box.Dispose()
+        Next
     End Sub
 End Class

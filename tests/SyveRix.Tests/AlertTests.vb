@@ -1,0 +1,122 @@
+Imports System.Windows.Forms
+Imports SyveRix
+Imports Xunit
+
+Public Class AlertTests
+    ''' <summary>
+    ''' A right-click on the first row of the alert list: the grid asks for the row's menu, as .NET's
+    ''' grid does (Mono's never asks, so its menu stays empty), and the menu opens from the click.
+    ''' </summary>
+    Private Shared Sub RightClickTheFirstAlert(ByVal Alerts As ActiveAlerts)
+        Dim Grid As DataGridView = Alerts.AlertViewer
+        Dim Cell As Drawing.Rectangle = Grid.GetCellDisplayRectangle(3, 0, False)
+        Dim At As Drawing.Point = Grid.PointToScreen(New Drawing.Point(Cell.X + 5, Cell.Y + 5))
+        GetType(DataGridView).GetMethod("OnRowContextMenuStripNeeded", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid, {New DataGridViewRowContextMenuStripNeededEventArgs(0)})
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid, {System.Windows.Forms.Message.Create(Grid.Handle, &H7B, Grid.Handle, New IntPtr(At.Y << 16 Or At.X))})
+    End Sub
+
+    <Fact>
+    Public Sub ActiveAlertsAreAcknowledgedPurgedDeletedAndLocated()
+        Dim Truck As DataRow = RuleTests.OpenTheRuleTables()
+        Dim Centre As GpsToolsNET.Position = RuleTests.OpenTheMapAtTheDepot()
+        Configuration.TheCurrentProgramUser.Admin = True
+        Configuration.TheCurrentProgramUser.UserName = "Dispatch"
+        Configuration.RemovedClearedAlerts = False
+        Dim Speeding As DataRow = RuleTests.NewRule(Configuration.RULE_TYPE_SPEED, "GREATER_THAN", 50)
+        Dim Battery As DataRow = RuleTests.NewRule(Configuration.RULE_TYPE_VOLTAGE, "LESS_THAN", 11.5)
+        Truck("Speed") = 120
+        Truck("Voltage") = 10.8
+        RuleProcesses.CheckRules(Truck)
+        Truck("Voltage") = 12.6
+        RuleProcesses.CheckRules(Truck)
+        Dim Alerts As ActiveAlerts = Global.SyveRix.My.MyProject.Forms.ActiveAlerts
+        ' Shown and activated, as the Alerts button and the window manager do.
+        Dim Activate = Sub() GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Alerts, {EventArgs.Empty})
+        Alerts.Show()
+        Activate()
+        Assert.Equal(2, Alerts.AlertViewer.Rows.Count)
+
+        Alerts.Button3.PerformClick()
+        Assert.True(RuleTests.Alert(Speeding)("Acknowledged"))
+        Assert.Equal("Dispatch", RuleTests.Alert(Speeding)("AckBy"))
+
+        Alerts.Button2.PerformClick()
+        Assert.Equal(1, Alerts.AlertViewer.Rows.Count)
+
+        MapRoutines.ClearShowing()
+        For Each Choice As String In {"Locate", "Info"}
+            RightClickTheFirstAlert(Alerts)
+            ' A click on the item, which the menu reports as clicked.
+            GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Alerts.ContextMenuStrip2, {New ToolStripItemClickedEventArgs(Alerts.ContextMenuStrip2.Items.Cast(Of ToolStripItem).Single(Function(Item) Item.Text = Choice))})
+            Alerts.ContextMenuStrip2.Close()
+        Next
+        Assert.True(Configuration.Layer_Locate_visible)
+        Assert.Equal(GpsViewNET.ObjectType.Ellipse, Global.SyveRix.My.MyProject.Forms.frmMain.Map1.GetByPosition(Centre, Nothing).ObjectType)
+        Assert.Equal(7, Configuration.CurrentObjectShown)
+
+        Alerts.AlertViewer.Rows(0).Selected = True
+        Alerts.DelRowButton.PerformClick()
+        Assert.Equal(0, Alerts.AlertViewer.Rows.Count)
+        Assert.Null(RuleTests.Alert(Speeding))
+        Alerts.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub TheAlertPopupIsAcknowledgedAndComesBackForTheNextAlert()
+        Dim Truck As DataRow = RuleTests.OpenTheRuleTables()
+        Dim Speeding As DataRow = RuleTests.NewRule(Configuration.RULE_TYPE_SPEED, "GREATER_THAN", 50)
+        Dim Battery As DataRow = RuleTests.NewRule(Configuration.RULE_TYPE_VOLTAGE, "LESS_THAN", 11.5)
+        Speeding("AlertOperator") = True
+        Battery("AlertOperator") = True
+        Truck("Speed") = 120
+        RuleProcesses.CheckRules(Truck)
+        Dim Popup As AlertForm = Application.OpenForms.OfType(Of AlertForm).Single
+
+        Popup.Command1.PerformClick()
+
+        Assert.False(Popup.Visible)
+        Truck("Voltage") = 10.8
+        RuleProcesses.CheckRules(Truck)
+        Assert.True(Popup.Visible)
+        Assert.Contains(Battery("Rule_Name"), Popup.RuleNameBox.Text)
+        Popup.Command1.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' F9 clears the shown object's alerts, Ctrl+F9 those of every object, and Clear All Alerts
+    ''' removes them, for an administrator.
+    ''' </summary>
+    <Fact>
+    Public Sub F9ClearsTheShownObjectsAlertsAndCtrlF9EveryAlert()
+        Dim Truck As DataRow = RuleTests.OpenTheRuleTables()
+        Dim Van As DataRow = DataBases.AddNewID(8, "Van 8")
+        Van.ItemArray = Truck.ItemArray.Select(Function(v, i) If(i = Truck.Table.Columns("ID").Ordinal, 8, v)).ToArray
+        Dim Speeding As DataRow = RuleTests.NewRule(Configuration.RULE_TYPE_SPEED, "GREATER_THAN", 50)
+        Truck("Speed") = 120
+        Van("Speed") = 120
+        Truck("Alerts") = "S"
+        Van("Alerts") = "S"
+        RuleProcesses.CheckRules(Truck)
+        RuleProcesses.CheckRules(Van)
+        Dim Main As frmMain = Global.SyveRix.My.MyProject.Forms.frmMain
+        Dim Press = Sub(Key As Keys) GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {New KeyEventArgs(Key)})
+        Configuration.CurrentObjectShown = 7
+
+        Press(Keys.F9)
+
+        Assert.Equal("", Truck("Alerts"))
+        Assert.Null(RuleTests.Alert(Speeding))
+        Assert.Equal("S", Van("Alerts"))
+        Assert.NotNull(RuleProcesses.FindAlertRow(8, Speeding("Rule_Name")))
+
+        Press(Keys.F9 Or Keys.Control)
+
+        Assert.Equal("", Van("Alerts"))
+        Assert.Null(RuleProcesses.FindAlertRow(8, Speeding("Rule_Name")))
+        Assert.Equal(2, DataBases.dtAlerts.Rows.Count)
+
+        Configuration.TheCurrentProgramUser.Admin = True
+        Main.ClearAllAlerts_Click(Nothing, EventArgs.Empty)
+        Assert.Equal(0, DataBases.dtAlerts.Rows.Count)
+    End Sub
+End Class
