@@ -438,6 +438,10 @@ Public Module DataBases
         Dim da As New OleDb.OleDbDataAdapter(SQL, New OleDb.OleDbConnection(ConnectionString))
         da.MissingSchemaAction = MissingSchemaAction.AddWithKey
         da.Fill(ds, TableName)
+        ' New rows count down from -1 until SaveTable gives them the database's key, so the two never meet.
+        For Each Column As DataColumn In ds.Tables(TableName).Columns
+            If Column.AutoIncrement Then Column.AutoIncrementSeed = -1 : Column.AutoIncrementStep = -1
+        Next
         Return da
     End Function
 
@@ -451,6 +455,12 @@ Public Module DataBases
                 Dim da As New OleDb.OleDbDataAdapter("SELECT * FROM " & dt.TableName, Conn)
                 Dim cb As New OleDb.OleDbCommandBuilder(da)
                 cb.ConflictOption = ConflictOption.OverwriteChanges
+                ' A new row takes the key that the database numbered it with, so later changes find it.
+                AddHandler da.RowUpdated, Sub(sender As Object, e As Common.RowUpdatedEventArgs)
+                                              If e.StatementType = StatementType.Insert AndAlso dt.PrimaryKey.Length = 1 AndAlso dt.PrimaryKey(0).AutoIncrement Then
+                                                  e.Row(dt.PrimaryKey(0)) = New OleDb.OleDbCommand("SELECT @@IDENTITY", Conn).ExecuteScalar
+                                              End If
+                                          End Sub
                 da.Update(dt)
             End Using
             Return True

@@ -227,6 +227,8 @@ Public Class RouteForm
     ''' marks rows as Deleted, which is why every loop checks RowState.
     ''' </summary>
     Public Sub DeleteARoute(ByVal RouteName As String)
+        ' The map shapes are found through the route's list row, so they go before it.
+        EraseARoute(RouteName)
         Try
             For Each r As DataRow In dtRouteData.Rows
                 ' Catching errors per row means one bad row does not stop the remaining deletions.
@@ -259,7 +261,6 @@ Public Class RouteForm
         Catch ex As Exception
         End Try
 
-        EraseARoute(RouteName)
         ' Rebuilding the list reselects ALL, which clears the grid filter.
         MakeRouteCombo()
     End Sub

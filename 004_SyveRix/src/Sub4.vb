@@ -442,6 +442,9 @@ Module Sub4
                     objMapShape.Shape.Position = objPos
                     dr("Latitude") = objPos.Latitude
                     dr("Longitude") = objPos.Longitude
+                    dr("NodeID") = objMapShape.Shape.NodeID
+                    dr("Icon") = IconType
+                    dtRouteData.Rows.Add(dr)
                     ShapeID = objMapShape.ID
                 Catch ex As Exception
 

@@ -181,7 +181,7 @@ Partial Friend Class frmMain
                             Dim InfoFound As Boolean = XX
 
                             If Shift = 2 And InfoFound Then
-                                FindDr(ID, dr, dtFences)
+                                FindDr(ic.ID, dr, dtFences)
                                 EditFenceData.SetupEditing(dr)
                                 EditFenceData.Show()
                             End If

@@ -23,6 +23,8 @@ namespace SyveRix.OleDb
         private static readonly Regex DeleteAll = new Regex(@"^\s*DELETE\s+\*\s+FROM\b", Options);
         private static readonly Regex AddPrimaryKey = new Regex(@"^\s*ALTER\s+TABLE\s+(\S+)\s+ADD\s+PRIMARY\s+KEY\s*(\(.*\))\s*$", Options);
         private static readonly Regex SelectInto = new Regex(@"^\s*SELECT\s+\*\s+INTO\s+(\S+)\s+FROM\s+(\S+)(.*)$", Options);
+        // @@IDENTITY, the key that Jet numbered last, is SQLite's last_insert_rowid().
+        private static readonly Regex Identity = new Regex(@"@@IDENTITY\b", Options);
         private static readonly Regex CreatedName = new Regex(@"^(CREATE\s+TABLE\s+)(""[^""]*""|\[[^\]]*\]|[^\s(]+)", Options);
 
         internal static string ToSqlite(string jet, SqliteConnection connection)
@@ -32,6 +34,7 @@ namespace SyveRix.OleDb
                 : literal.Value);
             sql = Top.Replace(sql, "SELECT $2 LIMIT $1");
             sql = DeleteAll.Replace(sql, "DELETE FROM");
+            sql = Identity.Replace(sql, "last_insert_rowid()");
             // SQLite adds no key to a table that exists: a unique index on the columns stands in for it.
             sql = AddPrimaryKey.Replace(sql, key => "CREATE UNIQUE INDEX [" + key.Groups[1].Value.Trim('[', ']') + "_PrimaryKey] ON " + key.Groups[1].Value + " " + key.Groups[2].Value);
             Match into = SelectInto.Match(sql);

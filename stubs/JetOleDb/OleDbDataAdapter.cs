@@ -49,9 +49,16 @@ namespace SyveRix.OleDb
         // An attached command builder supplies the commands the adapter lacks through this event.
         internal event EventHandler<RowUpdatingEventArgs> RowUpdating;
 
+        public event EventHandler<RowUpdatedEventArgs> RowUpdated;
+
         protected override void OnRowUpdating(RowUpdatingEventArgs value)
         {
             RowUpdating?.Invoke(this, value);
+        }
+
+        protected override void OnRowUpdated(RowUpdatedEventArgs value)
+        {
+            RowUpdated?.Invoke(this, value);
         }
     }
 
