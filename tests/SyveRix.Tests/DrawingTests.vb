@@ -3,6 +3,13 @@ Imports SyveRix
 Imports Xunit
 
 Public Class DrawingTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Forms.DrawingTools.Hide()
+        Configuration.CursorMode = Configuration.C_MODE_CENTER
+    End Sub
+
     ''' <summary>
     ''' A polygon fence drawn with the drawing tools, named and finished with Enter, is in the
     ''' database; at the next start it is drawn again, and a rule that fires inside it fires for an
@@ -12,6 +19,7 @@ Public Class DrawingTests
     Public Sub AFenceDrawnIsSavedReloadedAndUsedByAFenceRule()
         NewMapDesk()
         Forms.DrawingTools.Show()
+        Forms.DrawingTools.DrawTypes.SelectedIndex = 1
         Forms.DrawingTools.rbDrawPolygon.Checked = True
         For Each Corner As Double() In {New Double() {10, 10}, New Double() {10, 30}, New Double() {-10, 30}, New Double() {-10, 10}}
             ClickMap(Corner(0), Corner(1))
@@ -51,5 +59,56 @@ Public Class DrawingTests
 
         Assert.Equal(1, DataBases.dtAlerts.Select("RuleName = 'In the yard'").Length)
         Assert.Equal(7, DataBases.dtAlerts.Select("RuleName = 'In the yard'")(0)("ID"))
+    End Sub
+
+    ''' <summary>
+    ''' A route clicked on the map keeps every waypoint, the first included, in the database, and is
+    ''' drawn again with all of them.
+    ''' </summary>
+    <Fact>
+    Public Sub ARouteKeepsEveryWaypoint()
+        NewMapDesk()
+        Forms.DrawingTools.Show()
+        Forms.DrawingTools.DrawTypes.SelectedIndex = 3
+        Answering("Ferry", Sub() ClickMap(50, 0))
+        ClickMap(52, 3)
+        ClickMap(54, 6)
+        Raise(Main, "Main_KeyDown", Main, New KeyEventArgs(Keys.Enter))
+
+        DataBases.LoadSystemTables()
+        MapRoutines.RedrawWholeMap()
+        Dim Nodes As DataRow() = DataBases.dtRouteData.Select("RouteName = 'FERRY'", "TableIndex")
+        Assert.Equal({50.0, 52.0, 54.0}, Nodes.Select(Function(Node) CDbl(Node("Latitude"))))
+        Dim Route As GpsViewNET.MapShape = Main.Map1.GetByID(Sub4.FindRouteRow("FERRY")("ShapeID"))
+        Assert.Equal(3, Route.Shape.NodeCount)
+    End Sub
+
+    ''' <summary>
+    ''' A point of interest dragged by an administrator, and one deleted with the Delete key, stay
+    ''' so in the database.
+    ''' </summary>
+    <Fact>
+    Public Sub APlaceMovedOrDeletedStaysSoInTheDatabase()
+        NewMapDesk()
+        Forms.DrawingTools.Show()
+        Forms.DrawingTools.DrawTypes.SelectedIndex = 2
+        Forms.DrawingTools.ddIcons.SelectedIndex = 0
+        Answering("Depot", Sub() ClickMap(40, -100))
+        Answering("Pier", Sub() ClickMap(30, -90))
+        Forms.DrawingTools.Hide()
+
+        Configuration.CursorMode = Configuration.C_MODE_INFO
+        Dim Depot As GpsViewNET.Icon = Main.Map1.GetByID(Sub1.FindFenceID("Depot"))
+        Raise(Main, "Map1_OnObjectDown", MouseButtons.Left, 3S, Depot.Position, Main.Map1.Position2Point(Depot.Position), Depot)
+        Raise(Main, "Map1_OnMouseMove", MouseButtons.Left, 3S, At(45, -95), Main.Map1.Position2Point(At(45, -95)))
+        Raise(Main, "Map1_MouseUp", Main.Map1, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Configuration.CurrentSelObjID = Sub1.FindFenceID("Pier")
+        Answering("Yes", Sub() Raise(Main, "Main_KeyDown", Main, New KeyEventArgs(Keys.Delete)))
+
+        DataBases.LoadSystemTables()
+        Dim Places As DataRow() = DataBases.dtFences.Select("Layer = 'Points'")
+        Assert.Equal("Depot", Assert.Single(Places)("Name"))
+        Assert.Equal(45.0, CDbl(Places(0)("Position1Lat")))
+        Assert.Equal(-95.0, CDbl(Places(0)("Position1Lon")))
     End Sub
 End Class

@@ -34,6 +34,7 @@ Module MapDesk
         DataBases.InitializeSystemTableConnections(Configuration.TheSystemDatabaseFileName)
         DataBases.LoadSystemTables()
         MapRoutines.RedrawWholeMap()
+        Configuration.ClickCount = 0
     End Sub
 
     Public Function At(ByVal Latitude As Double, ByVal Longitude As Double) As GpsToolsNET.Position
@@ -84,7 +85,7 @@ Module MapDesk
         Dim Press As Button = Nothing
         For Each Item As Control In Box.Controls
             If Item.GetType Is GetType(ComboBox) Then Name = Item
-            If TypeOf Item Is Button AndAlso {Reply, "Save", "Open"}.Contains(Item.Text) Then Press = Item
+            If TypeOf Item Is Button AndAlso {Reply, "OK", "Save", "Open"}.Contains(Item.Text) Then Press = Item
         Next
         If Name IsNot Nothing Then Name.Text = Reply
         If Press IsNot Nothing Then Press.PerformClick()
