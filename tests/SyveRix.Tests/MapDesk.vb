@@ -34,6 +34,7 @@ Module MapDesk
         DataBases.InitializeSystemTableConnections(Configuration.TheSystemDatabaseFileName)
         DataBases.LoadSystemTables()
         MapRoutines.RedrawWholeMap()
+        Main.MyTOinfo = New TrackedObjectInfo
         Configuration.ClickCount = 0
     End Sub
 

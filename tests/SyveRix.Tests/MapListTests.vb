@@ -1,0 +1,119 @@
+Imports System.Windows.Forms
+Imports SyveRix
+Imports Xunit
+
+''' <summary>
+''' The lists of the things on the map: fences and points of interest, user groups, routes.
+''' </summary>
+Public Class MapListTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each List As Form In {Forms.FenceForm, Forms.TableViewer, Forms.EditFenceData, Forms.RouteForm, Forms.DrawingTools}
+            List.Hide()
+        Next
+    End Sub
+
+    Private Sub Draw(ByVal DrawType As Integer, ByVal Name As String, ByVal ParamArray Points() As Double)
+        Forms.DrawingTools.Show()
+        Forms.DrawingTools.DrawTypes.SelectedIndex = DrawType
+        Forms.DrawingTools.ddIcons.SelectedIndex = 0
+        If DrawType = 1 Then Forms.DrawingTools.rbDrawPolygon.Checked = True
+        Answering(Name, Sub()
+                            For i As Integer = 0 To Points.Length - 1 Step 2
+                                ClickMap(Points(i), Points(i + 1))
+                            Next
+                            Raise(Main, "Main_KeyDown", Main, New KeyEventArgs(Keys.Enter))
+                        End Sub)
+        Forms.DrawingTools.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' Things on the Map lists every fence and point, the POI list the points alone; a point that
+    ''' the user switches off there is no longer drawn once the list is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub TheListsShowTheThingsOnTheMapAndSwitchThemOff()
+        NewMapDesk()
+        Draw(2, "Depot", 40, -100)
+        Draw(1, "Yard", 10, 10, 10, 30, -10, 30)
+
+        Main.FenceMenu.PerformClick()
+        Dim Grid As DataGridView = Forms.FenceForm.TableViewer
+        Assert.Equal(2, Grid.Rows.Count)
+        Main.POIview.PerformClick()
+        Assert.Equal("Depot", Assert.Single(Grid.Rows.Cast(Of DataGridViewRow)).Cells("Name").Value)
+        Grid.Rows(0).Cells("Enabled").Value = False
+        Grid.EndEdit()
+        If DataBases.SaveFencesTable() Then Sub1.Load_fences()
+
+        DataBases.LoadSystemTables()
+        Assert.False(DataBases.dtFences.Select("Name = 'Depot'")(0)("Enabled"))
+        Assert.Null(Main.Map1.GetByID(Sub1.FindFenceID("Depot")))
+    End Sub
+
+    ''' <summary>
+    ''' Ctrl and the right button on a point of interest open its editor on that point.
+    ''' </summary>
+    <Fact>
+    Public Sub CtrlRightClickEditsThePointClicked()
+        NewMapDesk()
+        Draw(2, "Depot", 40, -100)
+        Configuration.DrawingMode = 0
+
+        Dim Depot As GpsViewNET.Icon = Main.Map1.GetByID(Sub1.FindFenceID("Depot"))
+        Raise(Main, "Map1_OnObjectDown", MouseButtons.Right, 2S, Depot.Position, Main.Map1.Position2Point(Depot.Position), Depot)
+
+        Assert.True(Forms.EditFenceData.Visible)
+        Assert.Equal("Edit POI Data", Forms.EditFenceData.Text)
+        Assert.Equal("Depot", Forms.EditFenceData.NameBox.Text)
+    End Sub
+
+    ''' <summary>
+    ''' A group deleted from the user group list is gone from the database once the list is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub AGroupDeletedFromTheListIsSaved()
+        NewMapDesk()
+        DataBases.ValidateGroupTable()
+        DataBases.dtGroups.Rows.Add(Nothing, "Night shift")
+        DataBases.SaveGroupTable()
+
+        Main.ListOfUserGroupsToolStripMenuItem.PerformClick()
+        Dim Grid As DataGridView = Forms.TableViewer.DataGridView
+        Grid.Rows.Cast(Of DataGridViewRow).First(Function(Row) Row.Cells("GroupName").Value = "Night shift").Selected = True
+        Answering("OK", Sub() Forms.TableViewer.DelButton.PerformClick())
+        Forms.TableViewer.SaveExitButton.PerformClick()
+
+        DataBases.ValidateGroupTable()
+        Assert.Empty(DataBases.dtGroups.Select("GroupName = 'Night shift'"))
+        Assert.NotEmpty(DataBases.dtGroups.Select("GroupName = 'Everyone'"))
+    End Sub
+
+    ''' <summary>
+    ''' The route list changes a route's line width on its waypoints, exports its waypoints as GPX,
+    ''' and deletes it from the map and the database.
+    ''' </summary>
+    <Fact>
+    Public Sub TheRouteListExportsAndDeletesARoute()
+        NewMapDesk()
+        Draw(3, "Ferry", 50, 0, 52, 3, 54, 6)
+        Dim Gpx As String = Configuration.TrackedObjectsPath & "ferry.gpx"
+
+        Main.RouteListToolStripMenuItem.PerformClick()
+        Forms.RouteForm.ListOfRoutes.SelectedItem = "FERRY"
+        Forms.RouteForm.LineWidthUD.Value = 4
+        Answering(Gpx, Sub() Forms.RouteForm.ExportToGPXFileToolStripMenuItem.PerformClick())
+        Assert.Equal({4, 4, 4}, DataBases.dtRouteData.Select("RouteName = 'FERRY'").Select(Function(Node) CInt(Node("LineWidth"))))
+        Dim Shape As Integer = Sub4.FindRouteRow("FERRY")("ShapeID")
+        Forms.RouteForm.DeleteButton.PerformClick()
+
+        Dim Read As New Xml.XmlDocument
+        Read.Load(Gpx)
+        Dim Points As Xml.XmlNodeList = Read.GetElementsByTagName("wpt")
+        Assert.Equal({"50.000000/0.000000", "52.000000/3.000000", "54.000000/6.000000"}, Points.Cast(Of Xml.XmlElement).Select(Function(Wpt) Wpt.GetAttribute("lat") & "/" & Wpt.GetAttribute("lon")))
+        Assert.Null(Main.Map1.GetByID(Shape))
+        DataBases.LoadSystemTables()
+        Assert.Empty(DataBases.dtRouteData.Select("RouteName = 'FERRY'"))
+    End Sub
+End Class
