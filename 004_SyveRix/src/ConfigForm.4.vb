@@ -26,7 +26,7 @@ Partial Class ConfigForm
             'Shell Programs
             I = 0
             Configuration.ShellPrograms(1) = ShellProgram1.Text
-            Configuration.ShellPrograms(2) = ShellProgram1.Text
+            Configuration.ShellPrograms(2) = ShellProgram2.Text
         Catch ex As Exception
         End Try
 

@@ -556,6 +556,10 @@ SKIP_A_LOT:
         End Try
     End Sub
 
+    Private Sub ChangePassButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChangePassButton.Click
+        TryToChangePassword()
+    End Sub
+
     Private Sub EsriShapeLineColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles EsriShapeLineColor.Click
         ' The dialog is preset to the current colour, so Cancel leaves the colour unchanged.
         CD2Color.Color = EsriShapeLineColor.BackColor

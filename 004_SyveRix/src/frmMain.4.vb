@@ -245,6 +245,8 @@ Partial Friend Class frmMain
                     If Not MapPointMapApp Is Nothing Then
                         MapPointMapApp.CloseExternals()
                     End If
+                    ' The geocoder quits its own MapPoint.
+                    GeoCodeStop()
                 Catch ex As Exception
                     'Closeing MapPoint - Throws error if user manually closed already.
                 End Try

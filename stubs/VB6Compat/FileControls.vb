@@ -40,11 +40,15 @@ Public Class FileListBox
         End Get
     End Property
 
+    ''' <summary>As on Windows, where a file also answers to its 8.3 name, an extension of exactly three
+    ''' characters also finds the longer ones that begin with it: "*.map" lists "worldmap2.maplib".</summary>
     Private Sub ListFiles()
+        Dim Match As String = PatternValue
+        If Match Like "*.[!*?][!*?][!*?]" Then Match &= "*"
         Items.Clear()
         For Each File As String In Directory.GetFiles(PathValue)
             Dim Name As String = System.IO.Path.GetFileName(File)
-            If LikeOperator.LikeString(Name, PatternValue, CompareMethod.Text) Then Items.Add(Name)
+            If LikeOperator.LikeString(Name, Match, CompareMethod.Text) Then Items.Add(Name)
         Next
     End Sub
 End Class

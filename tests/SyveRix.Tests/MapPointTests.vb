@@ -1,0 +1,66 @@
+Imports SyveRix
+Imports Xunit
+
+Public Class MapPointTests
+    ''' <summary>
+    ''' A tracked truck at 33.5 N 117.25 W that has just moved, in a fresh data folder.
+    ''' </summary>
+    Private Function TruckAtWork() As DataRow
+        NewDataFolder()
+        DataBases.load_tracked_objects()
+        Dim Truck As DataRow = DataBases.AddNewID(7, "Truck 7")
+        Truck("Latitude") = 33.5
+        Truck("Longitude") = -117.25
+        Truck("LastMovement") = Now
+        Return Truck
+    End Function
+
+    <Fact>
+    Public Sub TheExternalMapShowsTheObjects()
+        TruckAtWork()
+        OpenShippedMap()
+        MapPointItems.MP2010Enabled = True
+        Dim Main As frmMain = Global.SyveRix.My.MyProject.Forms.frmMain
+
+        ' The button's handler, as a click on it runs it.
+        GetType(frmMain).GetMethod("ExternalMap_Click_1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {Main.ExternalMap, EventArgs.Empty})
+
+        MapPointItems.MP2010Enabled = False
+
+        Assert.True(MapPointItems.userMapOK)
+        Assert.NotNull(MapPointItems.MPApp)
+        Dim Pin As MapPoint.Pushpin = MapPointItems.userMPmap.FindPushpin("Truck 7 (7)")
+        Assert.Equal("33.50000 N 117.25000 W", Pin.Location.StreetAddress.Street)
+        Assert.Equal(7, Main.MapPointMapApp.GetMPID(Pin.Name))
+    End Sub
+
+    <Fact>
+    Public Sub TheGeocoderFillsTheObjectsLocation()
+        TruckAtWork()
+        Configuration.DBrefreshInterval = 1
+        Configuration.ReverseGeocoderToUse = Configuration.ReverseGeodocers.MAPPOINT2010
+        If Not GeoCoder.BackgroundGEOcode.IsBusy Then GeoCoder.StartGEOcodeThread()
+
+        ' Until the worker has written the place to the database.
+        Dim Place As DataRow = Nothing
+        Dim Waited As Integer = 0
+        Do
+            Threading.Thread.Sleep(500)
+            Waited += 500
+            DataBases.FindDr(Str(7), Place, DataBases.dtLocation)
+        Loop Until (Place IsNot Nothing AndAlso Place.RowState = DataRowState.Unchanged AndAlso Len(Place("Street").ToString) > 0) Or Waited > 60000
+        Configuration.ReverseGeocoderToUse = Configuration.ReverseGeodocers.NONE
+        GeoCoder.GeoCodeStop()
+        DataBases.load_tracked_objects()
+        DataBases.FindDr(Str(7), Place, DataBases.dtLocation)
+
+        Dim Found As ObjectLocation = GeoCoder.ThisObjectsLocation(7)
+        Assert.Equal("33.50000 N 117.25000 W", Found.Street)
+        Assert.Equal("33 N 117 W", Found.City)
+        Assert.Equal("30 N 110 W", Found.State)
+        Assert.Equal("USA", Found.Country)
+        Assert.Equal(1, Found.Validity)
+        Assert.Equal(33.5, Place("Latitude"))
+        Assert.Equal(0!, Place("Radius"))
+    End Sub
+End Class
