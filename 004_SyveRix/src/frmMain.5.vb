@@ -22,7 +22,7 @@ Partial Friend Class frmMain
             ' Both names are relative, so they resolve against the current working directory, not
             ' the program folder.
             If My.Computer.FileSystem.FileExists("help.txt") Then
-                FileOpen(14, "help.txt", OpenMode.Input)
+                FileOpen(14, "Help.txt", OpenMode.Input)
 
                 HelpForm.HelpText.Text = ""
 

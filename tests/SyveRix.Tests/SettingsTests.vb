@@ -10,7 +10,7 @@ Public Class SettingsTests
         Configuration.load_defaults()
         NewDataFolder()
         OpenShippedMap()
-        Global.SyveRix.My.MyProject.Forms.frmMain.PropertiesMenu_Click(Nothing, Nothing)
+        Assert.Equal(0, BoxesAnswering(Sub() Global.SyveRix.My.MyProject.Forms.frmMain.PropertiesMenu_Click(Nothing, Nothing)))
         Return Global.SyveRix.My.MyProject.Forms.ConfigForm
     End Function
 
