@@ -10,8 +10,9 @@ Partial Class SimpleInput
         ' Clearing the box also empties SimpleText through TextChanged, so callers see an empty
         ' string after Cancel.
         InputText.Text = ""
-        ' Hidden rather than closed, so the same instance and its text can be shown again.
-        Me.Hide()
+        ' A dialog that is closed is only hidden, so the same instance and its text can be shown
+        ' again. (Mono leaves the other windows disabled after a dialog that hides itself.)
+        Me.Close()
         SimpleButton = 2
         ButtonClicked = "CANCEL"
 
@@ -99,7 +100,7 @@ Partial Class SimpleInput
 
 	Private Sub OKbutton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OKbutton.Click
 
-		Me.Hide()
+		Me.Close()
 
 		SimpleButton = 1
 

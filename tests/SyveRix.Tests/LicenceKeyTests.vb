@@ -22,7 +22,10 @@ Public Class LicenceKeyTests
                                                           End Sub)
 
         Assert.Equal(1, BoxesAnswering(AddressOf About.Command1.PerformClick, TypeKey))
+        Dim Usable As Boolean = About.Enabled
         About.Hide()
+
+        Assert.True(Usable)
 
         Assert.Equal("", Configuration.GaldaVikKey)
         Assert.Equal(-1, Configuration.LicenseType)
