@@ -251,11 +251,15 @@ Partial Friend Class frmMain
                     'Closeing MapPoint - Throws error if user manually closed already.
                 End Try
 
-                ' Under Mono a closed message box stays in Application.OpenForms, owned by the form
-                ' it was shown over. Left to the finalizers that End runs, it lays that form out
-                ' after its fonts are gone and the exit fails, so the hidden forms go first.
-                For Each HiddenForm As Form In New ArrayList(Application.OpenForms)
-                    If Not HiddenForm.Visible Then HiddenForm.Dispose()
+                ' Under Mono a closed message box stays owned by the form it was shown over, and
+                ' sometimes in Application.OpenForms. Left to the finalizers that End runs, it lays
+                ' that form out after its fonts are gone and the exit fails, so the hidden forms and
+                ' the boxes go first.
+                For Each OpenForm As Form In New ArrayList(Application.OpenForms)
+                    For Each Owned As Form In OpenForm.OwnedForms
+                        If Not Owned.Visible Then Owned.Dispose()
+                    Next
+                    If Not OpenForm.Visible Then OpenForm.Dispose()
                 Next
 
                 ' Everything needed at shutdown must run before End, which stops the process
