@@ -26,7 +26,6 @@ Public Class LicenceKeyTests
         About.Hide()
 
         Assert.True(Usable)
-
         Assert.Equal("", Configuration.GaldaVikKey)
         Assert.Equal(-1, Configuration.LicenseType)
         Assert.False(IO.File.Exists(Configuration.RavConfig))
