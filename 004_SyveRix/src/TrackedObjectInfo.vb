@@ -90,7 +90,8 @@ Public Class TrackedObjectInfo
             Try
                 MyRichTectBox.Visible = False
                 MyRichTectBox.Clear()
-                MyRichTectBox.Text = Results.RichText
+                ' The lines end in Chr(13), which Mono's box does not break on as Windows' does.
+                MyRichTectBox.Text = Results.RichText.Replace(Chr(13), vbLf)
             Catch ex As Exception
             End Try
             Try  'Color and font are read at the cursor and extend to the next change in either
@@ -137,13 +138,14 @@ Public Class TrackedObjectInfo
             MyRichTectBox.DeselectAll()
 
             ' The input and flag lines are found by their whole text, so they are coloured only
-            ' where that exact text first appears.
-            MyRichTectBox.Find(Results.InputText, RichTextBoxFinds.MatchCase)
+            ' where that exact text first appears. Mono's Find throws on an empty text, where
+            ' Windows finds nothing.
+            If Len(Results.InputText) > 0 Then MyRichTectBox.Find(Results.InputText, RichTextBoxFinds.MatchCase)
             MyRichTectBox.SelectionFont = ItalFont
             MyRichTectBox.SelectionColor = Color.Blue
             ' ForeColor sets the default colour only; selection colours already applied are kept.
             MyRichTectBox.ForeColor = Color.Black
-            MyRichTectBox.Find(Results.FlagText, RichTextBoxFinds.MatchCase)
+            If Len(Results.FlagText) > 0 Then MyRichTectBox.Find(Results.FlagText, RichTextBoxFinds.MatchCase)
             MyRichTectBox.SelectionFont = TitleFont
             MyRichTectBox.SelectionColor = Color.Red
             MyRichTectBox.ForeColor = Color.Black

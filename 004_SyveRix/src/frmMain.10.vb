@@ -463,6 +463,9 @@ End Sub
                                 ID = -1
 
                             End Try
+                        Case Windows.Forms.MouseButtons.Right
+                            ' Mono's grid never asks for the row's menu, so the right press builds it.
+                            NearbyVehicles_RowContextMenuStripNeeded(sender, New DataGridViewRowContextMenuStripNeededEventArgs(theRowNum))
 
                     End Select
                 Catch ex As Exception

@@ -119,15 +119,26 @@ Partial Class frmMain
 
     ''' <summary>
     ''' Shows the route node nearest the click; the caller has made it the shape's current node.
-    ''' Returns False when the shape is no route or the node no waypoint of it.
+    ''' Returns False when the shape is no route or the node no waypoint of it. A route's captions
+    ''' lie over its nodes and are drawn after it, so a press there finds the caption shape first:
+    ''' Shp then becomes the route's own shape, at the same node.
     ''' </summary>
-    Public Function ShowWayPointInfo(ByVal Shp As GpsViewNET.MapShape) As Boolean
+    Public Function ShowWayPointInfo(ByRef Shp As GpsViewNET.MapShape) As Boolean
         Dim Route, Wpt As DataRow
         Dim P As New Position
         Dim TXT As String
+        Dim Node As Integer
         Try
             Route = FindRoute(Shp.ID)
-            If Route Is Nothing Then Return False
+            If Route Is Nothing Then
+                For Each dr As DataRow In dtRouteList.Rows
+                    If GetThisInt(dr("CaptionID")) = Shp.ID Then Route = dr
+                Next
+                If Route Is Nothing Then Return False
+                Node = Shp.Shape.NodeIndex
+                Shp = Map1.GetByID(Route("ShapeID"))
+                Shp.Shape.NodeIndex = Node
+            End If
             Wpt = FindWayPoint(GetThisString(Route("RouteName")), Shp.Shape.NodeID)
             If Wpt Is Nothing Then Return False
             P.Latitude = GetThisSingle(Wpt("Latitude"))
@@ -178,10 +189,12 @@ Partial Class frmMain
 
 #Region "Object grid"
     ''' <summary>
-    ''' A click shows the object's details; with Shift, its active alerts.
+    ''' A click shows the object's details; with Shift, its active alerts. A right press builds the
+    ''' row's menu, as Mono's grid never asks for it (RowContextMenuStripNeeded).
     ''' </summary>
     Private Sub ObjectView_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles ObjectView.CellMouseDown
         Dim dr As DataRow = Nothing
+        If e.Button = MouseButtons.Right Then ObjectView_RowContextMenuStripNeeded(sender, New DataGridViewRowContextMenuStripNeededEventArgs(e.RowIndex))
         Try
             If e.RowIndex >= 0 And e.Button = MouseButtons.Left Then
                 If FindDtObjectByID(CStr(ObjectView.Rows(e.RowIndex).DataBoundItem("ID")), dr) Then

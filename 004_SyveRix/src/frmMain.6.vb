@@ -450,7 +450,7 @@ Partial Friend Class frmMain
                     LogTableInfo.BackColor = Color.White
                 End If
 
-                If MagicButton1.Visible = True Then
+                If MagicButton2.Visible = True Then
                     ClearTrackDotsFromMapToolStripMenuItem.Enabled = True
                 Else
                     ClearTrackDotsFromMapToolStripMenuItem.Enabled = False

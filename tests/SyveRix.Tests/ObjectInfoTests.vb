@@ -1,0 +1,138 @@
+Imports System.Windows.Forms
+Imports SyveRix
+Imports Xunit
+
+''' <summary>
+''' What the main window tells of the things on the map: the info pane on a pressed object,
+''' fence, track dot or waypoint, the nearby objects, the object list and info windows and the
+''' object viewers.
+''' </summary>
+Public Class ObjectInfoTests
+    ''' <summary>
+    ''' Objects at Home, a fence and a route south-west of it, zoomed in behind the licence check.
+    ''' </summary>
+    Private Sub ZoomedInAtHome()
+        Configuration.LicenseType = 2
+        Configuration.Home.Latitude = 33.2
+        Configuration.Home.Longitude = -117.65
+        MapRoutines.CenterMapOnHome()
+        Main.ZoomCombo.SelectedItem = "100000"
+        ' The map takes the zoom when it draws; the fences drawn before that keep the old scale
+        ' until the map is drawn again (Clear Map and Redraw).
+        Main.Map1.Update()
+        Main.ClearMapAndRedrawToolStripMenuItem.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub APressedObjectFenceOrWaypointShowsItsInfo()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)("Speed") = 30
+        LoadObjects()
+        Dim Fence As DataRow = DataBases.dtFences.Rows.Add(1, "Depot", "Fences", "ELLIPSE", "", 255, 2, True)
+        Fence("Width") = 2000
+        Fence("Height") = 2000
+        Fence("Position1Lat") = 33.1
+        Fence("Position1Lon") = -117.8
+        DataBases.SaveFencesTable()
+        DataBases.dtRouteData.Rows.Add(Nothing, "Coast", "Start", 1, 33.3, -117.8, "Routes", "", "Default", 0, 2, True, "Coast road")
+        DataBases.dtRouteData.Rows.Add(Nothing, "Coast", "Pier", 2, 33.3, -117.7, "Routes", "", "Default", 0, 2, True, "")
+        DataBases.SaveRouteTable()
+        ZoomedInAtHome()
+
+        PressOnMap(MouseButtons.Right, 33.19, -117.66)
+        Assert.True(InfoShown())
+        Assert.Equal("Vehicles Info: Truck 11", Main.ObjectInfo.Text)
+        Assert.Contains("Speed: 30", Main.ClickedObject.Text)
+        Assert.Equal(11, Configuration.CurrentObjectShown)
+        Assert.True(Main.ObjectView.Rows(0).Selected)
+
+        PressOnMap(MouseButtons.Right, 33.1, -117.8)
+        Tick()
+        Assert.Equal("Fences Info: Depot", Main.ObjectInfo.Text)
+
+        PressOnMap(MouseButtons.Right, 33.3, -117.7)
+        Tick()
+        Assert.Equal("Route Info: Coast", Main.ObjectInfo.Text)
+        Assert.Contains("Waypoint: Pier", Main.ClickedObject.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AReportLeavesATrackDotThatShowsItsReportUntilTheDotsAreCleared()
+        NewMainWindow()
+        Dim Truck As DataRow = PutObject(11, "Truck 11", 33.19, -117.66)
+        LoadObjects()
+        ZoomedInAtHome()
+        Configuration.DrawTrackDots = True
+        Configuration.Dot_distance = 100
+
+        Report(Truck, 33.2, -117.64, 45)
+        Report(Truck, 33.21, -117.62, 50)
+        Assert.Equal(33.21, IconOf(11).Position.Latitude, 4)
+
+        PressOnMap(MouseButtons.Right, 33.2, -117.64)
+        Tick()
+        Assert.Equal("Track Dot: Truck 11", Main.ObjectInfo.Text)
+        Assert.Contains("Speed: 45", Main.ClickedObject.Text)
+        Dim Dot As Integer = Configuration.CurrentSelObjID
+        Assert.NotNull(Main.Map1.GetByID(Dot))
+
+        Main.ClearTrackDotsFromMapToolStripMenuItem.PerformClick()
+        Assert.Null(Main.Map1.GetByID(Dot))
+        Assert.Equal(0, SyveRix.Sub1.FindTrackDot(Dot).ID)
+    End Sub
+
+    ''' <summary>
+    ''' A report of the object at this position and speed, as a channel hands it on.
+    ''' </summary>
+    Private Sub Report(ByVal dr As DataRow, ByVal Lat As Double, ByVal Lon As Double, ByVal Speed As Single)
+        Configuration.LastMessage = SyveRix.Sub1.MakePosMessage(dr)
+        Configuration.LastMessage.Lat = Lat
+        Configuration.LastMessage.Lon = Lon
+        Configuration.LastMessage.Speed = Speed
+        Configuration.LastMessage.Quality = 1
+        Configuration.LastMessage.Time = Now.ToString
+        Global.SyveRix.My.MyProject.Forms.RadioCommunications.GotNewPositionMessage(dr, 1)
+    End Sub
+
+    <Fact>
+    Public Sub TheNearbyTabListsTheOtherObjectsByDistanceAndCentersOnThem()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)
+        PutObject(12, "Van 12", 33.2, -117.66)
+        PutObject(13, "Boat 13", 34.19, -117.66)
+        LoadObjects()
+        ' A search still running from before would have this one ignored.
+        Do While Global.SyveRix.My.MyProject.Forms.NearbyObjects.IsRunning
+            Application.DoEvents()
+        Loop
+
+        Raise(Main.ObjectView, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+        For i As Integer = 1 To 100
+            Application.DoEvents()
+            If Main.NearbyVehicles.Rows.Count > 0 AndAlso Main.NearbyVehicles.Rows(0).Cells("Name").Value = "Van 12" Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+
+        Assert.Equal("Van 12", Main.NearbyVehicles.Rows(0).Cells("Name").Value)
+        Assert.Equal(0.68!, CSng(Main.NearbyVehicles.Rows(0).Cells("Distance").Value), 2)
+        Assert.Equal("N", Main.NearbyVehicles.Rows(0).Cells("Heading").Value)
+        Assert.Equal("Boat 13", Main.NearbyVehicles.Rows(1).Cells("Name").Value)
+        GridMenu(Main.NearbyVehicles, 1, "Center")
+        Assert.Equal(34.19, Main.Map1.Position.Latitude, 4)
+    End Sub
+
+    ''' <summary>
+    ''' Waits for the info pane's worker, then the Timer1 tick that shows what it built.
+    ''' </summary>
+    Private Function InfoShown() As Boolean
+        For i As Integer = 1 To 100
+            Application.DoEvents()
+            If Main.MyTOinfo.NewObjectInformation Then
+                Tick()
+                Return True
+            End If
+            Threading.Thread.Sleep(50)
+        Next
+        Return False
+    End Function
+End Class
