@@ -10,8 +10,10 @@ Partial Class SimpleInput
         ' Clearing the box also empties SimpleText through TextChanged, so callers see an empty
         ' string after Cancel.
         InputText.Text = ""
-        ' Hidden rather than closed, so the same instance and its text can be shown again.
-        Me.Hide()
+        ' Hidden rather than closed, so the same instance and its text can be shown again. The
+        ' dialog result hides it: under Mono, Hide ends the dialog but leaves the other windows
+        ' disabled.
+        Me.DialogResult = DialogResult.Cancel
         SimpleButton = 2
         ButtonClicked = "CANCEL"
 
@@ -99,7 +101,7 @@ Partial Class SimpleInput
 
 	Private Sub OKbutton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OKbutton.Click
 
-		Me.Hide()
+		Me.DialogResult = DialogResult.OK
 
 		SimpleButton = 1
 

@@ -101,6 +101,55 @@ Public Class MapObjectTests
     End Sub
 
     <Fact>
+    Public Sub TheGridShowsIdleHoursAndPlaceAndMarksObjectsWithAlerts()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)("LastMovement") = Now.AddHours(-5)
+        PutObject(12, "Van 12", 33.22, -117.6)
+        Using Cmd As New SyveRix.OleDb.OleDbCommand("INSERT INTO LocationInfo (ID, Street, City) VALUES (?, ?, ?)", New SyveRix.OleDb.OleDbConnection(DataBases.MyDBinfo.ConnectionString))
+            Cmd.Parameters.AddWithValue("ID", 11)
+            Cmd.Parameters.AddWithValue("Street", "Harbor Dr")
+            Cmd.Parameters.AddWithValue("City", "Oceanside")
+            Cmd.Connection.Open()
+            Cmd.ExecuteNonQuery()
+        End Using
+        LoadObjects()
+        Dim Alert As DataRow = DataBases.dtAlerts.NewRow
+        Alert("EventIndex") = 1
+        Alert("ID") = 12
+        Alert("RuleName") = "Speeding"
+        Alert("ActiveAlert") = True
+        Alert("Acknowledged") = False
+        DataBases.dtAlerts.Rows.Add(Alert)
+        Configuration.HighlightAlerts = True
+
+        Assert.Equal("5.0", Main.ObjectView.Rows(0).Cells("IdleTime").FormattedValue)
+        Assert.Equal("Harbor Dr", Main.ObjectView.Rows(0).Cells("Street").FormattedValue)
+        Assert.Equal("Oceanside", Main.ObjectView.Rows(0).Cells("City").FormattedValue)
+        Main.ObjectView.Refresh()
+        Assert.Equal(Configuration.AlarmBackColor, Main.ObjectView.Rows(1).Cells("ID").Style.BackColor)
+        Assert.NotEqual(Configuration.AlarmBackColor, Main.ObjectView.Rows(0).Cells("ID").Style.BackColor)
+    End Sub
+
+    <Fact>
+    Public Sub ADoubleClickEditsAndTheDeleteKeyDeletesAnObject()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)
+        PutObject(12, "Van 12", 33.22, -117.6)
+        LoadObjects()
+
+        Raise(Main.ObjectView, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 1))
+        Dim Editor As EditObjectData = Global.SyveRix.My.MyProject.Forms.EditObjectData
+        Assert.True(Editor.Visible)
+        Assert.Equal("12", Editor.IDbox.Text)
+        Assert.Equal("Van 12", Editor.ObjectField(1).Text)
+        Editor.Hide()
+
+        Assert.Equal({"Do you wish to delete this item?"}, Answering("OK", Sub() Raise(Main.ObjectView, "OnUserDeletingRow", New DataGridViewRowCancelEventArgs(Main.ObjectView.Rows(0)))))
+        Assert.Equal({12}, GridIDs())
+        Assert.Null(IconOf(11))
+    End Sub
+
+    <Fact>
     Public Sub ACancelledOrUnrightfulDeleteKeepsTheObject()
         NewMainWindow()
         PutObject(11, "Truck 11", 33.19, -117.66)

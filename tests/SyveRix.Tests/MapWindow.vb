@@ -34,6 +34,7 @@ Module MapWindow
         DataBases.load_tracked_objects()
         Configuration.TheCurrentProgramUser = Configuration.TheUser(Configuration.USER_INDEX_ADMIN)
         Configuration.LicenseType = -1
+        Configuration.CurrentObjectShown = 0
         Return Main
     End Function
 
@@ -82,6 +83,13 @@ Module MapWindow
         Loop
         Tick()
     End Sub
+
+    ''' <summary>
+    ''' The object's row in the table that the program works on.
+    ''' </summary>
+    Public Function Row(ByVal ID As Integer) As DataRow
+        Return DataBases.dtObjects.Rows.Find(ID)
+    End Function
 
     ''' <summary>
     ''' The ObjectData rows of the database, read afresh.

@@ -59,14 +59,14 @@ Public Class ObjectInfoTests
     <Fact>
     Public Sub AReportLeavesATrackDotThatShowsItsReportUntilTheDotsAreCleared()
         NewMainWindow()
-        Dim Truck As DataRow = PutObject(11, "Truck 11", 33.19, -117.66)
+        PutObject(11, "Truck 11", 33.19, -117.66)
         LoadObjects()
         ZoomedInAtHome()
         Configuration.DrawTrackDots = True
         Configuration.Dot_distance = 100
 
-        Report(Truck, 33.2, -117.64, 45)
-        Report(Truck, 33.21, -117.62, 50)
+        Report(Row(11), 33.2, -117.64, 45)
+        Report(Row(11), 33.21, -117.62, 50)
         Assert.Equal(33.21, IconOf(11).Position.Latitude, 4)
 
         PressOnMap(MouseButtons.Right, 33.2, -117.64)
@@ -119,6 +119,53 @@ Public Class ObjectInfoTests
         Assert.Equal("Boat 13", Main.NearbyVehicles.Rows(1).Cells("Name").Value)
         GridMenu(Main.NearbyVehicles, 1, "Center")
         Assert.Equal(34.19, Main.Map1.Position.Latitude, 4)
+    End Sub
+
+    <Fact>
+    Public Sub TheObjectListHidesAnObjectAndTheInfoWindowShowsTheOneClicked()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)("Speed") = 30
+        PutObject(12, "Van 12", 33.2, -117.66)
+        LoadObjects()
+
+        Main.ListOfTrackedObjectsToolStripMenuItem.PerformClick()
+        Dim List As DataGridView = Configuration.MainObjectList.DataGridView
+        Raise(List, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, 1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+        GridMenu(List, 1, "Hide")
+        Assert.False(CBool(Row(12)("Displayed")))
+        Assert.Null(IconOf(12))
+        Raise(List, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+        Assert.Equal(11, Configuration.CurrentObjectShown)
+
+        Assert.True(InfoShown())
+        Main.SelectedObjectInformationToolStripMenuItem.PerformClick()
+        Assert.Contains("Truck 11", Configuration.MainObjectInfo.Text)
+        Assert.Contains("Speed: 30", Configuration.MainObjectInfo.RichTextBox.Text)
+        Configuration.MainObjectInfo.Close()
+        Configuration.MainObjectList.Close()
+    End Sub
+
+    ''' <summary>
+    ''' F10 opens a viewer of the object shown; the viewer thread follows the object's reports and
+    ''' Timer1's ten-second step puts them on the viewer.
+    ''' </summary>
+    <Fact>
+    Public Sub F10OpensAViewerThatFollowsTheObject()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)("Speed") = 30
+        LoadObjects()
+        Main.ShowObjInfo_dr(Row(11))
+
+        Press(Keys.F10)
+        Dim Viewer As ObjectViewer = Application.OpenForms.OfType(Of ObjectViewer).Single(Function(f) f.ID = 11)
+        Assert.Equal("Truck 11", Viewer.NameText.Text)
+        Assert.Equal("30", Viewer.SpeedText.Text)
+        Row(11)("Speed") = 44
+        Threading.Thread.Sleep(2500)
+        Configuration.IdleRuleTimer = 10000
+        Tick()
+        Assert.Equal("44", Viewer.SpeedText.Text)
+        Viewer.Close()
     End Sub
 
     ''' <summary>
