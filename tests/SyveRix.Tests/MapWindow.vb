@@ -55,7 +55,7 @@ Module MapWindow
     ''' shows them all and the map has them on it.
     ''' </summary>
     Public Sub LoadObjects()
-        DataBases.SaveThisObjectData(DataBases.DataSet2.GetChanges, "ObjectData")
+        If DataBases.DataSet2.HasChanges Then DataBases.SaveThisObjectData(DataBases.DataSet2.GetChanges, "ObjectData")
         Main.OpenUpDatabases()
         SyveRix.Sub1.RefreshObjectlist("")
         MapRoutines.PutObjectListonMAP()

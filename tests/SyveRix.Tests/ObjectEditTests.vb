@@ -61,6 +61,114 @@ Public Class ObjectEditTests
         Assert.Equal("Bus 21", Saved.Rows(1)("Name"))
     End Sub
 
+    ''' <summary>
+    ''' In the select mouse mode an administrator drags a point of interest with Ctrl+Shift held
+    ''' (the map's key value 3); letting go saves where it lies.
+    ''' </summary>
+    <Fact>
+    Public Sub ADraggedPointOfInterestIsSavedWhereItIsLetGo()
+        NewMainWindow()
+        LoadObjects()
+        Configuration.CurrentDrawColor = Drawing.Color.Red
+        SyveRix.Sub1.SavePOI(1, "Harbour", "Default", 33.25, -117.75, "Points", "Boats", 0)
+        DataBases.SaveFencesTable()
+        Main.ClearMapAndRedrawToolStripMenuItem.PerformClick()
+        Main.MouseModeList.SelectedIndex = 1
+        Dim Poi As GpsViewNET.Icon = Main.Map1.GetByID(CInt(DataBases.dtFences.Rows(0)("ID")))
+
+        MapEvent("raise_OnObjectDown", MouseButtons.Left, 33.25, -117.75, Poi)
+        MapEvent("raise_OnMouseMove", MouseButtons.Left, 40.0, -100.0)
+        Raise(Main.Map1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+
+        Assert.Equal(40.0, Poi.Position.Latitude, 4)
+        Using da As New SyveRix.OleDb.OleDbDataAdapter("SELECT * FROM Fences", New SyveRix.OleDb.OleDbConnection("Provider=Microsoft.JET.OLEDB.4.0;Data Source=" & Configuration.TheSystemDatabaseFileName & ";"))
+            Dim Saved As New DataTable
+            da.Fill(Saved)
+            Assert.Equal(40.0, CDbl(Saved.Rows(0)("Position1Lat")), 4)
+            Assert.Equal(-100.0, CDbl(Saved.Rows(0)("Position1Lon")), 4)
+        End Using
+        Main.MouseModeList.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' An event of the map at this position with Ctrl+Shift held, as the map raises it.
+    ''' </summary>
+    Private Sub MapEvent(ByVal Raiser As String, ByVal Button As MouseButtons, ByVal Lat As Double, ByVal Lon As Double, ByVal ParamArray Hit() As Object)
+        Dim P As New GpsToolsNET.Position With {.Latitude = Lat, .Longitude = Lon}
+        Dim Args As New List(Of Object) From {Button, CShort(3), P, Main.Map1.Position2Point(P)}
+        Args.AddRange(Hit)
+        GetType(GpsViewNET.Map).GetMethod(Raiser, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Main.Map1, Args.ToArray)
+    End Sub
+
+    ''' <summary>
+    ''' With several users on one database, Timer1 has the sync worker read the object table back
+    ''' once the refresh time is up, and applies what another user's program wrote to it.
+    ''' </summary>
+    <Fact>
+    Public Sub AnotherUsersReportReachesTheGridAndTheMap()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)
+        PutObject(12, "Van 12", 33.22, -117.6)
+        LoadObjects()
+        Configuration.MultiUser = True
+        Using Cmd As New SyveRix.OleDb.OleDbCommand("UPDATE ObjectData SET Latitude = ?, Longitude = ?, UTCtime = ?, LastUpdateTime = ? WHERE ID = ?", New SyveRix.OleDb.OleDbConnection(DataBases.MyDBinfo.ConnectionString))
+            Cmd.Parameters.AddWithValue("Latitude", 34.0)
+            Cmd.Parameters.AddWithValue("Longitude", -118.0)
+            Cmd.Parameters.AddWithValue("UTCtime", 120000)
+            Cmd.Parameters.AddWithValue("LastUpdateTime", Now.AddMinutes(1))
+            Cmd.Parameters.AddWithValue("ID", 12)
+            Cmd.Connection.Open()
+            Cmd.ExecuteNonQuery()
+        End Using
+
+        SaveAsTheTimerDoes()
+        Dim Waited As Integer = 0
+        Do While (DataBaseProcesses.SyncNow Or Not DataBaseProcesses.NewChanges) And Waited < 20000
+            Threading.Thread.Sleep(100)
+            Waited += 100
+        Loop
+        Tick()
+        Configuration.MultiUser = False
+
+        Assert.Equal(34.0, CDbl(Row(12)("Latitude")), 4)
+        Assert.Equal(34.0, CDbl(Main.ObjectView.Rows(1).Cells("Latitude").Value), 4)
+        Assert.Equal(34.0, IconOf(12).Position.Latitude, 4)
+        Assert.Equal(33.19, IconOf(11).Position.Latitude, 4)
+    End Sub
+
+    ''' <summary>
+    ''' View > Points of Interest lists the points alone and Things on the Map every fence; a point
+    ''' turned off there is saved and leaves the map when the list closes.
+    ''' </summary>
+    <Fact>
+    Public Sub TheListsOfThingsOnTheMapSaveWhatIsTurnedOff()
+        NewMainWindow()
+        LoadObjects()
+        SyveRix.Sub1.SavePOI(1, "Harbour", "Default", 33.25, -117.75, "Points", "Boats", 0)
+        DataBases.dtFences.Rows.Add(2, "Depot", "Fences", "LINE", "", 255, 2, True)
+        DataBases.SaveFencesTable()
+        Main.ClearMapAndRedrawToolStripMenuItem.PerformClick()
+        Dim Harbour As Integer = CInt(DataBases.dtFences.Rows(0)("ID"))
+        Assert.NotNull(Main.Map1.GetByID(Harbour))
+        Dim List As FenceForm = Global.SyveRix.My.MyProject.Forms.FenceForm
+
+        Main.FenceMenu.PerformClick()
+        Assert.Equal(2, List.TableViewer.Rows.Count)
+        Main.POIview.PerformClick()
+        Assert.Equal(1, List.TableViewer.Rows.Count)
+        Assert.Equal("Harbour", List.TableViewer.Rows(0).Cells("Name").Value)
+        List.TableViewer.Rows(0).Cells("Enabled").Value = False
+        List.ExitButton.PerformClick()
+
+        Assert.False(List.Visible)
+        Assert.Null(Main.Map1.GetByID(Harbour))
+        Using da As New SyveRix.OleDb.OleDbDataAdapter("SELECT * FROM Fences WHERE Name = 'Harbour'", New SyveRix.OleDb.OleDbConnection("Provider=Microsoft.JET.OLEDB.4.0;Data Source=" & Configuration.TheSystemDatabaseFileName & ";"))
+            Dim Saved As New DataTable
+            da.Fill(Saved)
+            Assert.False(CBool(Saved.Rows(0)("Enabled")))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheEditorRefusesAnIDInUseOrOutOfRange()
         NewMainWindow()
