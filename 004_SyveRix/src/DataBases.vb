@@ -241,7 +241,33 @@ Public Module DataBases
         Return SaveTable(dtRules, SystemConnectionString)
     End Function
 
+    ''' <summary>
+    ''' Clear All Alerts and the alert list's purge take rows out of dtAlerts without marking them
+    ''' deleted; the alerts that dtAlerts no longer holds leave the table too.
+    ''' </summary>
     Public Function SaveAlertTable() As Boolean
+        Dim Kept As New List(Of Integer)
+        Dim Stored As New DataTable
+        Try
+            For Each dr As DataRow In dtAlerts.Rows
+                Kept.Add(CInt(dr("EventIndex", If(dr.RowState = DataRowState.Deleted, DataRowVersion.Original, DataRowVersion.Current))))
+            Next
+            Using Conn As New OleDb.OleDbConnection(SystemConnectionString)
+                Dim da As New OleDb.OleDbDataAdapter("SELECT EventIndex FROM AlertingObjects", Conn)
+                da.Fill(Stored)
+                Conn.Open()
+                For Each dr As DataRow In Stored.Rows
+                    If Not Kept.Contains(CInt(dr(0))) Then
+                        Dim cmd As New OleDb.OleDbCommand("DELETE FROM AlertingObjects WHERE EventIndex = ?", Conn)
+                        cmd.Parameters.AddWithValue("EventIndex", dr(0))
+                        cmd.ExecuteNonQuery()
+                    End If
+                Next
+            End Using
+        Catch ex As Exception
+            EventLogger.WriteLogEntry("Error saving table AlertingObjects. " & ex.Message)
+            Return False
+        End Try
         Return SaveTable(dtAlerts, SystemConnectionString)
     End Function
 #End Region

@@ -396,7 +396,7 @@ Public Class TrackedObjectInfo
             End If
             MyRichTectBox.SelectionColor = System.Drawing.Color.Black
             ' Here the text is set after the font, the reverse of the order in ProgressChanged.
-            MyRichTectBox.Text = TXT
+            MyRichTectBox.Text = TXT.Replace(Chr(13), vbLf)
             MyRichTectBox.Find("MY GPS Location ", RichTextBoxFinds.MatchCase)
             MyRichTectBox.SelectionFont = BoldFont
             ' When the position is invalid, "UTC Time :" and "Last NMEA:" are absent, so those

@@ -430,9 +430,12 @@ Partial Friend Class frmMain
         Try
             TheMap = CType(sender, GpsViewNET.Map)
             If Not TheMap Is Nothing Then
-                sp = MousePosition   'Form.MousePosition
-                pt.X = sp.X
-                pt.Y = sp.Y
+                ' MousePosition is on the screen. The map takes points in its own pixels, where its
+                ' position lies at the middle of the control.
+                sp = TheMap.PointToClient(MousePosition)
+                pt = Map1.Position2Point(Map1.Position)
+                pt.X = pt.X + sp.X - Map1.Width \ 2
+                pt.Y = pt.Y + sp.Y - Map1.Height \ 2
 
                 pos = Map1.Point2Position(pt)
                 ' CShort throws on IDs outside -32768 to 32767. The exception is caught and the

@@ -134,6 +134,165 @@ Public Class MapViewTests
     End Sub
 
     <Fact>
+    Public Sub TheFunctionKeysCenterLocateAndFindWhatIsNearest()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)
+        PutObject(12, "Van 12", 33.3, -117.66)
+        LoadObjects()
+        SyveRix.Sub1.SavePOI(1, "Harbour", "Default", 33.25, -117.75, "Points", "Boats", 0)
+        Main.ShowObjInfo_dr(Row(11))
+
+        Press(Keys.F2)
+        Assert.Equal(33.19, Center.Latitude, 4)
+        Press(Keys.F3)
+        Assert.True(Configuration.Layer_Locate_visible)
+        Press(Keys.Escape)
+        Assert.False(Configuration.Layer_Locate_visible)
+        Press(Keys.F4)
+        Assert.Equal(Configuration.Home.Latitude, Center.Latitude, 4)
+        Press(Keys.F6)
+        Assert.StartsWith("Nearest POI: Harbour", Main.ClickedObject.Text)
+        Main.ShowObjInfo_dr(Row(11))
+        Press(Keys.F7)
+        Assert.StartsWith("Nearest to Truck 11: Van 12 (ID 12)", Main.ClickedObject.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TheFunctionKeysClearAlertsShowRangeCirclesAndOpenTheirWindows()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)("Alerts") = "S"
+        PutObject(12, "Van 12", 33.3, -117.66)("Alerts") = "S"
+        LoadObjects()
+        For Each ID As Integer In {11, 12}
+            DataBases.dtAlerts.Rows.Add(ID, "Speeding", Now, ID, "", "", "", True, False)
+        Next
+        Main.ShowObjInfo_dr(Row(11))
+
+        Press(Keys.F9)
+        Assert.Equal("", Row(11)("Alerts"))
+        Assert.Equal(1, SyveRix.Sub2.GetAlertCount(12))
+        Assert.Equal(0, SyveRix.Sub2.GetAlertCount(11))
+        Press(Keys.F9 Or Keys.Control)
+        Assert.Equal("", Row(12)("Alerts"))
+        Assert.Equal(0, SyveRix.Sub2.GetAlertCount(12))
+
+        Press(Keys.F5)
+        Assert.True(Main.Map1.Layers.GetByName("Range").Enabled)
+        Press(Keys.F5)
+        Assert.False(Main.Map1.Layers.GetByName("Range").Enabled)
+
+        Press(Keys.F11)
+        Assert.False(Global.SyveRix.My.MyProject.Forms.MessageForm.Visible)
+        Press(Keys.F11 Or Keys.Control)
+        Assert.True(Global.SyveRix.My.MyProject.Forms.MessageForm.Visible)
+        Global.SyveRix.My.MyProject.Forms.MessageForm.Hide()
+        Press(Keys.F6 Or Keys.Control)
+        Assert.True(Global.SyveRix.My.MyProject.Forms.EventView.Visible)
+        Global.SyveRix.My.MyProject.Forms.EventView.Hide()
+        Configuration.TotalMeasured = 1000
+        Press(Keys.F12)
+        Assert.Equal(0, Configuration.TotalMeasured)
+    End Sub
+
+    ''' <summary>
+    ''' Del deletes the thing last pressed on the map, a point of interest here, once the
+    ''' administrator confirms; a tracked object is not deleted this way.
+    ''' </summary>
+    <Fact>
+    Public Sub TheDeleteKeyDeletesAPointOfInterestOnceConfirmed()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)
+        LoadObjects()
+        SyveRix.Sub1.SavePOI(1, "Harbour", "Default", 33.25, -117.75, "Points", "Boats", 0)
+        DataBases.SaveFencesTable()
+        ZoomedInAtHome()
+        Dim Harbour As Integer = CInt(DataBases.dtFences.Rows(0)("ID"))
+        PressOnMap(MouseButtons.Right, 33.25, -117.75)
+        Assert.Equal(Harbour, Configuration.CurrentSelObjID)
+
+        Assert.Equal({"Do you wish to delete this object? " & vbCrLf & "Harbour"}, Answering("No", Sub() Press(Keys.Delete)))
+        ' The fences are drawn anew, under new map IDs, whatever the answer.
+        Harbour = CInt(DataBases.dtFences.Rows(0)("ID"))
+        Assert.NotNull(Main.Map1.GetByID(Harbour))
+        PressOnMap(MouseButtons.Right, 33.25, -117.75)
+        Configuration.TheCurrentProgramUser.Admin = False
+        Assert.Empty(Answering("Yes", Sub() Press(Keys.Delete)))
+        Configuration.TheCurrentProgramUser.Admin = True
+        Answering("Yes", Sub() Press(Keys.Delete))
+        Assert.Null(Main.Map1.GetByID(Harbour))
+        Assert.Equal(0, DataBases.dtFences.Rows.Count)
+        Using da As New SyveRix.OleDb.OleDbDataAdapter("SELECT * FROM Fences", New SyveRix.OleDb.OleDbConnection("Provider=Microsoft.JET.OLEDB.4.0;Data Source=" & Configuration.TheSystemDatabaseFileName & ";"))
+            Dim Saved As New DataTable
+            da.Fill(Saved)
+            Assert.Equal(0, Saved.Rows.Count)
+        End Using
+
+        PressOnMap(MouseButtons.Right, 33.19, -117.66)
+        Assert.Empty(Answering("Yes", Sub() Press(Keys.Delete)))
+        Assert.NotNull(IconOf(11))
+    End Sub
+
+    <Fact>
+    Public Sub TheStatusBarShowsTheSystemChannelsGpsAndTheObjectUnderTheMouse()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)
+        PutObject(12, "Van 12", 33.3, -117.55)
+        LoadObjects()
+        ZoomedInAtHome()
+
+        Main.SYSbutton.PerformClick()
+        Assert.True(Global.SyveRix.My.MyProject.Forms.frmErrorLog.Visible)
+        Assert.Equal(Main.MakeErrorText("", Nothing), Global.SyveRix.My.MyProject.Forms.frmErrorLog.ErrorText.Text)
+        Global.SyveRix.My.MyProject.Forms.frmErrorLog.Hide()
+        Main.stCHbutton.PerformClick()
+        Assert.True(Global.SyveRix.My.MyProject.Forms.StatsForm.Visible)
+        Global.SyveRix.My.MyProject.Forms.StatsForm.Hide()
+        Main.GPSbutton.PerformClick()
+        Tick()
+        Assert.StartsWith("MY GPS Location", Main.ClickedObject.Text)
+
+        Dim Van As GpsViewNET.Point = Main.Map1.Position2Point(IconOf(12).Position)
+        Dim Middle As GpsViewNET.Point = Main.Map1.Position2Point(Main.Map1.Position)
+        Cursor.Position = Main.Map1.PointToScreen(New Drawing.Point(Van.X - Middle.X + Main.Map1.Width \ 2, Van.Y - Middle.Y + Main.Map1.Height \ 2))
+        Raise(Main.Map1, "OnMouseHover", EventArgs.Empty)
+        Assert.Equal("ID: 12", Main.ClosestIDtext.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TheAlertsButtonListsTheAlertsThatClearAllAlertsEmpties()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)
+        LoadObjects()
+        DataBases.dtAlerts.Rows.Add(1, "Speeding", Now, 11, "Truck 11", "", "", True, False)
+        DataBases.SaveAlertTable()
+        Tick()
+        Assert.True(Main.MagicButton3.Visible)
+
+        Main.MagicButton3.PerformClick()
+        Assert.True(Global.SyveRix.My.MyProject.Forms.ActiveAlerts.Visible)
+        Global.SyveRix.My.MyProject.Forms.ActiveAlerts.Hide()
+        Main.ClearAllAlerts.PerformClick()
+        Tick()
+        Assert.False(Main.MagicButton3.Visible)
+        DataBases.SaveAlertTable()
+        DataBases.LoadSystemTables()
+        Assert.Equal(0, DataBases.dtAlerts.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ThePaneToggleHidesAndShowsTheObjectPane()
+        NewMainWindow()
+        Dim Width As Integer = Main.SplitContainer2.SplitterDistance
+
+        Raise(Main.HideMe, "OnClick", EventArgs.Empty)
+        Assert.Equal(1, Main.SplitContainer2.SplitterDistance)
+        Assert.Equal(">>", Main.HideMe.Text)
+        Raise(Main.HideMe, "OnClick", EventArgs.Empty)
+        Assert.Equal(Width, Main.SplitContainer2.SplitterDistance)
+        Assert.Equal("<<", Main.HideMe.Text)
+    End Sub
+
+    <Fact>
     Public Sub WithoutALicenceTheZoomStaysAtItsFullView()
         NewMainWindow()
         LoadObjects()

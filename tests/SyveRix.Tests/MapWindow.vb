@@ -39,6 +39,21 @@ Module MapWindow
     End Function
 
     ''' <summary>
+    ''' The map zoomed in on Home, behind the licence check, with what is on it drawn at that scale.
+    ''' </summary>
+    Public Sub ZoomedInAtHome()
+        Configuration.LicenseType = 2
+        Configuration.Home.Latitude = 33.2
+        Configuration.Home.Longitude = -117.65
+        MapRoutines.CenterMapOnHome()
+        Main.ZoomCombo.SelectedItem = "100000"
+        ' The map takes the zoom when it draws; the fences drawn before that keep the old scale
+        ' until the map is drawn again (Clear Map and Redraw).
+        Main.Map1.Update()
+        Main.ClearMapAndRedrawToolStripMenuItem.PerformClick()
+    End Sub
+
+    ''' <summary>
     ''' A row for a new object at this position, as the editor adds it; LoadObjects saves it.
     ''' </summary>
     Public Function PutObject(ByVal ID As Integer, ByVal Name As String, ByVal Lat As Double, ByVal Lon As Double) As DataRow

@@ -8,21 +8,6 @@ Imports Xunit
 ''' object viewers.
 ''' </summary>
 Public Class ObjectInfoTests
-    ''' <summary>
-    ''' Objects at Home, a fence and a route south-west of it, zoomed in behind the licence check.
-    ''' </summary>
-    Private Sub ZoomedInAtHome()
-        Configuration.LicenseType = 2
-        Configuration.Home.Latitude = 33.2
-        Configuration.Home.Longitude = -117.65
-        MapRoutines.CenterMapOnHome()
-        Main.ZoomCombo.SelectedItem = "100000"
-        ' The map takes the zoom when it draws; the fences drawn before that keep the old scale
-        ' until the map is drawn again (Clear Map and Redraw).
-        Main.Map1.Update()
-        Main.ClearMapAndRedrawToolStripMenuItem.PerformClick()
-    End Sub
-
     <Fact>
     Public Sub APressedObjectFenceOrWaypointShowsItsInfo()
         NewMainWindow()
