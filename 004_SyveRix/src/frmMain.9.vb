@@ -487,13 +487,16 @@ Partial Friend Class frmMain
         Dim printwidth As Single
         Dim ratio As Single = 1
         Dim offset As Integer
+        ' Mono leaves PrintableArea empty; the whole paper, upright as PrintableArea is, stands in.
+        Dim Area As RectangleF = e.PageSettings.PrintableArea
+        If Area.IsEmpty Then Area = New RectangleF(0, 0, e.PageSettings.PaperSize.Width, e.PageSettings.PaperSize.Height)
 
         Try
             ' In landscape, the page width is taken from PrintableArea.Height.
             If e.PageSettings.Landscape = True Then
-                printwidth = e.PageSettings.PrintableArea.Height - e.PageSettings.Margins.Top - e.PageSettings.Margins.Bottom
+                printwidth = Area.Height - e.PageSettings.Margins.Top - e.PageSettings.Margins.Bottom
             Else
-                printwidth = e.PageSettings.PrintableArea.Width - e.PageSettings.Margins.Left - e.PageSettings.Margins.Right
+                printwidth = Area.Width - e.PageSettings.Margins.Left - e.PageSettings.Margins.Right
             End If
 
             offset = e.Graphics.ClipBounds.X

@@ -249,7 +249,7 @@ Public Class MapViewTests
         Global.SyveRix.My.MyProject.Forms.StatsForm.Hide()
         Main.GPSbutton.PerformClick()
         Tick()
-        Assert.StartsWith("MY GPS Location", Main.ClickedObject.Text)
+        Assert.StartsWith("MY GPS Location " & vbLf & "Position", Main.ClickedObject.Text)
 
         Dim Van As GpsViewNET.Point = Main.Map1.Position2Point(IconOf(12).Position)
         Dim Middle As GpsViewNET.Point = Main.Map1.Position2Point(Main.Map1.Position)

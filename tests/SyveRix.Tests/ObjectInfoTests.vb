@@ -27,7 +27,7 @@ Public Class ObjectInfoTests
         PressOnMap(MouseButtons.Right, 33.19, -117.66)
         Assert.True(InfoShown())
         Assert.Equal("Vehicles Info: Truck 11", Main.ObjectInfo.Text)
-        Assert.Contains("Speed: 30", Main.ClickedObject.Text)
+        Assert.StartsWith("ID:  11   Name: Truck 11" & vbLf & "Speed: 30", Main.ClickedObject.Text)
         Assert.Equal(11, Configuration.CurrentObjectShown)
         Assert.True(Main.ObjectView.Rows(0).Selected)
 
