@@ -235,8 +235,8 @@ Public Class MapViewTests
     <Fact>
     Public Sub TheStatusBarShowsTheSystemChannelsGpsAndTheObjectUnderTheMouse()
         NewMainWindow()
-        PutObject(11, "Truck 11", 33.19, -117.66)
-        PutObject(12, "Van 12", 33.3, -117.55)
+        PutObject(11, "Truck 11", 33.3, -117.75)
+        PutObject(12, "Van 12", 33.1, -117.55)
         LoadObjects()
         ZoomedInAtHome()
 
