@@ -1,6 +1,22 @@
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports SyveRix
+Imports Xunit.Abstractions
+
+<Assembly: Xunit.TestCollectionOrderer("SyveRix.Tests.StartTestsFirst", "SyveRix.Tests")>
+
+''' <summary>
+''' The main window starts once in a process, so the test of its start runs before the tests
+''' that use it; the other collections keep their order.
+''' </summary>
+Public Class StartTestsFirst
+    Implements Xunit.ITestCollectionOrderer
+
+    Public Function OrderTestCollections(ByVal Collections As IEnumerable(Of ITestCollection)) As IEnumerable(Of ITestCollection) Implements Xunit.ITestCollectionOrderer.OrderTestCollections
+        Return Collections.OrderBy(Function(c) If(c.DisplayName.EndsWith(".StartTests"), 0, 1)).ToList
+    End Function
+End Class
+
 
 ''' <summary>
 ''' The main window of the map and object tests: started once as My.Application shows it, then

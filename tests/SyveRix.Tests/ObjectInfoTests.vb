@@ -86,6 +86,7 @@ Public Class ObjectInfoTests
         PutObject(12, "Van 12", 33.2, -117.66)
         PutObject(13, "Boat 13", 34.19, -117.66)
         LoadObjects()
+        Configuration.Metric = False
         ' A search still running from before would have this one ignored.
         Do While Global.SyveRix.My.MyProject.Forms.NearbyObjects.IsRunning
             Application.DoEvents()
