@@ -487,11 +487,12 @@ Partial Friend Class frmMain
         Dim printwidth As Single
         Dim ratio As Single = 1
         Dim offset As Integer
-        ' Mono leaves PrintableArea empty; the whole paper, upright as PrintableArea is, stands in.
-        Dim Area As RectangleF = e.PageSettings.PrintableArea
-        If Area.IsEmpty Then Area = New RectangleF(0, 0, e.PageSettings.PaperSize.Width, e.PageSettings.PaperSize.Height)
+        Dim Area As RectangleF
 
         Try
+            ' Mono leaves PrintableArea empty; the whole paper, upright as PrintableArea is, stands in.
+            Area = e.PageSettings.PrintableArea
+            If Area.IsEmpty Then Area = New RectangleF(0, 0, e.PageSettings.PaperSize.Width, e.PageSettings.PaperSize.Height)
             ' In landscape, the page width is taken from PrintableArea.Height.
             If e.PageSettings.Landscape = True Then
                 printwidth = Area.Height - e.PageSettings.Margins.Top - e.PageSettings.Margins.Bottom

@@ -93,6 +93,10 @@ Public Class MapViewTests
         Menu(Main.DisplayMenu, "Objects")
         Assert.True(Main.Map1.Layers.GetByName("Objects").Enabled)
         Assert.False(Main.Map1.Layers.GetByName("Filter").Enabled)
+        Main.ViewList.SelectedIndex = 1
+        Assert.False(Main.Map1.Layers.GetByName("Fences").Enabled)
+        Main.ViewList.SelectedIndex = 0
+        Assert.True(Main.Map1.Layers.GetByName("Fences").Enabled)
 
         Menu(Main.GroupMenu, "Everyone")
         Assert.Null(IconOf(11))
