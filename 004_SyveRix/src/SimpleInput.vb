@@ -10,7 +10,9 @@ Partial Class SimpleInput
         ' Clearing the box also empties SimpleText through TextChanged, so callers see an empty
         ' string after Cancel.
         InputText.Text = ""
-        ' The dialog result ends ShowDialog and keeps the instance, so its text can be shown again.
+        ' Hidden rather than closed, so the same instance and its text can be shown again. The
+        ' dialog result hides it: under Mono, Hide ends the dialog but leaves the other windows
+        ' disabled.
         Me.DialogResult = DialogResult.Cancel
         SimpleButton = 2
         ButtonClicked = "CANCEL"

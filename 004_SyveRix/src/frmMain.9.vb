@@ -430,9 +430,12 @@ Partial Friend Class frmMain
         Try
             TheMap = CType(sender, GpsViewNET.Map)
             If Not TheMap Is Nothing Then
-                sp = MousePosition   'Form.MousePosition
-                pt.X = sp.X
-                pt.Y = sp.Y
+                ' MousePosition is on the screen. The map takes points in its own pixels, where its
+                ' position lies at the middle of the control.
+                sp = TheMap.PointToClient(MousePosition)
+                pt = Map1.Position2Point(Map1.Position)
+                pt.X = pt.X + sp.X - Map1.Width \ 2
+                pt.Y = pt.Y + sp.Y - Map1.Height \ 2
 
                 pos = Map1.Point2Position(pt)
                 ' CShort throws on IDs outside -32768 to 32767. The exception is caught and the
@@ -484,13 +487,17 @@ Partial Friend Class frmMain
         Dim printwidth As Single
         Dim ratio As Single = 1
         Dim offset As Integer
+        Dim Area As RectangleF
 
         Try
+            ' Mono leaves PrintableArea empty; the whole paper, upright as PrintableArea is, stands in.
+            Area = e.PageSettings.PrintableArea
+            If Area.IsEmpty Then Area = New RectangleF(0, 0, e.PageSettings.PaperSize.Width, e.PageSettings.PaperSize.Height)
             ' In landscape, the page width is taken from PrintableArea.Height.
             If e.PageSettings.Landscape = True Then
-                printwidth = e.PageSettings.PrintableArea.Height - e.PageSettings.Margins.Top - e.PageSettings.Margins.Bottom
+                printwidth = Area.Height - e.PageSettings.Margins.Top - e.PageSettings.Margins.Bottom
             Else
-                printwidth = e.PageSettings.PrintableArea.Width - e.PageSettings.Margins.Left - e.PageSettings.Margins.Right
+                printwidth = Area.Width - e.PageSettings.Margins.Left - e.PageSettings.Margins.Right
             End If
 
             offset = e.Graphics.ClipBounds.X
