@@ -9,8 +9,8 @@ Public Class AlarmFormTests
     Private Shared Function ShowTheRules() As AlarmForm
         RuleTests.OpenTheRuleTables()
         Configuration.TheCurrentProgramUser.Admin = True
-        Dim Rules As AlarmForm = Global.SyveRix.My.MyProject.Forms.AlarmForm
-        Global.SyveRix.My.MyProject.Forms.frmMain.AlarmsMenuSel_Click(Nothing, EventArgs.Empty)
+        Dim Rules As AlarmForm = Forms.AlarmForm
+        Main.AlarmsMenuSel_Click(Nothing, EventArgs.Empty)
         Rules.LoadUpView()
         Return Rules
     End Function
@@ -18,7 +18,7 @@ Public Class AlarmFormTests
     <Fact>
     Public Sub RulesAreAddedEditedAndDeletedThroughTheRuleEditor()
         Dim Rules As AlarmForm = ShowTheRules()
-        Dim Editor As RuleEditForm = Global.SyveRix.My.MyProject.Forms.RuleEditForm
+        Dim Editor As RuleEditForm = Forms.RuleEditForm
 
         Rules.Command2.PerformClick()
         Assert.True(Editor.Visible)
@@ -47,9 +47,7 @@ Public Class AlarmFormTests
         Assert.Equal("Speeding on the highway", DataBases.dtRules.Rows.Find(1)("Rule_Name"))
 
         Rules.LoadUpView()
-        Using New MessageBoxAnswer("Yes")
-            Rules.DeleteButton.PerformClick()
-        End Using
+        Answering("Yes", AddressOf Rules.DeleteButton.PerformClick)
         DataBases.LoadSystemTables()
         Assert.Equal(0, DataBases.dtRules.Rows.Count)
     End Sub

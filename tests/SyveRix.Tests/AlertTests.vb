@@ -3,18 +3,6 @@ Imports SyveRix
 Imports Xunit
 
 Public Class AlertTests
-    ''' <summary>
-    ''' A right-click on the first row of the alert list: the grid asks for the row's menu, as .NET's
-    ''' grid does (Mono's never asks, so its menu stays empty), and the menu opens from the click.
-    ''' </summary>
-    Private Shared Sub RightClickTheFirstAlert(ByVal Alerts As ActiveAlerts)
-        Dim Grid As DataGridView = Alerts.AlertViewer
-        Dim Cell As Drawing.Rectangle = Grid.GetCellDisplayRectangle(3, 0, False)
-        Dim At As Drawing.Point = Grid.PointToScreen(New Drawing.Point(Cell.X + 5, Cell.Y + 5))
-        GetType(DataGridView).GetMethod("OnRowContextMenuStripNeeded", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid, {New DataGridViewRowContextMenuStripNeededEventArgs(0)})
-        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid, {System.Windows.Forms.Message.Create(Grid.Handle, &H7B, Grid.Handle, New IntPtr(At.Y << 16 Or At.X))})
-    End Sub
-
     <Fact>
     Public Sub ActiveAlertsAreAcknowledgedPurgedDeletedAndLocated()
         Dim Truck As DataRow = RuleTests.OpenTheRuleTables()
@@ -29,11 +17,12 @@ Public Class AlertTests
         RuleProcesses.CheckRules(Truck)
         Truck("Voltage") = 12.6
         RuleProcesses.CheckRules(Truck)
-        Dim Alerts As ActiveAlerts = Global.SyveRix.My.MyProject.Forms.ActiveAlerts
+        ' The list binds the alert table when it first loads.
+        Forms.ActiveAlerts = Nothing
+        Dim Alerts As ActiveAlerts = Forms.ActiveAlerts
         ' Shown and activated, as the Alerts button and the window manager do.
-        Dim Activate = Sub() GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Alerts, {EventArgs.Empty})
         Alerts.Show()
-        Activate()
+        Raise(Alerts, "OnActivated", EventArgs.Empty)
         Assert.Equal(2, Alerts.AlertViewer.Rows.Count)
 
         Alerts.Button3.PerformClick()
@@ -45,13 +34,13 @@ Public Class AlertTests
 
         MapRoutines.ClearShowing()
         For Each Choice As String In {"Locate", "Info"}
-            RightClickTheFirstAlert(Alerts)
-            ' A click on the item, which the menu reports as clicked.
-            GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Alerts.ContextMenuStrip2, {New ToolStripItemClickedEventArgs(Alerts.ContextMenuStrip2.Items.Cast(Of ToolStripItem).Single(Function(Item) Item.Text = Choice))})
-            Alerts.ContextMenuStrip2.Close()
+            ' The grid asks for the first row's menu, as .NET's grid does on a right-click (Mono's
+            ' never asks, so its menu stays empty).
+            Raise(Alerts.AlertViewer, "OnRowContextMenuStripNeeded", New DataGridViewRowContextMenuStripNeededEventArgs(0))
+            Choose(Alerts.AlertViewer, Choice)
         Next
         Assert.True(Configuration.Layer_Locate_visible)
-        Assert.Equal(GpsViewNET.ObjectType.Ellipse, Global.SyveRix.My.MyProject.Forms.frmMain.Map1.GetByPosition(Centre, Nothing).ObjectType)
+        Assert.Equal(GpsViewNET.ObjectType.Ellipse, Main.Map1.GetByPosition(Centre, Nothing).ObjectType)
         Assert.Equal(7, Configuration.CurrentObjectShown)
 
         Alerts.AlertViewer.Rows(0).Selected = True
@@ -98,8 +87,6 @@ Public Class AlertTests
         Van("Alerts") = "S"
         RuleProcesses.CheckRules(Truck)
         RuleProcesses.CheckRules(Van)
-        Dim Main As frmMain = Global.SyveRix.My.MyProject.Forms.frmMain
-        Dim Press = Sub(Key As Keys) GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {New KeyEventArgs(Key)})
         Configuration.CurrentObjectShown = 7
 
         Press(Keys.F9)

@@ -6,10 +6,9 @@ Public Class DBAdminTests
     ''' Tools > Database administration, as the program shows it, on a fresh data folder.
     ''' </summary>
     Private Function ShowDBAdmin() As DBAdminForm
-        NewDataFolder()
-        DataBases.load_tracked_objects()
-        Global.SyveRix.My.MyProject.Forms.frmMain.DBAdminTool.PerformClick()
-        Return Global.SyveRix.My.MyProject.Forms.DBAdminForm
+        NewMainWindow()
+        Main.DBAdminTool.PerformClick()
+        Return Forms.DBAdminForm
     End Function
 
     <Fact>

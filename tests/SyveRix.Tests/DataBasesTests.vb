@@ -47,19 +47,11 @@ Public Class DataBasesTests
         Dim Truck As DataRow = DataBases.AddNewID(7, "Truck 7")
         Assert.True(DataBases.InitializeLogConnections(Configuration.MyLogFile))
         Assert.True(DataBases.LoadTheLog(SQLhandler.SQLLoadRowsString(1)))
+        RunTheWorkers()
 
         LogFile.SaveMessageToLog(Configuration.LOG_ENTRY_UPDATE, "Stopped at the depot", "", Truck, "")
         DataBases.StoreNewLogEntries()
-        ' The log worker runs for the rest of the process, so it must not join xunit's context.
-        Dim Context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
-        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
-        DataBaseProcesses.StartSyncThread()
-        Threading.SynchronizationContext.SetSynchronizationContext(Context)
-        Dim Waited As Integer = 0
-        Do While DataBaseProcesses.SaveLogEntries And Waited < 30000
-            Threading.Thread.Sleep(100)
-            Waited += 100
-        Loop
+        WaitFor(Function() Not DataBaseProcesses.SaveLogEntries)
         DataBases.RemoveSavedEntries(DataBases.dtLog)
 
         Assert.True(DataBases.LoadTheLogQuery(" WHERE ID = 7", "Log"))

@@ -17,7 +17,7 @@ Public Class DrawingTests
     ''' </summary>
     <Fact>
     Public Sub AFenceDrawnIsSavedReloadedAndUsedByAFenceRule()
-        NewMapDesk()
+        NewMainWindow()
         Forms.DrawingTools.Show()
         Forms.DrawingTools.DrawTypes.SelectedIndex = 1
         Forms.DrawingTools.rbDrawPolygon.Checked = True
@@ -26,7 +26,7 @@ Public Class DrawingTests
         Next
         Assert.Equal(6S, Configuration.DrawingMode)
         Assert.Equal(4, Configuration.objMapShape.Shape.NodeCount)
-        Answering("Yard", Sub() Raise(Main, "Main_KeyDown", Main, New KeyEventArgs(Keys.Enter)))
+        Answering("Yard", Sub() Press(Keys.Enter))
 
         DataBases.LoadSystemTables()
         MapRoutines.RedrawWholeMap()
@@ -67,13 +67,13 @@ Public Class DrawingTests
     ''' </summary>
     <Fact>
     Public Sub ARouteKeepsEveryWaypoint()
-        NewMapDesk()
+        NewMainWindow()
         Forms.DrawingTools.Show()
         Forms.DrawingTools.DrawTypes.SelectedIndex = 3
         Answering("Ferry", Sub() ClickMap(50, 0))
         ClickMap(52, 3)
         ClickMap(54, 6)
-        Raise(Main, "Main_KeyDown", Main, New KeyEventArgs(Keys.Enter))
+        Press(Keys.Enter)
 
         DataBases.LoadSystemTables()
         MapRoutines.RedrawWholeMap()
@@ -89,7 +89,7 @@ Public Class DrawingTests
     ''' </summary>
     <Fact>
     Public Sub APlaceMovedOrDeletedStaysSoInTheDatabase()
-        NewMapDesk()
+        NewMainWindow()
         Forms.DrawingTools.Show()
         Forms.DrawingTools.DrawTypes.SelectedIndex = 2
         Forms.DrawingTools.ddIcons.SelectedIndex = 0
@@ -103,7 +103,7 @@ Public Class DrawingTests
         Raise(Main, "Map1_OnMouseMove", MouseButtons.Left, 3S, At(45, -95), Main.Map1.Position2Point(At(45, -95)))
         Raise(Main, "Map1_MouseUp", Main.Map1, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
         Configuration.CurrentSelObjID = Sub1.FindFenceID("Pier")
-        Answering("Yes", Sub() Raise(Main, "Main_KeyDown", Main, New KeyEventArgs(Keys.Delete)))
+        Answering("Yes", Sub() Press(Keys.Delete))
 
         DataBases.LoadSystemTables()
         Dim Places As DataRow() = DataBases.dtFences.Select("Layer = 'Points'")

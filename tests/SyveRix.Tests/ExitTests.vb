@@ -8,16 +8,13 @@ Public Class ExitTests
     ''' </summary>
     <Fact>
     Public Sub AUserWithoutTheRightCannotExit()
-        Configuration.load_defaults()
-        NewDataFolder()
-        DataBases.load_tracked_objects()
+        NewMainWindow()
         Configuration.TheUser(2).UserName = "Dispatch"
         Configuration.TheCurrentUserIndex = 2
         Configuration.TheCurrentProgramUser = Configuration.TheUser(2)
         Configuration.UpdateINI = True
-        Dim Main As frmMain = Global.SyveRix.My.MyProject.Forms.frmMain
 
-        Assert.Equal(1, BoxesAnswering(Sub() Main.ExitSelection_Click(Nothing, Nothing)))
+        Assert.Single(Answering("OK", Sub() Main.ExitSelection_Click(Nothing, Nothing)))
 
         Assert.False(IO.File.Exists(Configuration.RavConfig))
         Assert.True(Configuration.SQLdatabase.ConnectedOK)

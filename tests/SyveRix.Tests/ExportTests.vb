@@ -19,7 +19,7 @@ Public Class ExportTests
     ''' </summary>
     <Fact>
     Public Sub TheObjectTableExportsToXml()
-        NewMapDesk()
+        NewMainWindow()
         Truck(7, 37.4, -121.9)
         Dim Xml As String = Configuration.TrackedObjectsPath & "objects.xml"
 
@@ -37,30 +37,16 @@ Public Class ExportTests
     ''' </summary>
     <Fact>
     Public Sub TheTimerWritesTheShownObjectsToTheKmlFile()
-        NewMapDesk()
+        NewMainWindow()
         Truck(7, 37.4, -121.9)
         Truck(8, 48.85, 2.35)("Displayed") = False
         Dim Kml As String = Configuration.TrackedObjectsPath & "TheTrackedObjects.kml"
-        If Not DataBaseProcesses.BackgroundDBsync.IsBusy Then
-            ' The worker runs for the rest of the process, so it must not join xunit's context.
-            Dim Context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
-            Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
-            DataBaseProcesses.StartSyncThread()
-            Threading.SynchronizationContext.SetSynchronizationContext(Context)
-        End If
-        Dim Started As Boolean = Configuration.ProgramInitialized
         Configuration.GenerateKML = True
-        Configuration.ProgramInitialized = True
         Configuration.DatabaseRefreshTimer = Configuration.DBrefreshInterval / 2
         Try
-            Raise(Main, "Timer1_Tick", Main.Timer1, EventArgs.Empty)
-            Dim Waited As Integer = 0
-            Do While DataBaseProcesses.SaveKML And Waited < 10000
-                Threading.Thread.Sleep(100)
-                Waited += 100
-            Loop
+            Tick()
+            WaitFor(Function() Not DataBaseProcesses.SaveKML, 10)
         Finally
-            Configuration.ProgramInitialized = Started
             Configuration.GenerateKML = False
         End Try
 

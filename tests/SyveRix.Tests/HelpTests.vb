@@ -25,14 +25,14 @@ Public Class HelpTests
     ''' </summary>
     <Fact>
     Public Sub TheShortcutKeysAreListed()
-        Dim Main As frmMain = Global.SyveRix.My.MyProject.Forms.frmMain
+        StartTheProgram()
         Dim Started As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
 
         Main.HotKeys.PerformClick()
         Environment.CurrentDirectory = Started
 
-        Dim Help As HelpForm = Global.SyveRix.My.MyProject.Forms.HelpForm
+        Dim Help As HelpForm = Forms.HelpForm
         Assert.True(Help.Visible)
         Assert.Contains("F12         Measure a distance", Help.HelpText.Text)
         Help.Hide()
@@ -43,11 +43,12 @@ Public Class HelpTests
     ''' </summary>
     <Fact>
     Public Sub TheMapToolsStartMapManager()
+        StartTheProgram()
         Dim Started As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
         Configuration.ToolsInstalled = False
 
-        Global.SyveRix.My.MyProject.Forms.frmMain.MapTools.PerformClick()
+        Main.MapTools.PerformClick()
         Environment.CurrentDirectory = Started
 
         Dim MapManagers As List(Of Process) = OurMapManagers()

@@ -34,7 +34,7 @@ Public Class ImportTests
     ''' </summary>
     <Fact>
     Public Sub AGpxFileGivesPointsOfInterestAndATrack()
-        NewMapDesk()
+        NewMainWindow()
 
         Import(5, "trip.gpx", "<?xml version=""1.0""?><gpx version=""1.1"" creator=""test"">" &
                "<wpt lat=""-33.9"" lon=""18.4""><name>Cape Town</name></wpt><wpt lat=""-22.9"" lon=""-43.2""><name>Rio</name></wpt>" &
@@ -54,7 +54,7 @@ Public Class ImportTests
     ''' </summary>
     <Fact>
     Public Sub AMalformedLineIsPassedOver()
-        NewMapDesk()
+        NewMainWindow()
 
         Import(4, "capture.log", "$PRAVE,0007,0001,3723.4567,-12158.1234,123456,A,12,100,0,0,0,-70,50*5A" & vbCrLf &
                "GARBAGE LINE" & vbCrLf & "$PRAVE,0008,0001,3724.0000,-12159.0000,123506,A,12,110,0,0,0,-71,60*5B" & vbCrLf)
@@ -74,7 +74,7 @@ Public Class ImportTests
     ''' </summary>
     <Fact>
     Public Sub AnEmptyFileLoadsNothing()
-        NewMapDesk()
+        NewMainWindow()
         Configuration.PlotDataShown = False
 
         Import(1, "empty.plt", "")

@@ -1,4 +1,3 @@
-Imports System.Windows.Forms
 Imports SyveRix
 Imports Xunit
 
@@ -9,19 +8,12 @@ Public Class LicenceKeyTests
     ''' </summary>
     <Fact>
     Public Sub AWrongKeyIsRefused()
-        NewDataFolder()
-        OpenShippedMap()
+        NewMainWindow()
         Configuration.GaldaVikKey = ""
-        Configuration.LicenseType = -1
-        Dim About As frmAbout = Global.SyveRix.My.MyProject.Forms.frmAbout
-        Global.SyveRix.My.MyProject.Forms.frmMain.about_Click(Nothing, Nothing)
-        Dim TypeKey As DialogStep = Answer("SimpleInput", Sub(Window As Form)
-                                                              Dim Input As SimpleInput = DirectCast(Window, SimpleInput)
-                                                              Input.InputText.Text = "ABCDE-FGHIJK"
-                                                              Input.OKbutton.PerformClick()
-                                                          End Sub)
+        Dim About As frmAbout = Forms.frmAbout
+        Main.about_Click(Nothing, Nothing)
 
-        Assert.Equal(1, BoxesAnswering(AddressOf About.Command1.PerformClick, TypeKey))
+        Assert.Single(Answering("ABCDE-FGHIJK", AddressOf About.Command1.PerformClick))
         Dim Usable As Boolean = About.Enabled
         About.Hide()
 

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports SyveRix
 Imports Xunit
@@ -11,7 +10,6 @@ Public Class LogTests
     <Fact>
     Public Sub AReportOnAChannelIsSavedInTheLogTable()
         NewLogFolder()
-        Dim Main As frmMain = Global.SyveRix.My.MyProject.Forms.frmMain
         Configuration.DataChannel(1).Enabled = True
         Configuration.InBuff(1) = Sentence("$PRAVE,0007,0000,4851.0000,00221.0000,100000,1,8,100,20,12.5,0,-50,30,90,")
         Configuration.ProgramInitialized = True
@@ -38,8 +36,8 @@ Public Class LogTests
     Public Sub TheEventLogFileOpensInTheFileViewer()
         NewLogFolder()
         Configuration.EventLogger.WriteLogEntry("Checked the log viewer")
-        Global.SyveRix.My.MyProject.Forms.frmMain.DisplaySystemEventLogFileToolStripMenuItem.PerformClick()
-        Dim Viewer As FileViewer = Global.SyveRix.My.MyProject.Forms.FileViewer
+        Main.DisplaySystemEventLogFileToolStripMenuItem.PerformClick()
+        Dim Viewer As FileViewer = Forms.FileViewer
 
         Assert.True(Viewer.Visible)
         Assert.Contains("Checked the log viewer", Viewer.RichTextBox1.Text)
@@ -53,7 +51,7 @@ Public Class LogTests
     Public Sub ALogQueryOverATimeRangeAndAnObjectReturnsJustItsRows()
         NewLogFolder({#12/1/2026 9:00:00 AM#, 7, 48.8, 2.3}, {#12/14/2026 10:00:00 AM#, 7, 48.85, 2.35}, {#12/14/2026 10:00:10 AM#, 9, 48.86, 2.3},
                      {#12/14/2026 10:00:20 AM#, 7, 48.86, 2.37}, {#12/15/2026 8:00:00 AM#, 7, 48.9, 2.4})
-        Dim Query As LoadLog = Global.SyveRix.My.MyProject.Forms.LoadLog
+        Dim Query As LoadLog = Forms.LoadLog
         Query.Show()
         Query.Date1.Value = #12/14/2026#
         Query.Date2.Value = #12/14/2026#
@@ -63,7 +61,7 @@ Public Class LogTests
 
         Assert.Equal({2, 4}, From Row As DataRow In DataBases.dtLogQuery.Rows Select CInt(Row("EntryNum")))
         Assert.Equal("Retrieved 2 records from the log.", Query.Stattext.Text)
-        Assert.True(Global.SyveRix.My.MyProject.Forms.LogReplay.Visible)
+        Assert.True(Forms.LogReplay.Visible)
         Query.Command2.PerformClick()
     End Sub
 
@@ -74,7 +72,7 @@ Public Class LogTests
     <Fact>
     Public Sub AnEmptyRangeOrAMissingTableFindsNoRows()
         NewLogFolder({#12/14/2026 10:00:00 AM#, 7, 48.85, 2.35})
-        Dim Query As LoadLog = Global.SyveRix.My.MyProject.Forms.LoadLog
+        Dim Query As LoadLog = Forms.LoadLog
         Query.Show()
         Query.Date1.Value = #12/13/2026#
         Query.Date2.Value = #12/13/2026#
@@ -82,7 +80,7 @@ Public Class LogTests
 
         Assert.Equal(0, DataBases.dtLogQuery.Rows.Count)
         Assert.Equal("Retrieved 0 records from the log.", Query.Stattext.Text)
-        Assert.False(Global.SyveRix.My.MyProject.Forms.LogReplay.Visible)
+        Assert.False(Forms.LogReplay.Visible)
 
         DataBases.ExecuteLogCommand("DROP TABLE Log")
         Query.Date1.Value = #12/14/2026#
@@ -142,15 +140,15 @@ Public Class LogTests
     Public Sub TheLogDatabaseWindowBacksUpPrunesAndCompacts()
         NewLogFolder({Now.AddDays(-30), 7, 48.8, 2.3, New String("x"c, 100000)}, {Now.AddDays(-20), 9, 48.8, 2.3, New String("x"c, 100000)},
                      {Now.AddHours(-1), 7, 48.85, 2.35})
-        Global.SyveRix.My.MyProject.Forms.LogDatabase = Nothing
-        Dim Manager As LogDatabase = Global.SyveRix.My.MyProject.Forms.LogDatabase
+        Forms.LogDatabase = Nothing
+        Dim Manager As LogDatabase = Forms.LogDatabase
         Manager.Show()
         Manager.Button1.PerformClick()
         Dim Backup As String = "Log_" & Now.Year & "_" & Now.Month & "_" & Now.Day
         Assert.True(WaitFor(Function() DataBases.GetRecordCount(Backup) = 3, 90))
 
         Manager.DayCount.Text = "10"
-        Assert.Equal({"Complete.  Removed 2 entries from the Log table."}, Answer("OK", Sub() Manager.Command3.PerformClick()))
+        Assert.Equal({"Complete.  Removed 2 entries from the Log table."}, Answering("OK", Sub() Manager.Command3.PerformClick()))
         Assert.Equal(1, DataBases.GetRecordCount("Log"))
 
         Dim Size As Long = FileLen(Configuration.MyLogFile)
@@ -184,8 +182,8 @@ Public Class LogTests
         For Each Backup As String In {"Log_2026_11_1", "Log_2026_11_2", "Log_2026_11_3"}
             DataBases.CopyLogTable(Backup)
         Next
-        Global.SyveRix.My.MyProject.Forms.LogDatabase = Nothing
-        Dim Manager As LogDatabase = Global.SyveRix.My.MyProject.Forms.LogDatabase
+        Forms.LogDatabase = Nothing
+        Dim Manager As LogDatabase = Forms.LogDatabase
         Manager.Show()
         Raise(Manager, "OnActivated", EventArgs.Empty)
         Dim Items As ListView.ListViewItemCollection = Manager.MyLogList.Items
@@ -197,7 +195,7 @@ Public Class LogTests
         Items(1).Selected = False
         Items(2).Selected = True
         Items(3).Selected = True
-        Dim Boxes As List(Of String) = Answer("Yes", Sub() Choose(Manager.MyLogList, "Delete"))
+        Dim Boxes As List(Of String) = Answering("Yes", Sub() Choose(Manager.MyLogList, "Delete"))
 
         Assert.Equal({"Are you sure you want to delete these tables?"}, Boxes)
         Assert.Equal({"Log", "LogKept"}, From Row As DataRow In DataBases.GetListOfLogTables("Log").Rows Select CStr(Row("TABLE_NAME")))
@@ -212,13 +210,13 @@ Public Class LogTests
     <Fact>
     Public Sub PruningAnEmptyRangeOrAMissingTable()
         NewLogFolder({Now.AddDays(-2), 7, 48.85, 2.35})
-        Global.SyveRix.My.MyProject.Forms.LogDatabase = Nothing
-        Dim Manager As LogDatabase = Global.SyveRix.My.MyProject.Forms.LogDatabase
+        Forms.LogDatabase = Nothing
+        Dim Manager As LogDatabase = Forms.LogDatabase
         Manager.Show()
         Manager.DayCount.Text = "3"
-        Dim Boxes As List(Of String) = Answer("OK", Sub() Manager.Command3.PerformClick())
+        Dim Boxes As List(Of String) = Answering("OK", Sub() Manager.Command3.PerformClick())
         DataBases.ExecuteLogCommand("DROP TABLE Log")
-        Boxes.AddRange(Answer("OK", Sub() Manager.Command3.PerformClick()))
+        Boxes.AddRange(Answering("OK", Sub() Manager.Command3.PerformClick()))
 
         Assert.Equal({"Complete.  Removed 0 entries from the Log table.", "Complete.  Removed -1 entries from the Log table."}, Boxes)
         Manager.Close()
@@ -243,30 +241,18 @@ Public Class LogTests
         Configuration.MyBackupInterval = Configuration.BackupInterval.MANUAL.ToString
         Configuration.MaxLogDays = 0
     End Sub
-End Class
-
-''' <summary>
-''' The log tests' data folder: a fresh one (DataFolder) with the tracked objects Truck 7 and Van 9 and
-''' the log opened as the start opens it, and the log worker of DataBaseProcesses running on it; and
-''' what the tests do as a user and a window manager would.
-''' </summary>
-Module LogFolder
     ''' <summary>
-    ''' Each row is {EntryTime, ID, Latitude, Longitude[, Description]}, an Update report of that object
-    ''' in the Log table.
+    ''' The main window on a fresh data folder with the tracked objects Truck 7 and Van 9 and the log
+    ''' opened as the start opens it, and the log worker running on it. Each row is {EntryTime, ID,
+    ''' Latitude, Longitude[, Description]}, an Update report of that object in the Log table.
     ''' </summary>
-    Public Sub NewLogFolder(ParamArray Rows As Object()())
-        NewDataFolder()
+    Private Shared Sub NewLogFolder(ParamArray Rows As Object()())
+        NewMainWindow()
         Configuration.LogManagementEnabled = True
         Configuration.MyBackupInterval = Configuration.BackupInterval.MANUAL.ToString
         Configuration.MaxLogDays = 0
-        DataBases.load_tracked_objects()
-        DataBases.InitializeSystemTableConnections(Configuration.TheSystemDatabaseFileName)
-        DataBases.LoadSystemTables()
         DataBases.AddNewID(7, "Truck 7")
         DataBases.AddNewID(9, "Van 9")
-        DataBases.InitializeLogConnections(Configuration.MyLogFile)
-        DataBases.LoadTheLog(SQLhandler.SQLLoadRowsString(1))
         For Each Row As Object() In Rows
             Dim Insert As New SyveRix.OleDb.OleDbCommand("INSERT INTO Log (EntryTime, EntryType, ID, Name, Latitude, Longitude, Description) VALUES (?, 'Update', ?, ?, ?, ?, ?)", DataBases.oleLogConn)
             For Each Value As Object In {Row(0), Row(1), If(Row(1) = 7, "Truck 7", "Van 9"), Row(2), Row(3), If(Row.Length > 4, Row(4), "")}
@@ -274,30 +260,17 @@ Module LogFolder
             Next
             Insert.ExecuteNonQuery()
         Next
-        ' The worker runs for the rest of the process, so it must not join xunit's context; one that
-        ' runs already reconnects, to this folder's log.
-        If DataBaseProcesses.BackgroundLOGprocess.IsBusy Then
-            DataBaseProcesses.ForceReconnect = True
-        Else
-            Dim Context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
-            Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
-            DataBaseProcesses.StartSyncThread()
-            Threading.SynchronizationContext.SetSynchronizationContext(Context)
-        End If
-        WaitFor(Function() Not DataBaseProcesses.ForceReconnect And DataBaseProcesses.ConnectedToLogTable)
+        RunTheWorkers()
     End Sub
 
     ''' <summary>
     ''' The replay window on Truck 7's reports, on the shipped map as the start opens it.
     ''' </summary>
-    Public Function NewReplay() As LogReplay
+    Private Shared Function NewReplay() As LogReplay
         NewLogFolder({#12/14/2026 10:00:00 AM#, 7, 48.85, 2.35}, {#12/14/2026 10:00:10 AM#, 9, 48.86, 2.3},
                      {#12/14/2026 10:00:20 AM#, 7, 48.86, 2.37}, {#12/14/2026 10:00:30 AM#, 7, 48.87, 2.39}, {#12/14/2026 10:00:50 AM#, 7, 48.88, 2.41})
-        Configuration.MapDir = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Maps") & "\"
-        Sub1.OpenMapFile("worldmap2.maplib")
-        MapRoutines.CreateLayers(Global.SyveRix.My.MyProject.Forms.frmMain.Map1)
         DataBases.LoadTheLogQuery(" WHERE ID = 7", "Log")
-        Dim Replay As LogReplay = Global.SyveRix.My.MyProject.Forms.LogReplay
+        Dim Replay As LogReplay = Forms.LogReplay
         Replay.Show()
         Replay.BuildUpLogView()
         WaitFor(Function() MapRoutines.FindTrackedObjectArrayIndex(7) >= 0)
@@ -307,71 +280,18 @@ Module LogFolder
     ''' <summary>
     ''' The latitude of Truck 7's icon on the main map.
     ''' </summary>
-    Public Function IconLatitude() As Double
-        Dim Icon As Object = Global.SyveRix.My.MyProject.Forms.frmMain.Map1.GetByID(Configuration.ObjectMapInfo(MapRoutines.FindTrackedObjectArrayIndex(7)).IconID)
-        Return CType(Icon, GpsViewNET.Icon).Position.Latitude
-    End Function
-
-    ''' <summary>
-    ''' Runs the forms' events until Condition holds or Seconds have passed; returns Condition.
-    ''' </summary>
-    Public Function WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 30) As Boolean
-        Dim Limit As Date = Now.AddSeconds(Seconds)
-        Do Until Condition() Or Now > Limit
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Return Condition()
+    Private Shared Function IconLatitude() As Double
+        Return IconOf(7).Position.Latitude
     End Function
 
     ''' <summary>
     ''' An NMEA sentence with its checksum and line end, as a receiver sends it.
     ''' </summary>
-    Public Function Sentence(ByVal Text As String) As String
+    Private Shared Function Sentence(ByVal Text As String) As String
         Dim Sum As Integer = 0
         For Each C As Char In Text.Substring(1)
             Sum = Sum Xor AscW(C)
         Next
         Return Text & "*" & Sum.ToString("X2") & vbCrLf
     End Function
-
-    ''' <summary>
-    ''' Raises a control's event through its protected On... method, as the window system does:
-    ''' Xvfb has no window manager to activate a window, and a label edit ends on a key press.
-    ''' </summary>
-    Public Sub Raise(ByVal Target As Control, ByVal OnEvent As String, ByVal e As EventArgs)
-        Target.GetType.GetMethod(OnEvent, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType}, Nothing).Invoke(Target, {e})
-    End Sub
-
-    ''' <summary>
-    ''' Opens Target's context menu as a right click does (WM_CONTEXTMENU) and clicks the item Text.
-    ''' </summary>
-    Public Sub Choose(ByVal Target As Control, ByVal Text As String)
-        Dim RightClick As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(Target.Handle, &H7B, Target.Handle, New IntPtr(-1))
-        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {RightClick})
-        Dim Menu As ContextMenuStrip = Target.ContextMenuStrip
-        Raise(Menu, "OnItemClicked", New ToolStripItemClickedEventArgs(Menu.Items.OfType(Of ToolStripItem).First(Function(Item) Item.Text = Text)))
-        Menu.Close()
-    End Sub
-
-    ''' <summary>
-    ''' Runs Action, answering each message box it raises with the button Text; returns their texts.
-    ''' </summary>
-    Public Function Answer(ByVal Text As String, ByVal Action As Action) As List(Of String)
-        Dim Boxes As New List(Of String)
-        Dim Answering As New Timer With {.Interval = 200}
-        AddHandler Answering.Tick, Sub()
-                                       For Each Box As Form In New ArrayList(Application.OpenForms)
-                                           If Not Box.IsDisposed AndAlso Box.Visible AndAlso Box.GetType.Name = "MessageBoxForm" Then
-                                               ' Mono's box paints its text itself.
-                                               Boxes.Add(CStr(Box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
-                                               Box.Controls.OfType(Of Button).First(Function(B) B.Text = Text).PerformClick()
-                                           End If
-                                       Next
-                                   End Sub
-        Answering.Start()
-        Action()
-        Answering.Stop()
-        Return Boxes
-    End Function
-End Module
+End Class

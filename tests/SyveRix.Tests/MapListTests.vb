@@ -23,7 +23,7 @@ Public Class MapListTests
                             For i As Integer = 0 To Points.Length - 1 Step 2
                                 ClickMap(Points(i), Points(i + 1))
                             Next
-                            Raise(Main, "Main_KeyDown", Main, New KeyEventArgs(Keys.Enter))
+                            Press(Keys.Enter)
                         End Sub)
         Forms.DrawingTools.Hide()
     End Sub
@@ -34,7 +34,7 @@ Public Class MapListTests
     ''' </summary>
     <Fact>
     Public Sub TheListsShowTheThingsOnTheMapAndSwitchThemOff()
-        NewMapDesk()
+        NewMainWindow()
         Draw(2, "Depot", 40, -100)
         Draw(1, "Yard", 10, 10, 10, 30, -10, 30)
 
@@ -57,7 +57,7 @@ Public Class MapListTests
     ''' </summary>
     <Fact>
     Public Sub CtrlRightClickEditsThePointClicked()
-        NewMapDesk()
+        NewMainWindow()
         Draw(2, "Depot", 40, -100)
         Configuration.DrawingMode = 0
 
@@ -74,7 +74,7 @@ Public Class MapListTests
     ''' </summary>
     <Fact>
     Public Sub AGroupDeletedFromTheListIsSaved()
-        NewMapDesk()
+        NewMainWindow()
         DataBases.ValidateGroupTable()
         DataBases.dtGroups.Rows.Add(Nothing, "Night shift")
         DataBases.SaveGroupTable()
@@ -96,7 +96,7 @@ Public Class MapListTests
     ''' </summary>
     <Fact>
     Public Sub TheRouteListExportsAndDeletesARoute()
-        NewMapDesk()
+        NewMainWindow()
         Draw(3, "Ferry", 50, 0, 52, 3, 54, 6)
         Dim Gpx As String = Configuration.TrackedObjectsPath & "ferry.gpx"
 

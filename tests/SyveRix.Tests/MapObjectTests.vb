@@ -79,22 +79,22 @@ Public Class MapObjectTests
         PutObject(12, "Van 12", 40.0, -100.0)
         LoadObjects()
 
-        GridMenu(Main.ObjectView, 1, "Center")
+        Choose(Main.ObjectView, "Center", 1)
         Assert.Equal(40.0, Main.Map1.Position.Latitude, 4)
         Assert.Equal(-100.0, Main.Map1.Position.Longitude, 4)
 
         Main.ObjectView.ClearSelection()
         Main.ObjectView.Rows(0).Selected = True
-        GridMenu(Main.ObjectView, 0, "Hide on map")
+        Choose(Main.ObjectView, "Hide on map", 0)
         Assert.Null(IconOf(11))
         SaveAsTheTimerDoes()
         Assert.False(CBool(SavedObjects.Rows(0)("Displayed")))
-        GridMenu(Main.ObjectView, 0, "Display on map")
+        Choose(Main.ObjectView, "Display on map", 0)
         Assert.NotNull(IconOf(11))
 
         Main.ObjectView.ClearSelection()
         Main.ObjectView.Rows(1).Selected = True
-        Assert.Equal({"Do you wish to delete these 1 items?"}, Answering("OK", Sub() GridMenu(Main.ObjectView, 1, "Delete")))
+        Assert.Equal({"Do you wish to delete these 1 items?"}, Answering("OK", Sub() Choose(Main.ObjectView, "Delete", 1)))
         Assert.Equal({11}, GridIDs())
         SaveAsTheTimerDoes()
         Assert.Equal(1, SavedObjects.Rows.Count)
@@ -138,7 +138,7 @@ Public Class MapObjectTests
         LoadObjects()
 
         Raise(Main.ObjectView, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 1))
-        Dim Editor As EditObjectData = Global.SyveRix.My.MyProject.Forms.EditObjectData
+        Dim Editor As EditObjectData = Forms.EditObjectData
         Assert.True(Editor.Visible)
         Assert.Equal("12", Editor.IDbox.Text)
         Assert.Equal("Van 12", Editor.ObjectField(1).Text)
@@ -156,11 +156,11 @@ Public Class MapObjectTests
         LoadObjects()
         Main.ObjectView.Rows(0).Selected = True
 
-        Answering("Cancel", Sub() GridMenu(Main.ObjectView, 0, "Delete"))
+        Answering("Cancel", Sub() Choose(Main.ObjectView, "Delete", 0))
         Assert.Equal({11}, GridIDs())
 
         Configuration.TheCurrentProgramUser = New Configuration.ProgramUser With {.UserName = "Viewer"}
-        GridMenu(Main.ObjectView, 0, "Delete")
+        Choose(Main.ObjectView, "Delete", 0)
         Assert.DoesNotContain("Delete", From Item As ToolStripItem In Main.ContextMenuStrip1.Items Select Item.Text)
         Assert.Empty(Answering("OK", Sub() Raise(Main.ObjectView, "OnUserDeletingRow", New DataGridViewRowCancelEventArgs(Main.ObjectView.Rows(0)))))
         Assert.Equal({11}, GridIDs())

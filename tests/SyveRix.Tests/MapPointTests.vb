@@ -6,8 +6,7 @@ Public Class MapPointTests
     ''' A tracked truck at 33.5 N 117.25 W that has just moved, in a fresh data folder.
     ''' </summary>
     Private Function TruckAtWork() As DataRow
-        NewDataFolder()
-        DataBases.load_tracked_objects()
+        NewMainWindow()
         Dim Truck As DataRow = DataBases.AddNewID(7, "Truck 7")
         Truck("Latitude") = 33.5
         Truck("Longitude") = -117.25
@@ -18,12 +17,10 @@ Public Class MapPointTests
     <Fact>
     Public Sub TheExternalMapShowsTheObjects()
         TruckAtWork()
-        OpenShippedMap()
         MapPointItems.MP2010Enabled = True
-        Dim Main As frmMain = Global.SyveRix.My.MyProject.Forms.frmMain
 
         ' The button's handler, as a click on it runs it.
-        GetType(frmMain).GetMethod("ExternalMap_Click_1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {Main.ExternalMap, EventArgs.Empty})
+        Raise(Main, "ExternalMap_Click_1", Main.ExternalMap, EventArgs.Empty)
 
         MapPointItems.MP2010Enabled = False
 
@@ -39,18 +36,12 @@ Public Class MapPointTests
         TruckAtWork()
         Configuration.DBrefreshInterval = 1
         Configuration.ReverseGeocoderToUse = Configuration.ReverseGeodocers.MAPPOINT2010
-        If Not GeoCoder.BackgroundGEOcode.IsBusy Then GeoCoder.StartGEOcodeThread()
+        RunTheWorkers()
 
         ' Until the worker has written the place to the database.
         Dim Place As DataRow = Nothing
-        Dim Waited As Integer = 0
-        Do
-            Threading.Thread.Sleep(500)
-            Waited += 500
-            DataBases.FindDr(Str(7), Place, DataBases.dtLocation)
-        Loop Until (Place IsNot Nothing AndAlso Place.RowState = DataRowState.Unchanged AndAlso Len(Place("Street").ToString) > 0) Or Waited > 60000
+        WaitFor(Function() DataBases.FindDr(Str(7), Place, DataBases.dtLocation) AndAlso Place.RowState = DataRowState.Unchanged AndAlso Len(Place("Street").ToString) > 0, 60)
         Configuration.ReverseGeocoderToUse = Configuration.ReverseGeodocers.NONE
-        GeoCoder.GeoCodeStop()
         DataBases.load_tracked_objects()
         DataBases.FindDr(Str(7), Place, DataBases.dtLocation)
 

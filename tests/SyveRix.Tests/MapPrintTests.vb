@@ -17,10 +17,11 @@ Public Class MapPrintTests
         IO.Directory.CreateDirectory(Folder)
         Dim Before As New List(Of String)(IO.Directory.GetFiles(Folder, "*.pdf"))
         Dim Dialogs As New List(Of String)
-        WhileShown("DialogForm", Sub(Dialog)
-                                     Dialogs.Add(Dialog.Text)
-                                     CType(Dialog.Controls.Cast(Of Control).First(Function(c) c.Text = "OK"), Button).PerformClick()
-                                 End Sub, Sub() Item.PerformClick())
+        Dim Press As New DialogStep("DialogForm", Sub(Dialog)
+                                                      Dialogs.Add(Dialog.Text)
+                                                      Dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                                  End Sub)
+        Answering("OK", AddressOf Item.PerformClick, Press, Press)
         Assert.Equal({"Page Setup", "Print"}, Dialogs)
         Dim Pdf As String = Nothing
         For i As Integer = 1 To 300
@@ -69,11 +70,7 @@ Public Class MapPrintTests
         LoadObjects()
         Dim File As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString & ".jpg")
 
-        WhileShown("DialogForm", Sub(Dialog)
-                                     Dim Name As ComboBox = Dialog.Controls.OfType(Of ComboBox).First(Function(c) c.Text = "")
-                                     Name.Text = File
-                                     CType(Dialog.Controls.Cast(Of Control).First(Function(c) c.Text = "Save"), Button).PerformClick()
-                                 End Sub, Sub() Main.CopyScreenSnapshotToAFileToolStripMenuItem.PerformClick())
+        Answering(File, AddressOf Main.CopyScreenSnapshotToAFileToolStripMenuItem.PerformClick)
 
         Using Shot As New Drawing.Bitmap(File)
             Assert.Equal(Screen.PrimaryScreen.Bounds.Size, Shot.Size)

@@ -64,7 +64,7 @@ Public Class MapViewTests
         Configuration.LastMessage = SyveRix.Sub1.MakePosMessage(Row(11))
         Configuration.LastMessage.Lat = 41.0
         Configuration.LastMessage.Quality = 1
-        Global.SyveRix.My.MyProject.Forms.RadioCommunications.GotNewPositionMessage(Row(11), 1)
+        Forms.RadioCommunications.GotNewPositionMessage(Row(11), 1)
         Assert.Equal(41.0, Center.Latitude, 4)
         JumpTo("Home")
         Assert.False(Configuration.MapFollowSelected)
@@ -122,7 +122,7 @@ Public Class MapViewTests
         LoadObjects()
         Configuration.Metric = True
         Main.MeasureDX.PerformClick()
-        Dim Form As DXForm = Global.SyveRix.My.MyProject.Forms.DXForm
+        Dim Form As DXForm = Forms.DXForm
         Assert.True(Form.Visible)
 
         PressOnMap(MouseButtons.Left, 33.0, -117.0)
@@ -186,13 +186,13 @@ Public Class MapViewTests
         Assert.False(Main.Map1.Layers.GetByName("Range").Enabled)
 
         Press(Keys.F11)
-        Assert.False(Global.SyveRix.My.MyProject.Forms.MessageForm.Visible)
+        Assert.False(Forms.MessageForm.Visible)
         Press(Keys.F11 Or Keys.Control)
-        Assert.True(Global.SyveRix.My.MyProject.Forms.MessageForm.Visible)
-        Global.SyveRix.My.MyProject.Forms.MessageForm.Hide()
+        Assert.True(Forms.MessageForm.Visible)
+        Forms.MessageForm.Hide()
         Press(Keys.F6 Or Keys.Control)
-        Assert.True(Global.SyveRix.My.MyProject.Forms.EventView.Visible)
-        Global.SyveRix.My.MyProject.Forms.EventView.Hide()
+        Assert.True(Forms.EventView.Visible)
+        Forms.EventView.Hide()
         Configuration.TotalMeasured = 1000
         Press(Keys.F12)
         Assert.Equal(0, Configuration.TotalMeasured)
@@ -245,12 +245,12 @@ Public Class MapViewTests
         ZoomedInAtHome()
 
         Main.SYSbutton.PerformClick()
-        Assert.True(Global.SyveRix.My.MyProject.Forms.frmErrorLog.Visible)
-        Assert.Equal(Main.MakeErrorText("", Nothing), Global.SyveRix.My.MyProject.Forms.frmErrorLog.ErrorText.Text)
-        Global.SyveRix.My.MyProject.Forms.frmErrorLog.Hide()
+        Assert.True(Forms.frmErrorLog.Visible)
+        Assert.Equal(Main.MakeErrorText("", Nothing), Forms.frmErrorLog.ErrorText.Text)
+        Forms.frmErrorLog.Hide()
         Main.stCHbutton.PerformClick()
-        Assert.True(Global.SyveRix.My.MyProject.Forms.StatsForm.Visible)
-        Global.SyveRix.My.MyProject.Forms.StatsForm.Hide()
+        Assert.True(Forms.StatsForm.Visible)
+        Forms.StatsForm.Hide()
         Main.GPSbutton.PerformClick()
         Tick()
         Assert.StartsWith("MY GPS Location " & vbLf & "Position", Main.ClickedObject.Text)
@@ -273,8 +273,8 @@ Public Class MapViewTests
         Assert.True(Main.MagicButton3.Visible)
 
         Main.MagicButton3.PerformClick()
-        Assert.True(Global.SyveRix.My.MyProject.Forms.ActiveAlerts.Visible)
-        Global.SyveRix.My.MyProject.Forms.ActiveAlerts.Hide()
+        Assert.True(Forms.ActiveAlerts.Visible)
+        Forms.ActiveAlerts.Hide()
         Main.ClearAllAlerts.PerformClick()
         Tick()
         Assert.False(Main.MagicButton3.Visible)

@@ -14,19 +14,14 @@ Public Class ObjectEditTests
     ''' </summary>
     Private Sub OpenTheEditor()
         Main.EditTrackedObjects.PerformClick()
-        Editor = Global.SyveRix.My.MyProject.Forms.EditObjectData
+        Editor = Forms.EditObjectData
     End Sub
 
     ''' <summary>
     ''' Add, with this text typed into the ID prompt and OK pressed; returns the message boxes.
     ''' </summary>
     Private Function Add(ByVal ID As String) As List(Of String)
-        Dim Boxes As List(Of String) = Nothing
-        WhileShown("SimpleInput", Sub(Prompt)
-                                      CType(Prompt, SimpleInput).InputText.Text = ID
-                                      CType(Prompt, SimpleInput).OKbutton.PerformClick()
-                                  End Sub, Sub() Boxes = Answering("OK", Sub() Editor.AddButton.PerformClick()))
-        Return Boxes
+        Return Answering(ID, AddressOf Editor.AddButton.PerformClick)
     End Function
 
     <Fact>
@@ -76,8 +71,8 @@ Public Class ObjectEditTests
         Main.MouseModeList.SelectedIndex = 1
         Dim Poi As GpsViewNET.Icon = Main.Map1.GetByID(CInt(DataBases.dtFences.Rows(0)("ID")))
 
-        MapEvent("raise_OnObjectDown", MouseButtons.Left, 33.25, -117.75, Poi)
-        MapEvent("raise_OnMouseMove", MouseButtons.Left, 40.0, -100.0)
+        MapEvent("OnObjectDown", MouseButtons.Left, 3S, 33.25, -117.75, Poi)
+        MapEvent("OnMouseMove", MouseButtons.Left, 3S, 40.0, -100.0)
         Raise(Main.Map1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
 
         Assert.Equal(40.0, Poi.Position.Latitude, 4)
@@ -88,16 +83,6 @@ Public Class ObjectEditTests
             Assert.Equal(-100.0, CDbl(Saved.Rows(0)("Position1Lon")), 4)
         End Using
         Main.MouseModeList.SelectedIndex = 0
-    End Sub
-
-    ''' <summary>
-    ''' An event of the map at this position with Ctrl+Shift held, as the map raises it.
-    ''' </summary>
-    Private Sub MapEvent(ByVal Raiser As String, ByVal Button As MouseButtons, ByVal Lat As Double, ByVal Lon As Double, ByVal ParamArray Hit() As Object)
-        Dim P As New GpsToolsNET.Position With {.Latitude = Lat, .Longitude = Lon}
-        Dim Args As New List(Of Object) From {Button, CShort(3), P, Main.Map1.Position2Point(P)}
-        Args.AddRange(Hit)
-        GetType(GpsViewNET.Map).GetMethod(Raiser, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Main.Map1, Args.ToArray)
     End Sub
 
     ''' <summary>
@@ -122,11 +107,7 @@ Public Class ObjectEditTests
         End Using
 
         SaveAsTheTimerDoes()
-        Dim Waited As Integer = 0
-        Do While (DataBaseProcesses.SyncNow Or Not DataBaseProcesses.NewChanges) And Waited < 20000
-            Threading.Thread.Sleep(100)
-            Waited += 100
-        Loop
+        WaitFor(Function() Not DataBaseProcesses.SyncNow And DataBaseProcesses.NewChanges, 20)
         Tick()
         Configuration.MultiUser = False
 
@@ -150,7 +131,7 @@ Public Class ObjectEditTests
         Main.ClearMapAndRedrawToolStripMenuItem.PerformClick()
         Dim Harbour As Integer = CInt(DataBases.dtFences.Rows(0)("ID"))
         Assert.NotNull(Main.Map1.GetByID(Harbour))
-        Dim List As FenceForm = Global.SyveRix.My.MyProject.Forms.FenceForm
+        Dim List As FenceForm = Forms.FenceForm
 
         Main.FenceMenu.PerformClick()
         Assert.Equal(2, List.TableViewer.Rows.Count)

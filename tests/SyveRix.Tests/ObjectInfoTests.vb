@@ -76,7 +76,7 @@ Public Class ObjectInfoTests
         Configuration.LastMessage.Speed = Speed
         Configuration.LastMessage.Quality = 1
         Configuration.LastMessage.Time = Now.ToString
-        Global.SyveRix.My.MyProject.Forms.RadioCommunications.GotNewPositionMessage(dr, 1)
+        Forms.RadioCommunications.GotNewPositionMessage(dr, 1)
     End Sub
 
     <Fact>
@@ -88,7 +88,7 @@ Public Class ObjectInfoTests
         LoadObjects()
         Configuration.Metric = False
         ' A search still running from before would have this one ignored.
-        Do While Global.SyveRix.My.MyProject.Forms.NearbyObjects.IsRunning
+        Do While Forms.NearbyObjects.IsRunning
             Application.DoEvents()
         Loop
 
@@ -103,7 +103,7 @@ Public Class ObjectInfoTests
         Assert.Equal(0.68!, CSng(Main.NearbyVehicles.Rows(0).Cells("Distance").Value), 2)
         Assert.Equal("N", Main.NearbyVehicles.Rows(0).Cells("Heading").Value)
         Assert.Equal("Boat 13", Main.NearbyVehicles.Rows(1).Cells("Name").Value)
-        GridMenu(Main.NearbyVehicles, 1, "Center")
+        Choose(Main.NearbyVehicles, "Center", 1)
         Assert.Equal(34.19, Main.Map1.Position.Latitude, 4)
     End Sub
 
@@ -117,7 +117,7 @@ Public Class ObjectInfoTests
         Main.ListOfTrackedObjectsToolStripMenuItem.PerformClick()
         Dim List As DataGridView = Configuration.MainObjectList.DataGridView
         Raise(List, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, 1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
-        GridMenu(List, 1, "Hide")
+        Choose(List, "Hide", 1)
         Assert.False(CBool(Row(12)("Displayed")))
         Assert.Null(IconOf(12))
         Raise(List, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))

@@ -13,36 +13,28 @@ Imports Xunit
 ''' socket on this machine, on ports 47003-47008.
 ''' </summary>
 Public Class ReceiveTests
-    Implements IClassFixture(Of ProgramStart), IDisposable
+    Implements IDisposable
 
-    Private ReadOnly Answer As New Timer With {.Interval = 200}
+    ''' <summary>Message boxes are answered with OK.</summary>
+    Private ReadOnly User As New Answerer("OK")
     ''' <summary>What ends the devices and peers of a test.</summary>
     Private ReadOnly Cleanup As New List(Of Action)
 
-    Private Shared ReadOnly Property Main As frmMain
-        Get
-            Return Global.SyveRix.My.MyProject.Forms.frmMain
-        End Get
-    End Property
-
     Public Sub New()
-        ' Message boxes are answered with OK.
-        AddHandler Answer.Tick, AddressOf ProgramStart.AnswerBoxes
-        Answer.Start()
-        Assert.Equal(Configuration.LICENSE_INVALID, Configuration.LicenseType)
+        NewMainWindow()
+        Assert.Equal(Configuration.LICENSE_INVALID, Start.LicenseType)
         Configuration.LicenseType = Configuration.LICENSE_UNLIMITED
         CloseTheChannels()
         ' The timers run on the thread that starts them, which is the one that waits below.
-        Main.Timer1.Enabled = False
-        Main.Timer2.Enabled = False
         Main.Timer1.Enabled = True
         Main.Timer2.Enabled = True
     End Sub
 
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Main.Timer1.Enabled = False
         Main.Timer2.Enabled = False
-        Answer.Stop()
+        User.Dispose()
         CloseTheChannels()
         For Each Action As Action In Cleanup
             Action()
@@ -56,40 +48,12 @@ Public Class ReceiveTests
             Configuration.DataChannel(I).Enabled = False
             Configuration.DataChannel(I).MyGPS = False
             Configuration.DataChannel(I).NMEAtracking = False
-            Global.SyveRix.My.MyProject.Forms.Communications.CloseAChannel(I)
+            Forms.Communications.CloseAChannel(I)
             If Configuration.Tasks(I) IsNot Nothing Then Configuration.Tasks(I).ForceStop = True
             Configuration.Tasks(I) = Nothing
             Configuration.InBuff(I) = ""
         Next
     End Sub
-
-    ''' <summary>Lets the program run until Condition holds or Seconds have passed.</summary>
-    Private Shared Function WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 15) As Boolean
-        Dim Limit As Date = Now.AddSeconds(Seconds)
-        Dim Done As Boolean = Condition()
-        Do Until Done Or Now > Limit
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-            Done = Condition()
-        Loop
-        Return Done
-    End Function
-
-    ''' <summary>The row of an object, or Nothing.</summary>
-    Private Shared Function ObjectRow(ByVal ID As Integer) As DataRow
-        Dim Row As DataRow = Nothing
-        Sub1.FindDtObjectByID(ID.ToString, Row)
-        Return Row
-    End Function
-
-    ''' <summary>Where the object's icon stands on the map, or Nothing.</summary>
-    Private Shared Function IconPosition(ByVal ID As Integer) As GpsToolsNET.Position
-        Dim I As Integer = MapRoutines.FindTrackedObjectArrayIndex(ID)
-        If I < 0 Then Return Nothing
-        Dim Icon As GpsViewNET.Icon = TryCast(Main.Map1.GetByID(Configuration.ObjectMapInfo(I).IconID), GpsViewNET.Icon)
-        If Icon Is Nothing Then Return Nothing
-        Return Icon.Position
-    End Function
 
     Private Function NewSerialLine(ByVal Number As Integer) As SerialLine
         Dim Line As New SerialLine(Number)
@@ -163,21 +127,21 @@ Public Class ReceiveTests
             .ServerIP = IPAddress.Loopback.ToString
             .RemotePort = Port
         End With
-        Global.SyveRix.My.MyProject.Forms.Communications.OpenAChannel(Channel)
+        Forms.Communications.OpenAChannel(Channel)
     End Sub
 
     Private Shared Sub OpenSerialChannel(ByVal Channel As Integer, ByVal Line As SerialLine)
         Configuration.DataChannel(Channel).Enabled = True
         Configuration.DataChannel(Channel).Type = Configuration.CHAN_RS232
         Configuration.DataChannel(Channel).ComName = Line.PortName
-        Global.SyveRix.My.MyProject.Forms.Communications.OpenAChannel(Channel)
-        Assert.True(Global.SyveRix.My.MyProject.Forms.Communications.MyPorts(Channel).IsOpen)
+        Forms.Communications.OpenAChannel(Channel)
+        Assert.True(Forms.Communications.MyPorts(Channel).IsOpen)
     End Sub
 
     <Fact>
     Public Sub NmeaOnASerialPortSetUpOnTheCommunicationsFormMovesItsObject()
         Dim Line As SerialLine = NewSerialLine(4701)
-        Dim Form As Communications = Global.SyveRix.My.MyProject.Forms.Communications
+        Dim Form As Communications = Forms.Communications
 
         Main.configIO_Click(Main.configIO, EventArgs.Empty)
         ' Activating the form lists the ports again; without a window manager it is not activated.
@@ -193,11 +157,11 @@ Public Class ReceiveTests
         Assert.True(Form.MyPorts(1).IsOpen)
         Line.Send("$GPGLL,4916.45,N,12311.12,W,225444,A,A*5C" & vbCrLf)
 
-        Assert.True(WaitFor(Function() ObjectRow(9001) IsNot Nothing AndAlso IconPosition(9001) IsNot Nothing))
-        Assert.Equal(49.274167, CDbl(ObjectRow(9001)("Latitude")), 5)
-        Assert.Equal(-123.185333, CDbl(ObjectRow(9001)("Longitude")), 5)
-        Assert.Equal(49.274167, IconPosition(9001).Latitude, 5)
-        Assert.Equal(-123.185333, IconPosition(9001).Longitude, 5)
+        Assert.True(WaitFor(Function() Row(9001) IsNot Nothing AndAlso IconOf(9001) IsNot Nothing))
+        Assert.Equal(49.274167, CDbl(Row(9001)("Latitude")), 5)
+        Assert.Equal(-123.185333, CDbl(Row(9001)("Longitude")), 5)
+        Assert.Equal(49.274167, IconOf(9001).Position.Latitude, 5)
+        Assert.Equal(-123.185333, IconOf(9001).Position.Longitude, 5)
         Assert.Contains("Channel1.ComName=" & Line.PortName, IO.File.ReadAllText(Configuration.RavConfig))
     End Sub
 
@@ -221,11 +185,11 @@ Public Class ReceiveTests
         OpenTCPChannel(3, Configuration.CHAN_TCP, 47003)
         Send(NewDevice(47003), "$PRAVE,0042,0000,4807.0380,-12311.1200,123519,1,08,545,20,12.5,0,-70,35,90,A*2A" & vbCrLf)
 
-        Assert.True(WaitFor(Function() IconPosition(42) IsNot Nothing))
-        Assert.Equal(48.1173, CDbl(ObjectRow(42)("Latitude")), 5)
-        Assert.Equal(-123.185333, CDbl(ObjectRow(42)("Longitude")), 5)
-        Assert.Equal(48.1173, IconPosition(42).Latitude, 5)
-        Assert.Equal(-123.185333, IconPosition(42).Longitude, 5)
+        Assert.True(WaitFor(Function() IconOf(42) IsNot Nothing))
+        Assert.Equal(48.1173, CDbl(Row(42)("Latitude")), 5)
+        Assert.Equal(-123.185333, CDbl(Row(42)("Longitude")), 5)
+        Assert.Equal(48.1173, IconOf(42).Position.Latitude, 5)
+        Assert.Equal(-123.185333, IconOf(42).Position.Longitude, 5)
         Assert.Equal(1, Configuration.DataChannel(3).PRAVEcount)
     End Sub
 
@@ -235,9 +199,9 @@ Public Class ReceiveTests
         OpenTCPChannel(4, Configuration.CHAN_TCP_TALK, 47004)
         Send(Accept(Server), "$PRAVE,0043,0000,5130.0000,-00007.5000,101010,1,07,30,18,12.1,0,-60,10,45,A*18" & vbCrLf)
 
-        Assert.True(WaitFor(Function() IconPosition(43) IsNot Nothing))
-        Assert.Equal(51.5, CDbl(ObjectRow(43)("Latitude")), 5)
-        Assert.Equal(-0.125, IconPosition(43).Longitude, 5)
+        Assert.True(WaitFor(Function() IconOf(43) IsNot Nothing))
+        Assert.Equal(51.5, CDbl(Row(43)("Latitude")), 5)
+        Assert.Equal(-0.125, IconOf(43).Position.Longitude, 5)
     End Sub
 
     <Fact>
@@ -273,14 +237,14 @@ Public Class ReceiveTests
         Assert.True(WaitFor(Function() Configuration.DataChannel(3).Bytecount > 0))
         Assert.Equal("GpsGate", Configuration.DataChannel(3).LastMsg)
         Assert.Equal("", Configuration.InBuff(3))
-        Assert.Null(ObjectRow(49))
+        Assert.Null(Row(49))
     End Sub
 
     <Fact>
     Public Sub TheTerminalShowsWhatArrivesAndSendsWhatIsTyped()
         Dim Line As SerialLine = NewSerialLine(4703)
         OpenSerialChannel(1, Line)
-        Global.SyveRix.My.MyProject.Forms.StatsForm.StartTerminal(1)
+        Forms.StatsForm.StartTerminal(1)
         Line.Send("ATRQ 12" & vbCr)
 
         Assert.True(WaitFor(Function() Configuration.TerminalForm.RichTextBox1.Text.Contains("ATRQ 12")))
@@ -293,7 +257,7 @@ Public Class ReceiveTests
     Public Sub TheMessageFormSendsAndShowsTheRadiosReport()
         Dim Line As SerialLine = NewSerialLine(4704)
         OpenSerialChannel(1, Line)
-        Dim Form As MessageForm = Global.SyveRix.My.MyProject.Forms.MessageForm
+        Dim Form As MessageForm = Forms.MessageForm
         Form.Show()
         Form.MessageText.Text = "Return to base"
         Form.Command2.PerformClick()
@@ -313,7 +277,7 @@ Public Class ReceiveTests
         Dim Line As SerialLine = NewSerialLine(4705)
         OpenSerialChannel(1, Line)
         Main.stCHbutton.PerformClick()
-        Dim Row As DataGridViewRow = Global.SyveRix.My.MyProject.Forms.StatsForm.ChannelGrid.Rows(0)
+        Dim Row As DataGridViewRow = Forms.StatsForm.ChannelGrid.Rows(0)
         Dim Messages As Integer = Configuration.DataChannel(1).Messages
         Line.Send("$GPGLL,4916.45,N,12311.12,W,225445,A,A*5D" & vbCrLf)
         Line.Send("$GPGLL,4916.45,N,12311.12,W,225445,A,A*00" & vbCrLf)
@@ -323,17 +287,17 @@ Public Class ReceiveTests
         Assert.True(WaitFor(Function() CStr(Row.Cells("Dup").Value) = "1"))
         Assert.Equal((Messages + 2) & "/" & Configuration.DataChannel(1).PRAVEcount, Row.Cells("Messages").Value)
         Assert.Equal(" 1", Row.Cells("Errors").Value)
-        Global.SyveRix.My.MyProject.Forms.StatsForm.ResetBut.PerformClick()
+        Forms.StatsForm.ResetBut.PerformClick()
         Assert.True(WaitFor(Function() CStr(Row.Cells("Errors").Value) = " 0" And CStr(Row.Cells("Dup").Value) = "0"))
-        Assert.True(Global.SyveRix.My.MyProject.Forms.Communications.MyPorts(1).IsOpen)
-        Global.SyveRix.My.MyProject.Forms.StatsForm.Hide()
+        Assert.True(Forms.Communications.MyPorts(1).IsOpen)
+        Forms.StatsForm.Hide()
     End Sub
 
     ''' <summary>Input that HandleInput takes from channel 5's buffer, as Timer2 hands it on.</summary>
     Private Shared Sub HandleInput(ByVal Text As String)
         Dim Channel As Short = 5
         Configuration.InBuff(Channel) = Text
-        Global.SyveRix.My.MyProject.Forms.RadioCommunications.HandleInput(Channel)
+        Forms.RadioCommunications.HandleInput(Channel)
     End Sub
 
     <Fact>
@@ -345,8 +309,8 @@ Public Class ReceiveTests
         ' A fix that the receiver marks void, and a report with 45 satellites.
         HandleInput("$GPGLL,4916.45,N,12311.12,W,225444,V,N*44" & vbCr & "$PRAVE,0046,0000,4000.0000,-07400.0000,101012,1,45,30,18,12.1,0,-60,10,45,A*1B" & vbCr)
 
-        Assert.Null(ObjectRow(9005))
-        Assert.Null(ObjectRow(46))
+        Assert.Null(Row(9005))
+        Assert.Null(Row(46))
         Assert.Equal(BadPrave + 1, Configuration.BadPraveMessages)
     End Sub
 
@@ -354,11 +318,11 @@ Public Class ReceiveTests
     Public Sub AnUnknownIDIsAddedOnlyWhenAutoAddIsOn()
         Configuration.AutoAdd = False
         HandleInput("$PRAVE,0047,0000,4000.0000,-07400.0000,101012,1,07,30,18,12.1,0,-60,10,45,A*1C" & vbCr)
-        Assert.Null(ObjectRow(47))
+        Assert.Null(Row(47))
 
         Configuration.AutoAdd = True
         HandleInput("$PRAVE,0047,0000,4000.0000,-07400.0000,101013,1,07,30,18,12.1,0,-60,10,45,A*1D" & vbCr)
-        Assert.Equal("NEW 47", ObjectRow(47)("Name"))
+        Assert.Equal("NEW 47", Row(47)("Name"))
     End Sub
 
     <Fact>
@@ -370,7 +334,7 @@ Public Class ReceiveTests
         Configuration.CheckNMEAChecksum = False
         HandleInput("$PRAVE,0048,0000,4000.0000,-07400.0000,101014,1,07,30,18,12.1,0,-60,10,45,A*00" & vbCr)
         Configuration.CheckNMEAChecksum = True
-        Assert.NotNull(ObjectRow(48))
+        Assert.NotNull(Row(48))
     End Sub
 
     <Fact>
@@ -414,52 +378,10 @@ Friend Class SerialLine
     End Sub
 
     ''' <summary>socat removes its links when it is asked to end.</summary>
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Process.Start("kill", Socat.Id.ToString).WaitForExit()
         Socat.WaitForExit()
         Device.Dispose()
-    End Sub
-End Class
-
-''' <summary>
-''' The program started once for ReceiveTests as the README's start command starts it, on a fresh
-''' data folder, unless a test before them started it. Closing the main window ends the process, so
-''' the window that this started is disposed at the end, and a later test can start the program again.
-''' </summary>
-Public Class ProgramStart
-    Implements IDisposable
-
-    Private ReadOnly Started As Boolean
-
-    Public Sub New()
-        Dim Main As frmMain = Global.SyveRix.My.MyProject.Forms.frmMain
-        If Main.Created Then Return
-        Started = True
-        Configuration.load_defaults()
-        For Each Folder As String In {"Data", "data", "Maps", "Logfiles"}
-            If IO.Directory.Exists(Configuration.UserAppDataDir & Folder) Then IO.Directory.Delete(Configuration.UserAppDataDir & Folder, True)
-        Next
-        For Each Folder As String In {"Data", "Maps"}
-            IO.Directory.CreateDirectory(Configuration.UserAppDataDir & Folder)
-            For Each Source As String In IO.Directory.GetFiles(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Folder))
-                IO.File.Copy(Source, Configuration.UserAppDataDir & Folder & "\" & IO.Path.GetFileName(Source))
-            Next
-        Next
-        Using Answer As New Timer With {.Interval = 200}
-            AddHandler Answer.Tick, AddressOf AnswerBoxes
-            Answer.Start()
-            Main.Show()
-        End Using
-    End Sub
-
-    ''' <summary>Answers the message boxes that are shown with OK.</summary>
-    Public Shared Sub AnswerBoxes(ByVal sender As Object, ByVal e As EventArgs)
-        For Each Box As Form In New ArrayList(Application.OpenForms)
-            If Box.Visible AndAlso Box.GetType.Name = "MessageBoxForm" Then Box.Close()
-        Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Started Then Global.SyveRix.My.MyProject.Forms.frmMain.Dispose()
     End Sub
 End Class

@@ -1,5 +1,4 @@
 Imports System.Diagnostics
-Imports System.Windows.Forms
 
 ''' <summary>
 ''' The receivers of the rule actions, on this machine for one test: Debian's aiosmtpd keeping the
@@ -25,7 +24,7 @@ Friend Class Receivers
         Configuration.EmailPortNum = SmtpPort
         Configuration.EmailDefaultFrom = "syverix@localhost"
         Configuration.EmailDefaultTo = "dispatch@localhost"
-        Global.SyveRix.My.MyProject.Forms.SocialTwitter.TwitterAPIServer = "http://127.0.0.1:" & TwitterPort & "/statuses/update.xml"
+        Forms.SocialTwitter.TwitterAPIServer = "http://127.0.0.1:" & TwitterPort & "/statuses/update.xml"
     End Sub
 
     Private Sub Start(ByVal Arguments As String, ByVal Port As Integer)
@@ -50,26 +49,22 @@ Friend Class Receivers
     End Function
 
     Public Function Mail() As String()
-        Return WaitFor(Function() If(IO.Directory.Exists(Folder & "mail/new"), IO.Directory.GetFiles(Folder & "mail/new").Select(Function(f) IO.File.ReadAllText(f)).ToArray, New String() {}))
+        Return Arrived(Function() If(IO.Directory.Exists(Folder & "mail/new"), IO.Directory.GetFiles(Folder & "mail/new").Select(Function(f) IO.File.ReadAllText(f)).ToArray, New String() {}))
     End Function
 
     Public Function Tweets() As String()
-        Return WaitFor(Function() Lines("tweets"))
-    End Function
-
-    Public Function Lines(ByVal Name As String) As String()
-        Return If(IO.File.Exists(Folder & Name), IO.File.ReadAllLines(Folder & Name), New String() {})
+        Return Lines("tweets")
     End Function
 
     ''' <summary>
-    ''' Waits up to 10 s, running the form's messages, until Found gives something.
+    ''' The lines written to the file Name, once Count of them are there or 10 s have passed.
     ''' </summary>
-    Public Shared Function WaitFor(ByVal Found As Func(Of String())) As String()
-        For i As Integer = 1 To 100
-            Application.DoEvents()
-            If Found().Length > 0 Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+    Public Function Lines(ByVal Name As String, Optional ByVal Count As Integer = 1) As String()
+        Return Arrived(Function() If(IO.File.Exists(Folder & Name), IO.File.ReadAllLines(Folder & Name), New String() {}), Count)
+    End Function
+
+    Private Shared Function Arrived(ByVal Found As Func(Of String()), Optional ByVal Count As Integer = 1) As String()
+        WaitFor(Function() Found().Length >= Count, 10)
         Return Found()
     End Function
 

@@ -8,8 +8,6 @@ Imports Xunit
 ''' reports and alerts, yesterday and today; Truck 7 is in the user group North.
 ''' </summary>
 Public Class ReportTests
-    Private Shared ReadOnly Forms As Global.SyveRix.My.MyProject.MyForms = Global.SyveRix.My.MyProject.Forms
-
     Private Shared Sub Log(Row As DataRow, Time As DateTime, Speed As Integer, Inputs As Integer, Optional EntryType As String = "Update")
         Row("LastUpdateTime") = Time
         Row("Speed") = Speed
@@ -18,15 +16,9 @@ Public Class ReportTests
     End Sub
 
     Private Shared Function OpenReportBuilder() As ReportBuilder
-        Configuration.load_defaults()
-        NewDataFolder()
+        NewMainWindow()
         Configuration.ReportDirectory = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Reports") & "\"
         Configuration.TheUserGroups(1).GroupName = "North"
-        DataBases.load_tracked_objects()
-        DataBases.InitializeSystemTableConnections(Configuration.TheSystemDatabaseFileName)
-        DataBases.LoadSystemTables()
-        DataBases.InitializeLogConnections(Configuration.MyLogFile)
-        DataBases.LoadTheLog(SQLhandler.SQLLoadRowsString(1))
 
         Dim Van As DataRow = DataBases.AddNewID(3, "Van 3")
         Dim Truck As DataRow = DataBases.AddNewID(7, "Truck 7")

@@ -7,14 +7,7 @@ Public Class RuleTests
     ''' The tables as the start loads them, and tracked object 7 at a fix; behind the licence check.
     ''' </summary>
     Friend Shared Function OpenTheRuleTables() As DataRow
-        Configuration.load_defaults()
-        NewDataFolder()
-        Configuration.LoadLanguage()
-        DataBases.load_tracked_objects()
-        DataBases.InitializeSystemTableConnections(Configuration.TheSystemDatabaseFileName)
-        DataBases.LoadSystemTables()
-        DataBases.InitializeLogConnections(Configuration.MyLogFile)
-        DataBases.LoadTheLog(SQLhandler.SQLLoadRowsString(1))
+        NewMainWindow()
         Configuration.LicenseType = Configuration.LICENSE_UNLIMITED
         Dim Truck As DataRow = DataBases.AddNewID(7, "Truck 7")
         Truck("Latitude") = 59.9
@@ -28,7 +21,7 @@ Public Class RuleTests
     ''' A rule added as AlarmForm adds one, for every day, as RuleEditForm saves it.
     ''' </summary>
     Friend Shared Function NewRule(ByVal RuleType As Short, ByVal Logic As String, ByVal Parameter1 As Object) As DataRow
-        Dim Rule As DataRow = DataBases.dtRules.Rows.Find(Global.SyveRix.My.MyProject.Forms.AlarmForm.AddRule())
+        Dim Rule As DataRow = DataBases.dtRules.Rows.Find(Forms.AlarmForm.AddRule())
         Rule("Enabled") = True
         Rule("RuleType") = RuleType
         Rule("ComparisonLogic") = Logic
@@ -199,17 +192,12 @@ Public Class RuleTests
     ''' licence check), where 2 km are about 140 pixels.
     ''' </summary>
     Friend Shared Function OpenTheMapAtTheDepot() As GpsToolsNET.Position
-        Dim Map As GpsViewNET.Map = Global.SyveRix.My.MyProject.Forms.frmMain.Map1
-        Dim Centre As New GpsToolsNET.Position
-        Centre.Latitude = 59.9
-        Centre.Longitude = 10.7
-        Configuration.MapDir = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Maps") & "\"
-        Sub1.OpenMapFile("worldmap2.maplib")
-        MapRoutines.CreateLayers(Map)
+        Dim Map As GpsViewNET.Map = Main.Map1
+        Dim Centre As GpsToolsNET.Position = At(59.9, 10.7)
         MapRoutines.CenterMapOnPosition(Centre)
         MapRoutines.NewZoomVal(200000)
         ' The map's drawing thread takes up the new view; what is drawn next is drawn on it.
-        Receivers.WaitFor(Function() If(Math.Abs(Map.Position2Point(LatLonCalculations.MovePosition(Centre, 2000, 90)).X - Map.Position2Point(Centre).X) > 100, {"zoomed"}, New String() {}))
+        WaitFor(Function() Math.Abs(Map.Position2Point(LatLonCalculations.MovePosition(Centre, 2000, 90)).X - Map.Position2Point(Centre).X) > 100, 10)
         Return Centre
     End Function
 
@@ -365,7 +353,7 @@ Public Class RuleTests
             Assert.Equal(1, LogEntries("AlertSet").Length)
             Dim Popup As AlertForm = Application.OpenForms.OfType(Of AlertForm).Single
             Assert.Equal("Truck 7", Popup.ViolatorName.Text)
-            Assert.Equal({"silent"}, Receivers.WaitFor(Function() Receiving.Lines("shell2")))
+            Assert.Equal({"silent"}, Receiving.Lines("shell2"))
             Popup.Hide()
             Truck("LastUpdateTime") = Now
             Assert.False(Raised(Truck, Rule))
@@ -384,7 +372,7 @@ Public Class RuleTests
             Rule("SoundFile") = "alarm.wav"
             Configuration.WavDir = Receiving.Folder
             IO.File.WriteAllBytes(Receiving.Folder & "alarm.wav", New Byte(43) {})
-            Global.SyveRix.My.MyProject.Forms.frmMain.MySounds = New SoundProccessing
+            Main.MySounds = New SoundProccessing
             Rule("SendEmail") = True
             Rule("EmailAddress") = "fleet@localhost"
             Rule("RuleAction") = "Twitter"
@@ -400,10 +388,9 @@ Public Class RuleTests
             Dim Popup As AlertForm = Application.OpenForms.OfType(Of AlertForm).Single
             Assert.True(Popup.Visible)
             Assert.Equal("7", Popup.ViolatorID.Text)
-            Assert.Equal({"speeding"}, Receivers.WaitFor(Function() Receiving.Lines("shell1")))
-            Receivers.WaitFor(Function() If(Global.SyveRix.My.MyProject.Forms.frmMain.MySounds.Busy, New String() {}, {"played"}))
-            Assert.False(Global.SyveRix.My.MyProject.Forms.frmMain.MySounds.Busy)
-            Assert.Equal(Receiving.Folder & "alarm.wav", Global.SyveRix.My.MyProject.Forms.frmMain.MySounds.WavFileName)
+            Assert.Equal({"speeding"}, Receiving.Lines("shell1"))
+            Assert.True(WaitFor(Function() Not Main.MySounds.Busy, 10))
+            Assert.Equal(Receiving.Folder & "alarm.wav", Main.MySounds.WavFileName)
             Dim Mail As String = Receiving.Mail.Single
             Assert.Contains("To: fleet@localhost", Mail)
             Assert.Contains("Rule Name: " & Rule("Rule_Name"), Mail)
@@ -412,37 +399,5 @@ Public Class RuleTests
             Assert.Contains("(Truck 7) {" & Rule("Rule_Name") & "}", Tweet)
             Popup.Hide()
         End Using
-    End Sub
-End Class
-
-''' <summary>
-''' Answers the message boxes that come up with the button of this text, until disposed.
-''' </summary>
-Friend Class MessageBoxAnswer
-    Implements IDisposable
-
-    Private ReadOnly Answer As New Timer With {.Interval = 200}
-    Public ReadOnly Boxes As New List(Of Form)
-
-    Public Sub New(ByVal ButtonText As String)
-        AddHandler Answer.Tick, Sub()
-                                    For Each Box As Form In New ArrayList(Application.OpenForms)
-                                        If Box.Visible AndAlso Box.GetType.Name = "MessageBoxForm" Then
-                                            Boxes.Add(Box)
-                                            For Each Pressed As Button In Box.Controls.OfType(Of Button)().Where(Function(b) b.Text.Replace("&", "") = ButtonText)
-                                                Pressed.PerformClick()
-                                            Next
-                                        End If
-                                    Next
-                                End Sub
-        Answer.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Answer.Dispose()
-        ' A box left to the finalizers would lay out its owner after the fonts are gone.
-        For Each Box As Form In Boxes
-            Box.Dispose()
-        Next
     End Sub
 End Class

@@ -7,11 +7,9 @@ Public Class SettingsTests
     ''' File > Program Properties on a fresh data folder with the map open, as the program shows it.
     ''' </summary>
     Private Function OpenProperties() As ConfigForm
-        Configuration.load_defaults()
-        NewDataFolder()
-        OpenShippedMap()
-        Assert.Equal(0, BoxesAnswering(Sub() Global.SyveRix.My.MyProject.Forms.frmMain.PropertiesMenu_Click(Nothing, Nothing)))
-        Return Global.SyveRix.My.MyProject.Forms.ConfigForm
+        NewMainWindow()
+        Assert.Empty(Answering("OK", Sub() Main.PropertiesMenu_Click(Nothing, Nothing)))
+        Return Forms.ConfigForm
     End Function
 
     Private Function UsersTab() As ConfigForm
@@ -21,12 +19,12 @@ Public Class SettingsTests
     End Function
 
     Private Function NewUser(ByVal Name As String, ByVal Password As String) As DialogStep
-        Return Answer("UserLoginForm1", Sub(Window As Form)
-                                            Dim Form1 As UserLoginForm1 = DirectCast(Window, UserLoginForm1)
-                                            Form1.UsernameTextBox.Text = Name
-                                            Form1.PasswordTextBox.Text = Password
-                                            Form1.OK.PerformClick()
-                                        End Sub)
+        Return New DialogStep("UserLoginForm1", Sub(Window As Form)
+                                                    Dim Form1 As UserLoginForm1 = DirectCast(Window, UserLoginForm1)
+                                                    Form1.UsernameTextBox.Text = Name
+                                                    Form1.PasswordTextBox.Text = Password
+                                                    Form1.OK.PerformClick()
+                                                End Sub)
     End Function
 
     <Fact>
@@ -36,7 +34,7 @@ Public Class SettingsTests
         Properties.DotDX.Text = "12.5"
         Properties.ShellProgram2.Text = "lights.sh"
 
-        Assert.Equal(0, BoxesAnswering(AddressOf Properties.SaveExitButton.PerformClick))
+        Assert.Empty(Answering("OK", AddressOf Properties.SaveExitButton.PerformClick))
         Configuration.SpeedLimitFilter = 60
         Configuration.Dot_distance = 1000
         Configuration.ShellPrograms(2) = ""
@@ -53,7 +51,7 @@ Public Class SettingsTests
     Public Sub ANewUserIsSavedWithItsPassword()
         Dim Properties As ConfigForm = UsersTab()
 
-        Assert.Equal(0, BoxesAnswering(AddressOf Properties.Button4.PerformClick, NewUser("Dispatch", "pw")))
+        Assert.Empty(Answering("OK", AddressOf Properties.Button4.PerformClick, NewUser("Dispatch", "pw")))
         Properties.SaveExitButton.PerformClick()
         Configuration.TheUser(2).UserName = " "
         Assert.True(ConfigurationModule1.LoadConfig(Configuration.RavConfig))
@@ -68,10 +66,62 @@ Public Class SettingsTests
     Public Sub ADuplicateUserNameIsRefused()
         Dim Properties As ConfigForm = UsersTab()
 
-        Assert.Equal(1, BoxesAnswering(AddressOf Properties.Button4.PerformClick, NewUser(" admin", "pw")))
+        Assert.Single(Answering("OK", AddressOf Properties.Button4.PerformClick, NewUser(" admin", "pw")))
 
         Assert.Equal(1, Properties.ProgramUserListBox.Items.Count)
         Assert.Equal("Admin", Configuration.TheUser(1).UserPassword)
         Assert.Equal(" ", Configuration.TheUser(2).UserName)
+    End Sub
+
+    ''' <summary>
+    ''' The e-mail settings' test sends a mail that reaches the mail server.
+    ''' </summary>
+    <Fact>
+    Public Sub TheTestEmailReachesTheMailServer()
+        Dim Settings As ConfigForm = OpenProperties()
+        Using Receiving As New Receivers
+            Settings.ConfigTab.SelectedTab = Settings.FileNetTab
+            Settings.EmailingEnabledCheck.Checked = True
+            Settings.EmailServerBox.Text = "127.0.0.1"
+            Settings.EmailPortBox.Text = Receivers.SmtpPort.ToString
+            Settings.EmailSendToBox.Text = "dispatch@localhost"
+            Settings.FromAddressBox.Text = "syverix@localhost"
+
+            ' On the program's own thread, where SendCompleted comes back.
+            Dim Context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+            Settings.TestEmailButton.PerformClick()
+
+            Dim Mail As String = Receiving.Mail.Single
+            Assert.Contains("Subject: Test Email from GaldaVik PC", Mail)
+            Assert.Contains("To: dispatch@localhost", Mail)
+            WaitFor(Function() Settings.TestEmailStatus.Text = "Success!", 10)
+            Threading.SynchronizationContext.SetSynchronizationContext(Context)
+            Assert.Equal("Success!", Settings.TestEmailStatus.Text)
+            Settings.Hide()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The programs that rules start are tried out with their Test buttons, and kept.
+    ''' </summary>
+    <Fact>
+    Public Sub TheShellProgramsAreTestedAndKeptForTheRules()
+        Dim Settings As ConfigForm = OpenProperties()
+        Using Receiving As New Receivers
+            Settings.ConfigTab.SelectedTab = Settings._ConfigTab_TabPage2
+            Settings.ShellProgram1.Text = Receiving.Command("programs", "first")
+            Settings.ShellProgram2.Text = Receiving.Command("programs", "second")
+
+            Assert.Equal(2, Answering("OK", Sub()
+                                                Settings.ShellTest_1.PerformClick()
+                                                Settings.ShellTest_2.PerformClick()
+                                            End Sub).Count)
+            Assert.Equal(2, Receiving.Lines("programs", 2).Length)
+
+            Answering("OK", AddressOf Settings.SaveExitButton.PerformClick)
+            Assert.Equal(Settings.ShellProgram1.Text, Configuration.ShellPrograms(1))
+            Assert.Equal(Settings.ShellProgram2.Text, Configuration.ShellPrograms(2))
+        End Using
     End Sub
 End Class

@@ -8,7 +8,7 @@ Public Class ShapeFileTests
     ''' </summary>
     <Fact>
     Public Sub AShapeFileLoadsOnTheMapAndIsRemoved()
-        NewMapDesk()
+        NewMainWindow()
         Forms.ConfigForm.Show()
         Forms.ConfigForm.Hide()
         Dim Shp As String = Configuration.TrackedObjectsPath & "australia.shp"
