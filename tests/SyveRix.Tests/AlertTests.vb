@@ -17,8 +17,6 @@ Public Class AlertTests
         RuleProcesses.CheckRules(Truck)
         Truck("Voltage") = 12.6
         RuleProcesses.CheckRules(Truck)
-        ' The list binds the alert table when it first loads.
-        Forms.ActiveAlerts = Nothing
         Dim Alerts As ActiveAlerts = Forms.ActiveAlerts
         ' Shown and activated, as the Alerts button and the window manager do.
         Alerts.Show()

@@ -140,7 +140,6 @@ Public Class LogTests
     Public Sub TheLogDatabaseWindowBacksUpPrunesAndCompacts()
         NewLogFolder({Now.AddDays(-30), 7, 48.8, 2.3, New String("x"c, 100000)}, {Now.AddDays(-20), 9, 48.8, 2.3, New String("x"c, 100000)},
                      {Now.AddHours(-1), 7, 48.85, 2.35})
-        Forms.LogDatabase = Nothing
         Dim Manager As LogDatabase = Forms.LogDatabase
         Manager.Show()
         Manager.Button1.PerformClick()
@@ -182,7 +181,6 @@ Public Class LogTests
         For Each Backup As String In {"Log_2026_11_1", "Log_2026_11_2", "Log_2026_11_3"}
             DataBases.CopyLogTable(Backup)
         Next
-        Forms.LogDatabase = Nothing
         Dim Manager As LogDatabase = Forms.LogDatabase
         Manager.Show()
         Raise(Manager, "OnActivated", EventArgs.Empty)
@@ -210,7 +208,6 @@ Public Class LogTests
     <Fact>
     Public Sub PruningAnEmptyRangeOrAMissingTable()
         NewLogFolder({Now.AddDays(-2), 7, 48.85, 2.35})
-        Forms.LogDatabase = Nothing
         Dim Manager As LogDatabase = Forms.LogDatabase
         Manager.Show()
         Manager.DayCount.Text = "3"

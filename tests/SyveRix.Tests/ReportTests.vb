@@ -36,7 +36,6 @@ Public Class ReportTests
             Adapter.Update(DataBases.dtLog)
         End Using
 
-        Forms.ReportBuilder = Nothing
         Forms.ReportBuilder.Show()
         Return Forms.ReportBuilder
     End Function

@@ -99,6 +99,14 @@ Module TheProgram
         For Each Window As Form In Application.OpenForms.Cast(Of Form).ToList
             If Window IsNot Main Then Window.Hide()
         Next
+        ' Windows that keep what they first loaded and the choices made in them are made anew, as
+        ' the start leaves them unmade; the drawing tools with the map's icons, below.
+        Forms.ActiveAlerts = Nothing
+        DataBases.Bindingsource7 = New BindingSource
+        Forms.DBAdminForm = Nothing
+        Forms.DrawingTools = Nothing
+        Forms.LogDatabase = Nothing
+        Forms.ReportBuilder = Nothing
         Main.Timer1.Enabled = False
         Main.Timer2.Enabled = False
         Configuration.load_defaults()
@@ -124,6 +132,7 @@ Module TheProgram
         Main.ZoomCombo.SelectedIndex = Main.ZoomCombo.FindString(CStr(Configuration.CurrentZoomValue))
         MapRoutines.NewZoomVal(Configuration.CurrentZoomValue)
         Configuration.CurrentObjectShown = 0
+        Configuration.CurrentObjectFilter = ""
     End Sub
 
     ''' <summary>
