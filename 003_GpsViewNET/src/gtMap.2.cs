@@ -160,16 +160,7 @@ internal partial class gtMap
     double e, n;
     m_to_position(point.GetDoubleX(), point.GetDoubleY(), &e, &n);
     gtPosition pos = m_template.Copy();
-    if (m_template.GetGrid() != 0)
-    {
-      pos.SetEasting(e);
-      pos.SetNorthing(n);
-    }
-    else
-    {
-      pos.SetLongitudeDecDeg(e);
-      pos.SetLatitudeDecDeg(n);
-    }
+    pos.SetCoordinates(e, n);
     return pos;
   }
 
@@ -263,16 +254,7 @@ internal partial class gtMap
     for (int i = 0; i < 3; i++)
     {
       positions[i] = m_template.Copy();
-      if (grid != 0)
-      {
-        positions[i].SetEasting(refs[4 * i]);
-        positions[i].SetNorthing(refs[4 * i + 1]);
-      }
-      else
-      {
-        positions[i].SetLongitudeDecDeg(refs[4 * i]);
-        positions[i].SetLatitudeDecDeg(refs[4 * i + 1]);
-      }
+      positions[i].SetCoordinates(refs[4 * i], refs[4 * i + 1]);
       points[i] = new gtPoint(refs[4 * i + 2], refs[4 * i + 3]);
     }
     if (projection == 1)

@@ -526,16 +526,7 @@ namespace GpsViewNET
             for (int i = 0; i < 8; i += 2)
             {
                 gtPosition pCorner = pTemplate.Copy();
-                if (pTemplate.GetGrid() != 0)
-                {
-                    pCorner.SetEasting(corners[i]);
-                    pCorner.SetNorthing(corners[i + 1]);
-                }
-                else
-                {
-                    pCorner.SetLongitudeDecDeg(corners[i]);
-                    pCorner.SetLatitudeDecDeg(corners[i + 1]);
-                }
+                pCorner.SetCoordinates(corners[i], corners[i + 1]);
                 gtPoint pPoint = m_map.ToPoint(pCorner);
                 if (pPoint == null)
                 {

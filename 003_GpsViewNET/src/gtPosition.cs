@@ -544,6 +544,24 @@ namespace GpsViewNET
 		}
 
 		/// <summary>
+		/// Sets easting and northing when the position has a grid, else longitude and latitude in
+		/// decimal degrees.
+		/// </summary>
+		public void SetCoordinates(double x, double y)
+		{
+			if (GetGrid() != 0)
+			{
+				SetEasting(x);
+				SetNorthing(y);
+			}
+			else
+			{
+				SetLongitudeDecDeg(x);
+				SetLatitudeDecDeg(y);
+			}
+		}
+
+		/// <summary>
 		/// Sets Zone
 		/// </summary>
 		/// <param name="zone_str">Zone to set</param>

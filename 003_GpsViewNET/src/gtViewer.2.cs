@@ -136,20 +136,8 @@ namespace GpsViewNET
         {
             gtPosition pUpperLeft = template != null ? template.Copy() : new gtPosition(true);
             gtPosition pLowerRight = pUpperLeft.Copy();
-            if (pUpperLeft.GetGrid() != 0)
-            {
-                pUpperLeft.SetEasting(minX);
-                pUpperLeft.SetNorthing(maxY);
-                pLowerRight.SetEasting(maxX);
-                pLowerRight.SetNorthing(minY);
-            }
-            else
-            {
-                pUpperLeft.SetLongitudeDecDeg(minX);
-                pUpperLeft.SetLatitudeDecDeg(maxY);
-                pLowerRight.SetLongitudeDecDeg(maxX);
-                pLowerRight.SetLatitudeDecDeg(minY);
-            }
+            pUpperLeft.SetCoordinates(minX, maxY);
+            pLowerRight.SetCoordinates(maxX, minY);
             SetZoomByBoundingBox(pUpperLeft, pLowerRight);
         }
 
