@@ -36,25 +36,30 @@ namespace GpsViewNET
         }
 
         /// <summary>
-        /// Reads a bitmap stored as its header, palette and rows at the file's position.
+        /// Reads a bitmap stored as its header, palette and rows at pos of the file; the file is
+        /// locked meanwhile, as the maps and icons of a library share it.
         /// </summary>
-        public unsafe void Read(gtEncryptedFile file)
+        public unsafe void Read(gtEncryptedFile file, int pos)
         {
             if (m_err_num != 0) m_clear_err0();
-            BITMAPINFOHEADER header;
-            file.Read(&header, 40);
-            if (m_copy_err(file) != 0)
-                return;
-            if (header.biSize != 40 || header.biWidth <= 0 || header.biHeight <= 0 || (header.biBitCount != 4 && header.biBitCount != 8 && header.biBitCount != 24))
+            lock (file)
             {
-                m_set_err(GT_ERR_FORMAT, "unsupported bitmap");
-                return;
+                file.Seek(pos, CONSTANTS.FILE_BEGIN);
+                BITMAPINFOHEADER header;
+                file.Read(&header, 40);
+                if (m_copy_err(file) != 0)
+                    return;
+                if (header.biSize != 40 || header.biWidth <= 0 || header.biHeight <= 0 || (header.biBitCount != 4 && header.biBitCount != 8 && header.biBitCount != 24))
+                {
+                    m_set_err(GT_ERR_FORMAT, "unsupported bitmap");
+                    return;
+                }
+                Create(header.biWidth, header.biHeight, header.biBitCount);
+                ((BITMAPINFOHEADER*)m_pDIB)->biClrUsed = header.biClrUsed;
+                int rest = header.biClrUsed * 4 + m_width_bytes * header.biHeight;
+                if (file.Read(m_pDIB + 40, rest) != rest)
+                    m_set_err(GT_ERR_FORMAT, "bitmap cut short");
             }
-            Create(header.biWidth, header.biHeight, header.biBitCount);
-            ((BITMAPINFOHEADER*)m_pDIB)->biClrUsed = header.biClrUsed;
-            int rest = header.biClrUsed * 4 + m_width_bytes * header.biHeight;
-            if (file.Read(m_pDIB + 40, rest) != rest)
-                m_set_err(GT_ERR_FORMAT, "bitmap cut short");
         }
 
         /// <summary>

@@ -68,13 +68,8 @@ public gtBitmap GetBitmap()
 	}
 	if (this.m_bitmap == null && this.m_file != null)
 	{
-		gtEncryptedFile file = (gtEncryptedFile)this.m_file;
 		gtBitmap bitmap = new gtBitmap();
-		lock (file)
-		{
-			file.Seek(this.m_file_pos, CONSTANTS.FILE_BEGIN);
-			bitmap.Read(file);
-		}
+		bitmap.Read((gtEncryptedFile)this.m_file, this.m_file_pos);
 		if (this.m_copy_err(bitmap) != 0)
 		{
 			return null;

@@ -268,13 +268,8 @@ internal partial class gtMap
   {
     if (m_bitmap == null && m_file != null)
     {
-      gtEncryptedFile file = (gtEncryptedFile)m_file;
       gtBitmap bitmap = new gtBitmap();
-      lock (file)
-      {
-        file.Seek(m_file_pos, CONSTANTS.FILE_BEGIN);
-        bitmap.Read(file);
-      }
+      bitmap.Read((gtEncryptedFile)m_file, m_file_pos);
       if (m_copy_err(bitmap) != 0)
         return null;
       m_bitmap = bitmap;
