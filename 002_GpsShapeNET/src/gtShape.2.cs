@@ -355,11 +355,7 @@ namespace GpsShapeNET
 			}
 			m_pPartList=null;
 			m_pPartDBManager=null;
-			m_pFixedDB=(byte*)Module1.@new((uint)(PartCount*m_part_size));
-			for(int i=0; i<PartCount; i++) {
-				((gtPartInfo*)m_pFixedDB)[i]=new gtPartInfo();
-			}
-			m_iFixedPartCount=PartCount;
+			m_pFixedDB=m_new_fixed_block(new int[PartCount]);
 			m_bFixedShape=true;
 			m_bIsPartOK=false;
 			m_select_part(0);
@@ -440,7 +436,6 @@ namespace GpsShapeNET
 					m_pPartList=null;
 					m_pPartDBManager=null;
 					m_pFixedDB=block;
-					m_iFixedPartCount=parts.Length;
 					m_iFixedNodeCount=m_iTotalNodeCount;
 					m_bFixedShape=true;
 				} else {
