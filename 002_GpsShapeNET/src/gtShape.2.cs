@@ -320,11 +320,7 @@ namespace GpsShapeNET
 			m_iFixedPartCount=0;
 			m_iFixedNodeCount=0;
 			m_pCurrentPart=null;
-			if(m_pPartList!=null && !System.Environment.HasShutdownStarted && m_pPartList.ReleaseObject()==0) {
-				m_pPartList.oi();
-			}
-			m_pPartList=null;
-			m_pPartDBManager=null;
+			m_free_parts();
 			m_bDBInitiated=false;
 			m_init_db();
 			m_iTotalNodeCount=0;
@@ -350,11 +346,7 @@ namespace GpsShapeNET
 				return;
 			}
 			ClearShape();
-			if(m_pPartList!=null && !System.Environment.HasShutdownStarted && m_pPartList.ReleaseObject()==0) {
-				m_pPartList.oi();
-			}
-			m_pPartList=null;
-			m_pPartDBManager=null;
+			m_free_parts();
 			m_pFixedDB=m_new_fixed_block(new int[PartCount]);
 			m_bFixedShape=true;
 			m_bIsPartOK=false;
@@ -430,11 +422,7 @@ namespace GpsShapeNET
 							Buffer.MemoryCopy(src, m_fixed_node(block, p, 0), parts[p].Length*8, parts[p].Length*8);
 						}
 					}
-					if(m_pPartList!=null && !System.Environment.HasShutdownStarted && m_pPartList.ReleaseObject()==0) {
-						m_pPartList.oi();
-					}
-					m_pPartList=null;
-					m_pPartDBManager=null;
+					m_free_parts();
 					m_pFixedDB=block;
 					m_iFixedNodeCount=m_iTotalNodeCount;
 					m_bFixedShape=true;
@@ -1022,6 +1010,15 @@ namespace GpsShapeNET
 			}
 			m_iFixedPartCount=counts.Length;
 			return block;
+		}
+
+		private void m_free_parts ()
+		{
+			if(m_pPartList!=null && !System.Environment.HasShutdownStarted && m_pPartList.ReleaseObject()==0) {
+				m_pPartList.oi();
+			}
+			m_pPartList=null;
+			m_pPartDBManager=null;
 		}
 
 		private unsafe void m_free_fixed ()
