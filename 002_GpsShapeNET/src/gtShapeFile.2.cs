@@ -407,7 +407,7 @@ namespace GpsShapeNET
 					break;
 			}
 			// z and m follow the points, each array (but a point's) after its range
-			bool z = type == 11 || type == 13 || type == 15 || type == 18 || type == 31;
+			bool z = m_has_z(type);
 			int range = xyAt == 4 ? 0 : 16;
 			int zAt = z ? xyAt + 16 * points + range : -1;
 			int mAt = z ? zAt + 8 * points + range : (type > 20 ? xyAt + 16 * points + range : -1);
@@ -466,7 +466,7 @@ namespace GpsShapeNET
 			shape.SetPartIndex(partIndex);
 			shape.SetNodeIndex(nodeIndex);
 			bool point = type == 1 || type == 11 || type == 21;
-			bool z = type == 11 || type == 13 || type == 15 || type == 18 || type == 31;
+			bool z = m_has_z(type);
 			bool m = z || type > 20;
 			if(point)
 			{
@@ -557,7 +557,7 @@ namespace GpsShapeNET
 			m_iShapeFileType = BytesToInt(head + idx, 1, &idx);
 			double* box = (double*)(head + 36);
 			m_set_boundingbox(box[0], box[2], box[1], box[3], box[4], box[5], box[6], box[7]);
-			m_bZType = m_iShapeFileType == 11 || m_iShapeFileType == 13 || m_iShapeFileType == 15 || m_iShapeFileType == 18 || m_iShapeFileType == 31;
+			m_bZType = m_has_z(m_iShapeFileType);
 			m_bMType = m_bZType || m_iShapeFileType > 20;
 			idx = 24;
 			if(m_pIndexFile.Read(head, 100) != 100)
@@ -634,6 +634,12 @@ namespace GpsShapeNET
 			m_pMainFile.Seek(position, 0);
 			SetCache(cache);
 			cache.ReleaseObject();
+		}
+
+		// whether records of the shape type hold z values (and then m values too)
+		private static bool m_has_z(int type)
+		{
+			return type == 11 || type == 13 || type == 15 || type == 18 || type == 31;
 		}
 
 		private bool m_check_open()
