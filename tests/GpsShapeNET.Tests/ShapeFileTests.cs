@@ -5,6 +5,7 @@ using GpsShapeNET;
 using GpsToolsNET;
 using GpsViewNET;
 using Xunit;
+using static GpsShapeNET.Tests.ShapeTests;
 
 namespace GpsShapeNET.Tests
 {
@@ -23,18 +24,6 @@ namespace GpsShapeNET.Tests
             var pos = new Position { Grid = Grid.gtUTM, Zone = "33N" };
             if (easting != 0) { pos.Easting = easting; pos.Northing = northing; }
             return pos;
-        }
-
-        // a clockwise square of side size, from (x, y)
-        private static Shape Square(double x, double y, double size)
-        {
-            var shape = new Shape();
-            shape.AddNode(x, y, 0, 0);
-            shape.AddNode(x, y + size, 0, 0);
-            shape.AddNode(x + size, y + size, 0, 0);
-            shape.AddNode(x + size, y, 0, 0);
-            shape.AddNode(x, y, 0, 0);
-            return shape;
         }
 
         // the attribute table of the source file: NAME C10, AREA N12.2, OK L1, DAY D8, two records

@@ -9,7 +9,7 @@ namespace GpsShapeNET.Tests
     {
         private static Position LatLon(double lat, double lon) => new Position { Latitude = lat, Longitude = lon };
 
-        private static Shape Square(double x, double y, double size, bool clockwise = true)
+        internal static Shape Square(double x, double y, double size, bool clockwise = true)
         {
             var shape = new Shape();
             AddRing(shape, x, y, size, clockwise);
