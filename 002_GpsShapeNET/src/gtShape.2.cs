@@ -56,13 +56,8 @@ namespace GpsShapeNET
 				return;
 			}
 			bool recalc=false;
-			if(m_iTotalNodeCount==1) {
-				m_set_bounding_box(x, x, y, y, z, z, m, m);
-				m_dNodeCoordX=x;
-				m_dNodeCoordY=y;
-				m_dNodeCoordZ=z;
-				m_dNodeCoordM=m;
-			} else if(m_bNewNode) {
+			// a lone node is its own box, which m_need_recalc_bounding sets
+			if(m_bNewNode && m_iTotalNodeCount>1) {
 				// the new node's old values are a copy of a node that is still there
 				m_extend_bounding(ref m_dNodeCoordX, ref m_dMinX, ref m_dMaxX, x);
 				m_extend_bounding(ref m_dNodeCoordY, ref m_dMinY, ref m_dMaxY, y);
