@@ -87,7 +87,7 @@ namespace GpsShapeNET
 			gtPosition pos=null;
 			if(m_pTemplatePosition!=null) {
 				pos=m_pTemplatePosition.Copy();
-				m_set_position(pos, m_dNodeCoordX, m_dNodeCoordY);
+				pos.SetCoordinates(m_dNodeCoordX, m_dNodeCoordY);
 				pos.SetAltitude(m_dNodeCoordZ, 0);
 				m_copy_err(pos);
 			}
@@ -517,7 +517,7 @@ namespace GpsShapeNET
 					for(int i=0; i<count && m_err_num==0; i++) {
 						m_get_node(i, rec);
 						gtPosition pos=m_pTemplatePosition.Copy();
-						m_set_position(pos, rec[0], rec[1]);
+						pos.SetCoordinates(rec[0], rec[1]);
 						if(toGrid) {
 							pos.MakeSameGrid(NewDatumGrid);
 							rec[0]=pos.GetEasting();
@@ -582,8 +582,8 @@ namespace GpsShapeNET
 			for(int i=StartNodeIndex+1; i<=StopNodeIndex; i++) {
 				m_get_node(i, b);
 				if(p1!=null) {
-					m_set_position(p1, a[0], a[1]);
-					m_set_position(p2, b[0], b[1]);
+					p1.SetCoordinates(a[0], a[1]);
+					p2.SetCoordinates(b[0], b[1]);
 					distance+=p1.Distance(p2, 1);
 				} else {
 					distance+=Math.Sqrt((b[0]-a[0])*(b[0]-a[0])+(b[1]-a[1])*(b[1]-a[1]));
@@ -797,18 +797,6 @@ namespace GpsShapeNET
 				m_init_db();
 			}
 			return true;
-		}
-
-		// the position of (x, y) in the template's grid, or as longitude and latitude
-		private void m_set_position (gtPosition pos, double x, double y)
-		{
-			if(pos.GetGrid()!=0) {
-				pos.SetEasting(x);
-				pos.SetNorthing(y);
-			} else {
-				pos.SetLongitudeDecDeg(x);
-				pos.SetLatitudeDecDeg(y);
-			}
 		}
 
 		// a copy of pos in the datum or grid of the template; null and an error without either
