@@ -51,12 +51,11 @@ Public Class HelpTests
         Main.MapTools.PerformClick()
         Environment.CurrentDirectory = Started
 
-        Dim MapManagers As List(Of Process) = OurMapManagers()
-        For Waited As Integer = 0 To 50
-            If MapManagers.Count > 0 Then Exit For
-            Threading.Thread.Sleep(100)
-            MapManagers = OurMapManagers()
-        Next
+        Dim MapManagers As List(Of Process) = Nothing
+        WaitFor(Function()
+                    MapManagers = OurMapManagers()
+                    Return MapManagers.Count > 0
+                End Function, 5)
         Assert.Equal(1, MapManagers.Count)
         MapManagers(0).Kill()
     End Sub

@@ -24,11 +24,10 @@ Public Class MapPrintTests
         Answering("OK", AddressOf Item.PerformClick, Press, Press)
         Assert.Equal({"Page Setup", "Print"}, Dialogs)
         Dim Pdf As String = Nothing
-        For i As Integer = 1 To 300
-            Pdf = IO.Directory.GetFiles(Folder, "*.pdf").FirstOrDefault(Function(f) Not Before.Contains(f))
-            If Pdf IsNot Nothing AndAlso New IO.FileInfo(Pdf).Length > 0 Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        WaitFor(Function()
+                    Pdf = IO.Directory.GetFiles(Folder, "*.pdf").FirstOrDefault(Function(f) Not Before.Contains(f))
+                    Return Pdf IsNot Nothing AndAlso New IO.FileInfo(Pdf).Length > 0
+                End Function)
         Threading.Thread.Sleep(500)
         Dim Png As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString)
         Process.Start("pdftoppm", "-r 30 -png -singlefile """ & Pdf & """ """ & Png & """").WaitForExit()

@@ -88,16 +88,10 @@ Public Class ObjectInfoTests
         LoadObjects()
         Configuration.Metric = False
         ' A search still running from before would have this one ignored.
-        Do While Forms.NearbyObjects.IsRunning
-            Application.DoEvents()
-        Loop
+        WaitFor(Function() Not Forms.NearbyObjects.IsRunning)
 
         Raise(Main.ObjectView, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
-        For i As Integer = 1 To 100
-            Application.DoEvents()
-            If Main.NearbyVehicles.Rows.Count > 0 AndAlso Main.NearbyVehicles.Rows(0).Cells("Name").Value = "Van 12" Then Exit For
-            Threading.Thread.Sleep(50)
-        Next
+        WaitFor(Function() Main.NearbyVehicles.Rows.Count > 0 AndAlso Main.NearbyVehicles.Rows(0).Cells("Name").Value = "Van 12", 5)
 
         Assert.Equal("Van 12", Main.NearbyVehicles.Rows(0).Cells("Name").Value)
         Assert.Equal(0.68!, CSng(Main.NearbyVehicles.Rows(0).Cells("Distance").Value), 2)
@@ -158,14 +152,8 @@ Public Class ObjectInfoTests
     ''' Waits for the info pane's worker, then the Timer1 tick that shows what it built.
     ''' </summary>
     Private Function InfoShown() As Boolean
-        For i As Integer = 1 To 100
-            Application.DoEvents()
-            If Main.MyTOinfo.NewObjectInformation Then
-                Tick()
-                Return True
-            End If
-            Threading.Thread.Sleep(50)
-        Next
-        Return False
+        If Not WaitFor(Function() Main.MyTOinfo.NewObjectInformation, 5) Then Return False
+        Tick()
+        Return True
     End Function
 End Class

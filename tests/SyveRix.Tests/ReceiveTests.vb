@@ -364,10 +364,7 @@ Friend Class SerialLine
         PortName = "/dev/ttyUSB" & Number
         Dim DeviceName As String = IO.Path.Combine(IO.Path.GetTempPath, "SyveRix.Tests.tty" & Number)
         Socat = Process.Start("socat", "pty,raw,echo=0,link=" & PortName & " pty,raw,echo=0,link=" & DeviceName)
-        Dim Limit As Date = Now.AddSeconds(10)
-        Do Until (IO.File.Exists(PortName) And IO.File.Exists(DeviceName)) Or Now > Limit
-            Threading.Thread.Sleep(20)
-        Loop
+        WaitFor(Function() IO.File.Exists(PortName) And IO.File.Exists(DeviceName), 10)
         Device = New IO.FileStream(DeviceName, IO.FileMode.Open, IO.FileAccess.ReadWrite)
     End Sub
 
