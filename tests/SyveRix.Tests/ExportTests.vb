@@ -6,9 +6,7 @@ Imports Xunit
 ''' </summary>
 Public Class ExportTests
     Private Function Truck(ByVal ID As Integer, ByVal Latitude As Double, ByVal Longitude As Double) As DataRow
-        Dim Row As DataRow = DataBases.AddNewID(ID, "Truck " & ID)
-        Row("Latitude") = Latitude
-        Row("Longitude") = Longitude
+        Dim Row As DataRow = PutObject(ID, "Truck " & ID, Latitude, Longitude)
         Row("Altitude") = 12
         Return Row
     End Function

@@ -7,11 +7,7 @@ Public Class MapPointTests
     ''' </summary>
     Private Function TruckAtWork() As DataRow
         NewMainWindow()
-        Dim Truck As DataRow = DataBases.AddNewID(7, "Truck 7")
-        Truck("Latitude") = 33.5
-        Truck("Longitude") = -117.25
-        Truck("LastMovement") = Now
-        Return Truck
+        Return PutObject(7, "Truck 7", 33.5, -117.25)
     End Function
 
     <Fact>

@@ -9,11 +9,8 @@ Public Class RuleTests
     Friend Shared Function OpenTheRuleTables() As DataRow
         NewMainWindow()
         Configuration.LicenseType = Configuration.LICENSE_UNLIMITED
-        Dim Truck As DataRow = DataBases.AddNewID(7, "Truck 7")
-        Truck("Latitude") = 59.9
-        Truck("Longitude") = 10.7
+        Dim Truck As DataRow = PutObject(7, "Truck 7", 59.9, 10.7)
         Truck("SatPrecision") = 2
-        Truck("LastUpdateTime") = Now
         Return Truck
     End Function
 
