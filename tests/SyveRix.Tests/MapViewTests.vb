@@ -225,11 +225,7 @@ Public Class MapViewTests
         Answering("Yes", Sub() Press(Keys.Delete))
         Assert.Null(Main.Map1.GetByID(Harbour))
         Assert.Equal(0, DataBases.dtFences.Rows.Count)
-        Using da As New SyveRix.OleDb.OleDbDataAdapter("SELECT * FROM Fences", New SyveRix.OleDb.OleDbConnection("Provider=Microsoft.JET.OLEDB.4.0;Data Source=" & Configuration.TheSystemDatabaseFileName & ";"))
-            Dim Saved As New DataTable
-            da.Fill(Saved)
-            Assert.Equal(0, Saved.Rows.Count)
-        End Using
+        Assert.Equal(0, SavedFences.Rows.Count)
 
         PressOnMap(MouseButtons.Right, 33.19, -117.66)
         Assert.Empty(Answering("Yes", Sub() Press(Keys.Delete)))

@@ -76,12 +76,9 @@ Public Class ObjectEditTests
         Raise(Main.Map1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
 
         Assert.Equal(40.0, Poi.Position.Latitude, 4)
-        Using da As New SyveRix.OleDb.OleDbDataAdapter("SELECT * FROM Fences", New SyveRix.OleDb.OleDbConnection("Provider=Microsoft.JET.OLEDB.4.0;Data Source=" & Configuration.TheSystemDatabaseFileName & ";"))
-            Dim Saved As New DataTable
-            da.Fill(Saved)
-            Assert.Equal(40.0, CDbl(Saved.Rows(0)("Position1Lat")), 4)
-            Assert.Equal(-100.0, CDbl(Saved.Rows(0)("Position1Lon")), 4)
-        End Using
+        Dim Saved As DataTable = SavedFences()
+        Assert.Equal(40.0, CDbl(Saved.Rows(0)("Position1Lat")), 4)
+        Assert.Equal(-100.0, CDbl(Saved.Rows(0)("Position1Lon")), 4)
         Main.MouseModeList.SelectedIndex = 0
     End Sub
 
@@ -143,11 +140,7 @@ Public Class ObjectEditTests
 
         Assert.False(List.Visible)
         Assert.Null(Main.Map1.GetByID(Harbour))
-        Using da As New SyveRix.OleDb.OleDbDataAdapter("SELECT * FROM Fences WHERE Name = 'Harbour'", New SyveRix.OleDb.OleDbConnection("Provider=Microsoft.JET.OLEDB.4.0;Data Source=" & Configuration.TheSystemDatabaseFileName & ";"))
-            Dim Saved As New DataTable
-            da.Fill(Saved)
-            Assert.False(CBool(Saved.Rows(0)("Enabled")))
-        End Using
+        Assert.False(CBool(SavedFences.Select("Name = 'Harbour'")(0)("Enabled")))
     End Sub
 
     <Fact>

@@ -391,11 +391,22 @@ Module TheProgram
     ''' The ObjectData rows of the database, read afresh.
     ''' </summary>
     Public Function SavedObjects() As DataTable
-        Dim ds As New DataSet
-        Using da As New SyveRix.OleDb.OleDbDataAdapter("SELECT * FROM ObjectData ORDER BY ID", New SyveRix.OleDb.OleDbConnection(DataBases.MyDBinfo.ConnectionString))
-            da.Fill(ds, "ObjectData")
+        Return ReadTable("SELECT * FROM ObjectData ORDER BY ID", DataBases.MyDBinfo.ConnectionString)
+    End Function
+
+    ''' <summary>
+    ''' The Fences rows of the system database, read afresh.
+    ''' </summary>
+    Public Function SavedFences() As DataTable
+        Return ReadTable("SELECT * FROM Fences", "Provider=Microsoft.JET.OLEDB.4.0;Data Source=" & Configuration.TheSystemDatabaseFileName & ";")
+    End Function
+
+    Private Function ReadTable(ByVal Sql As String, ByVal ConnectionString As String) As DataTable
+        Dim Table As New DataTable
+        Using da As New SyveRix.OleDb.OleDbDataAdapter(Sql, New SyveRix.OleDb.OleDbConnection(ConnectionString))
+            da.Fill(Table)
         End Using
-        Return ds.Tables("ObjectData")
+        Return Table
     End Function
 
     ''' <summary>
