@@ -4,7 +4,7 @@ Imports Xunit
 
 Public Class LoginTests
     ''' <summary>Types a user name and passwords into the login window and presses OK.</summary>
-    Private Function LogIn(ByVal Name As String, ByVal Password As String, Optional ByVal NewPassword As String = "") As DialogStep
+    Friend Shared Function LogIn(ByVal Name As String, ByVal Password As String, Optional ByVal NewPassword As String = "") As DialogStep
         Return New DialogStep("UserLoginForm1", Sub(Window As Form)
                                                     Dim Form1 As UserLoginForm1 = DirectCast(Window, UserLoginForm1)
                                                     Form1.UsernameTextBox.Text = Name

@@ -18,15 +18,6 @@ Public Class SettingsTests
         Return Properties
     End Function
 
-    Private Function NewUser(ByVal Name As String, ByVal Password As String) As DialogStep
-        Return New DialogStep("UserLoginForm1", Sub(Window As Form)
-                                                    Dim Form1 As UserLoginForm1 = DirectCast(Window, UserLoginForm1)
-                                                    Form1.UsernameTextBox.Text = Name
-                                                    Form1.PasswordTextBox.Text = Password
-                                                    Form1.OK.PerformClick()
-                                                End Sub)
-    End Function
-
     <Fact>
     Public Sub ChangedSettingsAreReadBackAtTheNextStart()
         Dim Properties As ConfigForm = OpenProperties()
@@ -51,7 +42,7 @@ Public Class SettingsTests
     Public Sub ANewUserIsSavedWithItsPassword()
         Dim Properties As ConfigForm = UsersTab()
 
-        Assert.Empty(Answering("OK", AddressOf Properties.Button4.PerformClick, NewUser("Dispatch", "pw")))
+        Assert.Empty(Answering("OK", AddressOf Properties.Button4.PerformClick, LoginTests.LogIn("Dispatch", "pw")))
         Properties.SaveExitButton.PerformClick()
         Configuration.TheUser(2).UserName = " "
         Assert.True(ConfigurationModule1.LoadConfig(Configuration.RavConfig))
@@ -66,7 +57,7 @@ Public Class SettingsTests
     Public Sub ADuplicateUserNameIsRefused()
         Dim Properties As ConfigForm = UsersTab()
 
-        Assert.Single(Answering("OK", AddressOf Properties.Button4.PerformClick, NewUser(" admin", "pw")))
+        Assert.Single(Answering("OK", AddressOf Properties.Button4.PerformClick, LoginTests.LogIn(" admin", "pw")))
 
         Assert.Equal(1, Properties.ProgramUserListBox.Items.Count)
         Assert.Equal("Admin", Configuration.TheUser(1).UserPassword)
