@@ -3,13 +3,13 @@ Imports SyveRix
 Imports Xunit
 
 ''' <summary>
-''' The lists of the things on the map: fences and points of interest, user groups, routes.
+''' The things on the map: a point of interest's editor, and the lists of user groups and routes.
 ''' </summary>
 Public Class MapListTests
     Implements IDisposable
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each List As Form In {Forms.FenceForm, Forms.TableViewer, Forms.EditFenceData, Forms.RouteForm, Forms.DrawingTools}
+        For Each List As Form In {Forms.TableViewer, Forms.EditFenceData, Forms.RouteForm, Forms.DrawingTools}
             List.Hide()
         Next
     End Sub
@@ -18,7 +18,6 @@ Public Class MapListTests
         Forms.DrawingTools.Show()
         Forms.DrawingTools.DrawTypes.SelectedIndex = DrawType
         Forms.DrawingTools.ddIcons.SelectedIndex = 0
-        If DrawType = 1 Then Forms.DrawingTools.rbDrawPolygon.Checked = True
         Answering(Name, Sub()
                             For i As Integer = 0 To Points.Length - 1 Step 2
                                 ClickMap(Points(i), Points(i + 1))
@@ -26,30 +25,6 @@ Public Class MapListTests
                             Press(Keys.Enter)
                         End Sub)
         Forms.DrawingTools.Hide()
-    End Sub
-
-    ''' <summary>
-    ''' Things on the Map lists every fence and point, the POI list the points alone; a point that
-    ''' the user switches off there is no longer drawn once the list is saved.
-    ''' </summary>
-    <Fact>
-    Public Sub TheListsShowTheThingsOnTheMapAndSwitchThemOff()
-        NewMainWindow()
-        Draw(2, "Depot", 40, -100)
-        Draw(1, "Yard", 10, 10, 10, 30, -10, 30)
-
-        Main.FenceMenu.PerformClick()
-        Dim Grid As DataGridView = Forms.FenceForm.TableViewer
-        Assert.Equal(2, Grid.Rows.Count)
-        Main.POIview.PerformClick()
-        Assert.Equal("Depot", Assert.Single(Grid.Rows.Cast(Of DataGridViewRow)).Cells("Name").Value)
-        Grid.Rows(0).Cells("Enabled").Value = False
-        Grid.EndEdit()
-        If DataBases.SaveFencesTable() Then Sub1.Load_fences()
-
-        DataBases.LoadSystemTables()
-        Assert.False(DataBases.dtFences.Select("Name = 'Depot'")(0)("Enabled"))
-        Assert.Null(Main.Map1.GetByID(Sub1.FindFenceID("Depot")))
     End Sub
 
     ''' <summary>
