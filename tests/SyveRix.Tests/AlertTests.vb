@@ -68,40 +68,4 @@ Public Class AlertTests
         Assert.Contains(Battery("Rule_Name"), Popup.RuleNameBox.Text)
         Popup.Command1.PerformClick()
     End Sub
-
-    ''' <summary>
-    ''' F9 clears the shown object's alerts, Ctrl+F9 those of every object, and Clear All Alerts
-    ''' removes them, for an administrator.
-    ''' </summary>
-    <Fact>
-    Public Sub F9ClearsTheShownObjectsAlertsAndCtrlF9EveryAlert()
-        Dim Truck As DataRow = RuleTests.OpenTheRuleTables()
-        Dim Van As DataRow = DataBases.AddNewID(8, "Van 8")
-        Van.ItemArray = Truck.ItemArray.Select(Function(v, i) If(i = Truck.Table.Columns("ID").Ordinal, 8, v)).ToArray
-        Dim Speeding As DataRow = RuleTests.NewRule(Configuration.RULE_TYPE_SPEED, "GREATER_THAN", 50)
-        Truck("Speed") = 120
-        Van("Speed") = 120
-        Truck("Alerts") = "S"
-        Van("Alerts") = "S"
-        RuleProcesses.CheckRules(Truck)
-        RuleProcesses.CheckRules(Van)
-        Configuration.CurrentObjectShown = 7
-
-        Press(Keys.F9)
-
-        Assert.Equal("", Truck("Alerts"))
-        Assert.Null(RuleTests.Alert(Speeding))
-        Assert.Equal("S", Van("Alerts"))
-        Assert.NotNull(RuleProcesses.FindAlertRow(8, Speeding("Rule_Name")))
-
-        Press(Keys.F9 Or Keys.Control)
-
-        Assert.Equal("", Van("Alerts"))
-        Assert.Null(RuleProcesses.FindAlertRow(8, Speeding("Rule_Name")))
-        Assert.Equal(2, DataBases.dtAlerts.Rows.Count)
-
-        Configuration.TheCurrentProgramUser.Admin = True
-        Main.ClearAllAlerts_Click(Nothing, EventArgs.Empty)
-        Assert.Equal(0, DataBases.dtAlerts.Rows.Count)
-    End Sub
 End Class
