@@ -42,13 +42,8 @@ Public Class DBAdminForm
             DataBases.DBusername = UserNameBox.Text
             DataBases.DBpassword = PasswordBox.Text
             DataBases.DBuseWinLogin = WinLoginCheck.Checked
-            ' The connection strings follow MyDBinfo's type, so it is set before they are built.
-            DataBases.MyDBinfo.DatabaseType = DataBases.MyDatabaseType
-            DataBases.MyDBinfo = GetDataBaseType(DataBases.MyDatabaseType)
             UpdateINI = True
-            Using Conn As New OleDb.OleDbConnection(DataBases.MyDBinfo.ConnectionString)
-                Conn.Open()
-            End Using
+            DataBases.TryTheDatabaseType()
             ConnectionStatusText.Text = "Connected. " & DataBases.MyDBinfo.ConnectionInfo
         Catch ex As Exception
             ConnectionStatusText.Text = "Cannot connect. " & ex.Message

@@ -63,13 +63,8 @@ Public Module DataBases
         SQLdatabase.LastOpenAttempt = Now
         SQLdatabase.OpenTries += 1
         Try
-            ' The connection strings follow MyDBinfo's type, so it is set before they are built.
-            MyDBinfo.DatabaseType = MyDatabaseType
             MyObjectsDatabase = GetTheTrackedObjectsFilename(TrackedObjectsPath)
-            MyDBinfo = GetDataBaseType(MyDatabaseType)
-            Using Conn As New OleDb.OleDbConnection(MyDBinfo.ConnectionString)
-                Conn.Open()
-            End Using
+            TryTheDatabaseType()
             SQLdatabase.ConnectedOK = True
             Return "OK"
         Catch ex As Exception
@@ -77,6 +72,19 @@ Public Module DataBases
             Return SQLdatabase.ErrorText & ". " & ex.Message
         End Try
     End Function
+
+    ''' <summary>
+    ''' Takes MyDatabaseType into MyDBinfo and opens a connection to its database, to try it;
+    ''' throws when that fails.
+    ''' </summary>
+    Public Sub TryTheDatabaseType()
+        ' The connection strings follow MyDBinfo's type, so it is set before they are built.
+        MyDBinfo.DatabaseType = MyDatabaseType
+        MyDBinfo = GetDataBaseType(MyDatabaseType)
+        Using Conn As New OleDb.OleDbConnection(MyDBinfo.ConnectionString)
+            Conn.Open()
+        End Using
+    End Sub
 
     ''' <summary>
     ''' Loads ObjectData (only the restricted groups when RestrictData is set) and LocationInfo.
