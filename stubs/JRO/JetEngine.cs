@@ -2,9 +2,7 @@
 // stubs/JetOleDb keeps as SQLite files at their Data Source paths.
 namespace JRO
 {
-    using System.Data.Common;
-    using System.IO;
-    using Mono.Data.Sqlite;
+    using SyveRix.OleDb;
 
     public interface IJetEngine
     {
@@ -17,23 +15,13 @@ namespace JRO
         /// of a Jet connection string. As with Jet, the source must exist and the destination must not.</summary>
         public void CompactDatabase(string SourceConnection, string Destconnection)
         {
-            SqliteConnectionStringBuilder source = new SqliteConnectionStringBuilder { DataSource = FileOf(SourceConnection), FailIfMissing = true };
-            using (SqliteConnection connection = new SqliteConnection(source.ConnectionString))
+            using (OleDbConnection connection = new OleDbConnection(SourceConnection))
             {
                 connection.Open();
-                using (SqliteCommand command = new SqliteCommand("VACUUM INTO @destination", connection))
-                {
-                    command.Parameters.AddWithValue("@destination", FileOf(Destconnection));
-                    command.ExecuteNonQuery();
-                }
+                OleDbCommand command = new OleDbCommand("VACUUM INTO ?", connection);
+                command.Parameters.AddWithValue("destination", new OleDbConnection(Destconnection).DataSource);
+                command.ExecuteNonQuery();
             }
-        }
-
-        // The program writes Windows paths; here they are read with this system's separator.
-        private static string FileOf(string connectionString)
-        {
-            DbConnectionStringBuilder jet = new DbConnectionStringBuilder { ConnectionString = connectionString };
-            return ((string)jet["Data Source"]).Replace('\\', Path.DirectorySeparatorChar);
         }
     }
 }
