@@ -1908,10 +1908,11 @@ Module Configuration
         TCP_Client = CHAN_TCP_TALK
     End Enum
 
-    ' States of OutBoundMessage (MESSAGE_NULL, MESSAGE_READYTOSEND)
+    ' States of OutBoundMessage (MESSAGE_NULL, MESSAGE_READYTOSEND; then as MessageForm shows them)
     Public Enum MSGS
         FREE = MESSAGE_NULL
         QUEUED = MESSAGE_READYTOSEND
+        SENT
     End Enum
 
     Public Enum MeasureTypes

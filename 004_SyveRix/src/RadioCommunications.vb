@@ -28,21 +28,28 @@ Class RadioCommunications : Inherits System.Windows.Forms.Form
             Dim MessageToSend As String
             Dim Qidx As Short
             Dim chanstr As String
-            Cidx = 0
-            ' Status stays FREE unless channel 0's device is a base or mobile radio and the target
-            ' port is an enabled COM port.
+            ' Status stays FREE unless an enabled channel's device is a base or mobile radio. The
+            ' message goes out there as a radio frame, as ProcessWMX reads one: SENT once it is
+            ' written, QUEUED (tried again on the next tick) while the channel does not take it.
             OutBoundMessage.Status = MSGS.FREE
-            wagtype = GpsDevice(DataChannel(Cidx).Device).DeviceDriver
-            If wagtype = DEVICES.BASE_OR_MOBILE_RADIO Then
-                chan = OutBoundMessage.Port
-                If DataChannel(chan).Enabled Then
+            For Cidx = 1 To MAX_CHANNELS
+                wagtype = GpsDevice(DataChannel(Cidx).Device).DeviceDriver
+                If wagtype = DEVICES.BASE_OR_MOBILE_RADIO And DataChannel(Cidx).Enabled Then
+                    chan = Cidx
+                    OutBoundMessage.Port = chan
+                    ' The header's status is 0: a message, not a report on one.
+                    MessageToSend = Chr(WMX_SOH) & WMXstuff(OutBoundMessage.SourceID & "," & OutBoundMessage.DestID & "," & OutBoundMessage.Sequence & ",0") & Chr(WMX_SOT) & WMXstuff(OutBoundMessage.MessageText) & Chr(WMX_ETX) & Chr(WMX_EOT)
                     Select Case DataChannel(chan).Type
-                        Case CHANTYPES.COM_PORT
-                            OutBoundMessage.Status = MSGS.QUEUED
-                        Case CHANTYPES.EXTERNAL
+                        Case CHANTYPES.BLUETOOTH
+                            PutMessageInOneQueue(MessageToSend, chan, OutBoundMessage.Sequence)
+                            MessageToSend = ""
+                        Case Else
+                            My.Forms.Communications.OutputData(chan, MessageToSend)
                     End Select
+                    OutBoundMessage.Status = If(MessageToSend = "", MSGS.SENT, MSGS.QUEUED)
+                    Exit For
                 End If
-            End If
+            Next
         Catch ex
         End Try
     End Sub
@@ -436,6 +443,17 @@ Class RadioCommunications : Inherits System.Windows.Forms.Form
             End If
             IX += 1
         Loop
+        Return Result
+    End Function
+    ''' <summary>
+    ''' The DLE escapes of a frame's part, which WMXunstuff undoes: a control character, or DLE
+    ''' itself, goes as DLE followed by the character plus WMX_TX.
+    ''' </summary>
+    Private Function WMXstuff(ByVal S As String) As String
+        Dim Result As String = ""
+        For Each C As Char In S
+            If Asc(C) < 32 Or Asc(C) = WMX_DLE Then Result &= Chr(WMX_DLE) & Chr(Asc(C) + WMX_TX) Else Result &= C
+        Next
         Return Result
     End Function
     '_______________________________________________________________________

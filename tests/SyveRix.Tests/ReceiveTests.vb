@@ -155,6 +155,8 @@ Public Class ReceiveTests
         Form.ObjButton1.Checked = True
         Form.Command2.PerformClick()
         Assert.True(Form.MyPorts(1).IsOpen)
+        ' Under Mono a key's KeyValue carries Ctrl's bit too.
+        Raise(Form.IPBox1, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.A))
         Line.Send("$GPGLL,4916.45,N,12311.12,W,225444,A,A*5C" & vbCrLf)
 
         Assert.True(WaitFor(Function() Row(9001) IsNot Nothing AndAlso IconOf(9001) IsNot Nothing))
@@ -254,18 +256,25 @@ Public Class ReceiveTests
     End Sub
 
     <Fact>
-    Public Sub TheMessageFormSendsAndShowsTheRadiosReport()
+    Public Sub TheMessageFormSendsAFrameToTheRadioAndShowsItsReport()
         Dim Line As SerialLine = NewSerialLine(4704)
         OpenSerialChannel(1, Line)
         Dim Form As MessageForm = Forms.MessageForm
         Form.Show()
+        ' Channel 1's device is an NMEA receiver: no radio takes the message.
+        Configuration.DataChannel(1).Device = 1
+        Form.Command2.PerformClick()
+        Assert.True(WaitFor(Function() Form.MessageStatus.Items(0).Text = "Enter Message"))
+
+        Configuration.DataChannel(1).Device = 0
+        Form.TOIDbox.Text = "42"
         Form.MessageText.Text = "Return to base"
         Form.Command2.PerformClick()
         Dim Sequence As Short = Configuration.OutBoundMessage.Sequence
 
-        Assert.Equal(Chr(254) & "XReturn to base", Configuration.OutBoundMessage.MessageText)
-        Assert.Equal("0", Configuration.OutBoundMessage.DestID)
-        Assert.True(WaitFor(Function() Form.MessageStatus.Items(0).Text = "Enter Message"))
+        ' The serial line sends ASCII: the text's leading Chr(254) goes as "?".
+        Assert.EndsWith(Chr(1) & ",42," & Sequence & ",0" & Chr(2) & "?XReturn to base" & Chr(3) & Chr(4), ReceiveUntil(Line.Device, Chr(4)))
+        Assert.True(WaitFor(Function() Form.MessageStatus.Items(0).Text = "Sent"))
         Line.Send(Chr(1) & "42,0," & Sequence & ",3" & Chr(2) & "Read" & Chr(3) & Chr(4))
         Assert.True(WaitFor(Function() Form.MessageStatus.Items(0).Text = "Delivered"))
         Assert.Equal("Read", Configuration.InBoundMessage.MessageText)
