@@ -337,6 +337,13 @@ Public Class ActiveAlerts
     End Sub
 
     ''' <summary>
+    ''' A right press builds the row's menu, as Mono's grid never asks for it (RowContextMenuStripNeeded).
+    ''' </summary>
+    Private Sub AlertViewer_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles AlertViewer.CellMouseDown
+        If e.Button = MouseButtons.Right Then AlertViewer_RowContextMenuStripNeeded(sender, New DataGridViewRowContextMenuStripNeededEventArgs(e.RowIndex))
+    End Sub
+
+    ''' <summary>
     ''' Colours three cells per row: grey on white text for active acknowledged alerts, pink for
     ''' active unacknowledged ones, grey text on white for inactive ones. A DBNull ActiveAlert
     ''' leaves the previous style.

@@ -384,12 +384,10 @@ Module RuleProcesses
                                     SpeedText = Str(MaxLimit)
                                     If (temp >= 0) And (PrimeVio = 0) Then
                                         If Not Metric Then
-                                            ' The reported speed is compared in km/h. When not
-                                            ' Metric, the parameter1 limit is scaled from mph:
-                                            ' 50 becomes 50 × 1609.347 / 1000 = 80.47. A
+                                            ' The reports store the speed in mph when not Metric
+                                            ' (NMEA.vb), the unit of the parameter1 limit. A
                                             ' negative speed or a null limit gives PrimeVio =
                                             ' -1.
-                                            MaxLimit = (MaxLimit * 1609.34721869) / 1000
                                             TargetEntity = Format(MaxLimit, "#.0") & " mph"
                                         Else
                                             TargetEntity = Format(MaxLimit, "#.0") & " km/h"

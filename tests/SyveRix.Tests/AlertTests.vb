@@ -31,12 +31,11 @@ Public Class AlertTests
         Assert.Equal(1, Alerts.AlertViewer.Rows.Count)
 
         MapRoutines.ClearShowing()
-        For Each Choice As String In {"Locate", "Info"}
-            ' The grid asks for the first row's menu, as .NET's grid does on a right-click (Mono's
-            ' never asks, so its menu stays empty).
-            Raise(Alerts.AlertViewer, "OnRowContextMenuStripNeeded", New DataGridViewRowContextMenuStripNeededEventArgs(0))
-            Choose(Alerts.AlertViewer, Choice)
-        Next
+        MapRoutines.CenterMapOnPosition(At(60.5, 11.5))
+        Choose(Alerts.AlertViewer, "Center", 0)
+        Assert.Equal(59.9, Main.Map1.Position.Latitude, 5)
+        Choose(Alerts.AlertViewer, "Locate", 0)
+        Choose(Alerts.AlertViewer, "Info", 0)
         Assert.True(Configuration.Layer_Locate_visible)
         Assert.Equal(GpsViewNET.ObjectType.Ellipse, Main.Map1.GetByPosition(Centre, Nothing).ObjectType)
         Assert.Equal(7, Configuration.CurrentObjectShown)

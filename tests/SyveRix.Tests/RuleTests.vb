@@ -59,7 +59,7 @@ Public Class RuleTests
         Assert.Same(First, Alert(Rule))
         Assert.Equal(1, LogEntries("AlertSet").Length)
 
-        Truck("Speed") = 60
+        Truck("Speed") = 40
         RuleProcesses.CheckRules(Truck)
 
         Assert.Null(Alert(Rule))
@@ -72,7 +72,7 @@ Public Class RuleTests
         Truck("Speed") = 120
         RuleProcesses.CheckRules(Truck)
         Assert.Equal(2, LogEntries("AlertSet").Length)
-        Truck("Speed") = 60
+        Truck("Speed") = 40
         RuleProcesses.CheckRules(Truck)
         Assert.Equal(1, DataBases.dtAlerts.Select("", "", DataViewRowState.CurrentRows).Length)
         Configuration.RemovedClearedAlerts = False
@@ -83,12 +83,15 @@ Public Class RuleTests
         Dim Truck As DataRow = OpenTheRuleTables()
         Dim Rule As DataRow = NewRule(Configuration.RULE_TYPE_SPEED, "GREATER_THAN", 50)
         Configuration.Metric = False
-        Truck("Speed") = 70
+        Truck("Speed") = 40
         Assert.False(Raised(Truck, Rule))
-        Truck("Speed") = 90
+        Truck("Speed") = 70
         Assert.True(Raised(Truck, Rule))
+        Assert.Contains("rule limit is 50.0 mph", Alert(Rule)("AlertText"))
 
         Configuration.Metric = True
+        Truck("Speed") = 40
+        Assert.False(Raised(Truck, Rule))
         Truck("Speed") = 70
         Assert.True(Raised(Truck, Rule))
         Truck("SatPrecision") = 0
