@@ -39,6 +39,10 @@ Friend Class EditFenceData
 						Me.NameLabel.Text = "POI Name"
 						Me.NameBox.Text = dr("name")
 						ddIcons.Visible = True
+						ddIcons.Items.Clear()
+						For i As Integer = 1 To myMapLib.IconDataCount
+							ddIcons.Items.Add(myMapLib.GetIconDataByIndex(i).Name)
+						Next
 						Me.TheIconIndex = Sub1.PositionCombo(Me.ddIcons, TheIcon)
 						Me.ddIcons.SelectedIndex = Me.TheIconIndex
 				End Select
@@ -50,7 +54,18 @@ Friend Class EditFenceData
 
 	End Sub
 
+	''' <summary>
+	''' Saves the name, and for a point of interest the icon, in the fence's row and draws the fences
+	''' again.
+	''' </summary>
 	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+		Dim dr As DataRow = Nothing
+		If FindDr(TheFenceID, dr, dtFences) Then
+			dr("Name") = NameBox.Text
+			If TheLayer = "Points" Then dr("Type") = ddIcons.Text
+			SaveFencesTable()
+			Load_fences()
+		End If
 		Me.Hide()
 	End Sub
 

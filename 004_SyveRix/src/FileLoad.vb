@@ -130,15 +130,20 @@ Friend Class FileLoad
                     Configuration.FileEntries = 0
                     Do While Not EOF(10) And OK = True And Configuration.FileEntries < 8000
                         strData = VB.LineInput(10)
-                        Configuration.FileEntries = Configuration.FileEntries + 1
-                        ' At 8000 the counter wraps to 0, so the loop limit above never ends the
-                        ' read. The 8000th line goes to index 0, later lines overwrite from index
-                        ' 1 on, and FileEntries ends at the position after the last wrap.
-                        If Configuration.FileEntries >= 8000 Then Configuration.FileEntries = 0
-                        Configuration.TrackData(Configuration.FileEntries).Lat = GetCSWord(strData, 1)
-                        Configuration.TrackData(Configuration.FileEntries).Lon = GetCSWord(strData, 2)
-                        Configuration.TrackData(Configuration.FileEntries).Time = GetCSWord(strData, 6) & " " & GetCSWord(strData, 7)
-                        Configuration.TrackData(Configuration.FileEntries).Altitude = GetCSWord(strData, 3)
+                        Try
+                            Configuration.FileEntries = Configuration.FileEntries + 1
+                            ' At 8000 the counter wraps to 0, so the loop limit above never ends the
+                            ' read. The 8000th line goes to index 0, later lines overwrite from index
+                            ' 1 on, and FileEntries ends at the position after the last wrap.
+                            If Configuration.FileEntries >= 8000 Then Configuration.FileEntries = 0
+                            Configuration.TrackData(Configuration.FileEntries).Lat = GetCSWord(strData, 1)
+                            Configuration.TrackData(Configuration.FileEntries).Lon = GetCSWord(strData, 2)
+                            Configuration.TrackData(Configuration.FileEntries).Time = GetCSWord(strData, 6) & " " & GetCSWord(strData, 7)
+                            Configuration.TrackData(Configuration.FileEntries).Altitude = GetCSWord(strData, 3)
+                        Catch ex As Exception
+                            ' A line whose values can't be read is passed over and takes no entry.
+                            Configuration.FileEntries = Configuration.FileEntries - 1
+                        End Try
                     Loop
 
                     ' Header layout: first line format, second datum, field 4 of the fifth line
@@ -879,7 +884,8 @@ Friend Class FileLoad
 
             Configuration.CurrentDrawColor = Configuration.PLOT_DOT_COLOR
 
-            ' For GPX, FileEntries counts waypoints and track points together.
+            ' For GPX, FileEntries counts waypoints and track points together; only the track
+            ' points (LoadedTrackPoints) are plotted.
             If Configuration.FileEntries > 0 Then
                 Dim X As Integer
                 Dim myLayer As String = "Plots"
@@ -915,7 +921,7 @@ Friend Class FileLoad
                     Case 5 ' GPX file
 
                         X = 1
-                        DiplayPlotData(X, Configuration.FileEntries)
+                        DiplayPlotData(X, LoadedTrackPoints)
 
                 End Select
 

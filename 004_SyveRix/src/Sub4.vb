@@ -355,6 +355,7 @@ Module Sub4
         Catch ex As Exception
 
         End Try
+        UpdateMap = True
 
     End Sub
     Public Function StartDrawingRoute(ByVal RouteColor As Color, ByVal LineWidth As Integer, ByVal IconType As String, ByVal objPos As GpsToolsNET.Position, ByRef RouteName As String) As Integer

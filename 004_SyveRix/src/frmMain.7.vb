@@ -247,7 +247,7 @@ Partial Friend Class frmMain
                         If ROK And OneOK Then
                             SelectedShape = Shp ' RouteWayPoint object
                             SelectedNode = Shp.Shape.NodeID
-                            SelectedThing = SelThingBeta
+                            SelectedThing = Shp
                             SelectedNodeIndex = Shp.Shape.NodeIndex
                         End If
 

@@ -63,7 +63,8 @@ Public Class DrawingTests
 
     ''' <summary>
     ''' A route clicked on the map keeps every waypoint, the first included, in the database, and is
-    ''' drawn again with all of them.
+    ''' drawn again with all of them; a waypoint that an administrator drags, pressed where the
+    ''' route's caption lies over it, is saved where it is let go.
     ''' </summary>
     <Fact>
     Public Sub ARouteKeepsEveryWaypoint()
@@ -81,6 +82,14 @@ Public Class DrawingTests
         Assert.Equal({50.0, 52.0, 54.0}, Nodes.Select(Function(Node) CDbl(Node("Latitude"))))
         Dim Route As GpsViewNET.MapShape = Main.Map1.GetByID(Sub4.FindRouteRow("FERRY")("ShapeID"))
         Assert.Equal(3, Route.Shape.NodeCount)
+
+        Configuration.CursorMode = Configuration.C_MODE_INFO
+        MapEvent("OnObjectDown", MouseButtons.Left, 3S, 52, 3, Main.Map1.GetByID(Sub4.FindRouteRow("FERRY")("CaptionID")))
+        MapEvent("OnMouseMove", MouseButtons.Left, 3S, 53, 4)
+        Raise(Main.Map1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+        DataBases.LoadSystemTables()
+        Nodes = DataBases.dtRouteData.Select("RouteName = 'FERRY'", "TableIndex")
+        Assert.Equal({50.0, 53.0, 54.0}, Nodes.Select(Function(Node) CDbl(Node("Latitude"))))
     End Sub
 
     ''' <summary>

@@ -35,6 +35,7 @@ Public Class ImportTests
     <Fact>
     Public Sub AGpxFileGivesPointsOfInterestAndATrack()
         NewMainWindow()
+        Dim Plotted As Integer = Configuration.TrackData(3).ICONID
 
         Import(5, "trip.gpx", "<?xml version=""1.0""?><gpx version=""1.1"" creator=""test"">" &
                "<wpt lat=""-33.9"" lon=""18.4""><name>Cape Town</name></wpt><wpt lat=""-22.9"" lon=""-43.2""><name>Rio</name></wpt>" &
@@ -43,6 +44,9 @@ Public Class ImportTests
 
         Assert.Equal(4, Configuration.FileEntries)
         Assert.Equal({6.5!, 5.6!}, {Configuration.TrackData(1).Lat, Configuration.TrackData(2).Lat})
+        ' Only the track points are plotted.
+        Assert.NotEqual(0, Configuration.TrackData(2).ICONID)
+        Assert.Equal(Plotted, Configuration.TrackData(3).ICONID)
         DataBases.LoadSystemTables()
         Assert.Equal({"Cape Town", "Rio"}, DataBases.dtFences.Select("Layer = 'Points'", "WayPoint").Select(Function(Point) CStr(Point("Name"))))
         Assert.Equal(-43.2, CDbl(DataBases.dtFences.Select("Name = 'Rio'")(0)("Position1Lon")), 4)
@@ -50,7 +54,7 @@ Public Class ImportTests
 
     ''' <summary>
     ''' A line that a reader cannot use is passed over and the lines around it still load: a
-    ''' capture line that is no $PRAVE sentence, a waypoint whose latitude is no number.
+    ''' capture line that is no $PRAVE sentence, a track point or a waypoint whose latitude is no number.
     ''' </summary>
     <Fact>
     Public Sub AMalformedLineIsPassedOver()
@@ -61,6 +65,12 @@ Public Class ImportTests
         Assert.Equal(2, Configuration.FileEntries)
         Assert.Equal(8, Configuration.TrackData(2).ID)
         Assert.Equal(37.4, Configuration.TrackData(2).Lat, 4)
+
+        Import(1, "track.plt", "OziExplorer Track Point File Version 2.1" & vbCrLf & "WGS 84" & vbCrLf & "Altitude is in Feet" & vbCrLf & "Reserved 3" & vbCrLf &
+               "0,2,255,Trip,0,0,2,8421376" & vbCrLf & "2" & vbCrLf & "59.91,10.75,0,100,46000.5,15-Dec-25,12:00:00" & vbCrLf &
+               "north,12.5,0,100,46000.6,15-Dec-25,12:10:00" & vbCrLf & "41.9,12.5,0,90,46000.7,15-Dec-25,12:20:00" & vbCrLf)
+        Assert.Equal(2, Configuration.FileEntries)
+        Assert.Equal({59.91, 41.9}, {Configuration.TrackData(1).Lat, Configuration.TrackData(2).Lat})
 
         Import(2, "points.wpt", "OziExplorer Waypoint File Version 1.1" & vbCrLf & "WGS 84" & vbCrLf & "Reserved 2" & vbCrLf & "Reserved 3" & vbCrLf &
                "1,Oslo,59.91,10.75" & vbCrLf & "2,Broken,north,12.5" & vbCrLf & "3,Rome,41.9,12.5" & vbCrLf, True)

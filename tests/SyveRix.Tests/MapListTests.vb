@@ -28,7 +28,8 @@ Public Class MapListTests
     End Sub
 
     ''' <summary>
-    ''' Ctrl and the right button on a point of interest open its editor on that point.
+    ''' Ctrl and the right button on a point of interest open its editor on that point, with the map
+    ''' library's icons; Save puts the new name and icon in its row and on the map.
     ''' </summary>
     <Fact>
     Public Sub CtrlRightClickEditsThePointClicked()
@@ -42,6 +43,16 @@ Public Class MapListTests
         Assert.True(Forms.EditFenceData.Visible)
         Assert.Equal("Edit POI Data", Forms.EditFenceData.Text)
         Assert.Equal("Depot", Forms.EditFenceData.NameBox.Text)
+        Assert.Equal(Main.Map1.MapLib.IconDataCount, Forms.EditFenceData.ddIcons.Items.Count)
+        Assert.Equal(Forms.DrawingTools.ddIcons.Items(0), Forms.EditFenceData.ddIcons.Text)
+
+        Forms.EditFenceData.NameBox.Text = "Old depot"
+        Forms.EditFenceData.ddIcons.SelectedIndex = Forms.EditFenceData.ddIcons.Items.Count - 1
+        Dim Icon As String = Forms.EditFenceData.ddIcons.Text
+        Forms.EditFenceData.Command2.PerformClick()
+        Dim Saved As DataRow = SavedFences.Rows(0)
+        Assert.Equal({"Old depot", Icon}, {Saved("Name"), Saved("Type")})
+        Assert.Equal(GpsViewNET.ObjectType.otIcon, Main.Map1.GetByID(Sub1.FindFenceID("Old depot")).ObjectType)
     End Sub
 
     ''' <summary>
@@ -81,7 +92,10 @@ Public Class MapListTests
         Answering(Gpx, Sub() Forms.RouteForm.ExportToGPXFileToolStripMenuItem.PerformClick())
         Assert.Equal({4, 4, 4}, DataBases.dtRouteData.Select("RouteName = 'FERRY'").Select(Function(Node) CInt(Node("LineWidth"))))
         Dim Shape As Integer = Sub4.FindRouteRow("FERRY")("ShapeID")
+        ' As Timer1 leaves it once it has drawn the map.
+        Configuration.UpdateMap = False
         Forms.RouteForm.DeleteButton.PerformClick()
+        Assert.True(Configuration.UpdateMap)
 
         Dim Read As New Xml.XmlDocument
         Read.Load(Gpx)
