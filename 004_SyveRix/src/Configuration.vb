@@ -1034,11 +1034,10 @@ Module Configuration
 
         End Try
         ' Set group 0 as Everyone
-        Dim group As UserGroup
-        For Each group In TheUserGroups
-            group.GroupName = ""
-            group.OTAgroupNumber = 0
-            group.Displayed = True
+        For group As Integer = 0 To MAX_GROUPS
+            TheUserGroups(group).GroupName = ""
+            TheUserGroups(group).OTAgroupNumber = 0
+            TheUserGroups(group).Displayed = True
         Next
         ' GROUP_INDEX.EVERYONE is the slot that holds the Everyone group. RebuildMainScreen skips
         ' this name, so it never appears as a separate group filter.

@@ -85,7 +85,7 @@ Me.SegmentLength.ForeColor = System.Drawing.SystemColors.ControlText
 Me.SegmentLength.Location = New System.Drawing.Point(9, 14)
 Me.SegmentLength.Name = "SegmentLength"
 Me.SegmentLength.RightToLeft = System.Windows.Forms.RightToLeft.No
-Me.SegmentLength.Size = New System.Drawing.Size(89, 13)
+Me.SegmentLength.Size = New System.Drawing.Size(89, 17)
 Me.SegmentLength.TabIndex = 7
 Me.SegmentLength.Text = "Label1"
 '
@@ -155,7 +155,7 @@ Me.Tdistance.ForeColor = System.Drawing.SystemColors.ControlText
 Me.Tdistance.Location = New System.Drawing.Point(9, 14)
 Me.Tdistance.Name = "Tdistance"
 Me.Tdistance.RightToLeft = System.Windows.Forms.RightToLeft.No
-Me.Tdistance.Size = New System.Drawing.Size(89, 13)
+Me.Tdistance.Size = New System.Drawing.Size(89, 17)
 Me.Tdistance.TabIndex = 3
 Me.Tdistance.Text = "Label1"
 '

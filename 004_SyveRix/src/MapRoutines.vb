@@ -1904,6 +1904,7 @@ Finish:
 
         Try
             frmMain.Map1.Position = ObPos
+            UpdateMap = True
             ' This runs after the position change because CircleType 1 draws at the map's current
             ' centre.
             CenterCircles(Configuration.CircleType)

@@ -263,7 +263,7 @@ Partial Class StatsForm
         Me.MyAltitude.Location = New System.Drawing.Point(114, 70)
         Me.MyAltitude.Name = "MyAltitude"
         Me.MyAltitude.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.MyAltitude.Size = New System.Drawing.Size(93, 13)
+        Me.MyAltitude.Size = New System.Drawing.Size(93, 17)
         Me.MyAltitude.TabIndex = 15
         Me.MyAltitude.Text = "Label2"
         '
@@ -290,7 +290,7 @@ Partial Class StatsForm
         Me.MyUTCtime.Location = New System.Drawing.Point(114, 104)
         Me.MyUTCtime.Name = "MyUTCtime"
         Me.MyUTCtime.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.MyUTCtime.Size = New System.Drawing.Size(93, 13)
+        Me.MyUTCtime.Size = New System.Drawing.Size(93, 17)
         Me.MyUTCtime.TabIndex = 13
         Me.MyUTCtime.Text = "Label2"
         '
@@ -316,7 +316,7 @@ Partial Class StatsForm
         Me.MyLat.Location = New System.Drawing.Point(114, 53)
         Me.MyLat.Name = "MyLat"
         Me.MyLat.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.MyLat.Size = New System.Drawing.Size(93, 13)
+        Me.MyLat.Size = New System.Drawing.Size(93, 17)
         Me.MyLat.TabIndex = 11
         Me.MyLat.Text = "Label2"
         '
@@ -329,7 +329,7 @@ Partial Class StatsForm
         Me.MyLong.Location = New System.Drawing.Point(114, 36)
         Me.MyLong.Name = "MyLong"
         Me.MyLong.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.MyLong.Size = New System.Drawing.Size(93, 13)
+        Me.MyLong.Size = New System.Drawing.Size(93, 17)
         Me.MyLong.TabIndex = 10
         Me.MyLong.Text = "Label2"
         '
@@ -342,7 +342,7 @@ Partial Class StatsForm
         Me.NmeaMessageCount.Location = New System.Drawing.Point(114, 20)
         Me.NmeaMessageCount.Name = "NmeaMessageCount"
         Me.NmeaMessageCount.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.NmeaMessageCount.Size = New System.Drawing.Size(93, 13)
+        Me.NmeaMessageCount.Size = New System.Drawing.Size(93, 17)
         Me.NmeaMessageCount.TabIndex = 9
         Me.NmeaMessageCount.Text = "Label2"
         '

@@ -3352,7 +3352,7 @@ L0:     Return 0
                 dr.Item("UserGroup") = "Everyone"
                 dr.Item("Status") = ""
                 ' The date columns get fixed text in 2000. Day and month are both 1, so the text
-                ' parses the same under either date order. TrackColor is stored as an ARGB value.
+                ' parses the same under either date order. TrackColor is an OLE colour, as DrawDot reads it.
                 dr.Item("lastupdatetime") = "00:00:00 1/1/2000"
                 dr.Item("Longitude") = 0
                 dr.Item("Latitude") = 0
@@ -3380,7 +3380,7 @@ L0:     Return 0
                 dr.Item("Outputs") = 0
                 dr.Item("MDT") = ""
                 dr.Item("PortNum") = 0
-                dr.Item("TrackColor") = Color.Blue.ToArgb
+                dr.Item("TrackColor") = ColorTranslator.ToOle(Color.Blue)
                 dr.Item("LastModifyTime") = Now()
                 dr.Item("DistanceMoved") = 0
                 dr.Item("TotalDxMoved") = 0

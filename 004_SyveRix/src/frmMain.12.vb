@@ -54,7 +54,8 @@ Partial Class frmMain
     Private Sub ShowInfoText(ByVal Title As String, ByVal TXT As String)
         CurrentObjectShown = 0
         MyTOinfo.ObjectTitle = Title
-        ClickedObject.Text = TXT
+        ' The lines end in Chr(13), which Mono's box does not break on as Windows' does.
+        ClickedObject.Text = TXT.Replace(Chr(13), vbLf)
         InfoTabs.TabPages("AlertTab").Hide()
     End Sub
 
@@ -162,7 +163,7 @@ Partial Class frmMain
     Public Sub ShowClosePOI()
         ' The values go in brackets, by value, so the Integer and ByRef parameters leave them as
         ' they are.
-        ClickedObject.Text = "Nearest POI: " & CurrentPoiName & vbCr & _
+        ClickedObject.Text = "Nearest POI: " & CurrentPoiName & vbLf & _
             "Distance: " & MakeDistance((DXtoPOI)) & "  Bearing: " & MakeBearing((HeadingtoPOI))
     End Sub
 
@@ -170,7 +171,7 @@ Partial Class frmMain
     ''' F7: the tracked object nearest the one named CurrentObjName, as FindNearestOBJ left it.
     ''' </summary>
     Public Sub ShowCloseObj(ByVal dr As DataRow)
-        ClickedObject.Text = "Nearest to " & CurrentObjName & ": " & GetThisString(dr("Name")) & " (ID " & GetThisString(dr("ID")) & ")" & vbCr & _
+        ClickedObject.Text = "Nearest to " & CurrentObjName & ": " & GetThisString(dr("Name")) & " (ID " & GetThisString(dr("ID")) & ")" & vbLf & _
             "Distance: " & MakeDistance((DXtoPOI)) & "  Bearing: " & MakeBearing((HeadingtoPOI))
     End Sub
 

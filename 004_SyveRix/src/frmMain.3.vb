@@ -266,7 +266,7 @@ Partial Class frmMain
             LocateColor = System.Drawing.Color.Blue
 
             ' What is the initial mouse cursor mode?
-            CursorMode = 2
+            CursorMode = MouseModeList.SelectedIndex
             LastCursorMode = CursorMode
             DrawingMode = 0
             ClickedObject.Text = ""

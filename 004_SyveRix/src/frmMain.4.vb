@@ -377,6 +377,10 @@ Partial Friend Class frmMain
                     ' Ctrl+F6 opens the event view. F6 alone reports the POI nearest the shown
                     ' object.
                     If Shift = 2 Then
+                        If FindDtObjectByID(CurrentObjectShown, NewdR) Then
+                            EventView.Lat = NewdR("Latitude")
+                            EventView.Lon = NewdR("Longitude")
+                        End If
                         EventView.Show()
                     Else
                         'Attempt to find the current object.

@@ -78,9 +78,14 @@ Public Class MapViewTests
 
     <Fact>
     Public Sub TheLayersAndUserGroupsMenusShowAndHideWhatIsOnThem()
+        ' The groups as a new process holds them until the start sets them up; two are named then,
+        ' as the settings name them.
+        Array.Clear(Configuration.TheUserGroups, 0, Configuration.TheUserGroups.Length)
         NewMainWindow()
-        PutObject(11, "Truck 11", 33.19, -117.66)
-        PutObject(12, "Boat 12", 33.1, -117.8)("UserGroup") = "Boats"
+        Configuration.TheUserGroups(1).GroupName = "Police"
+        Configuration.TheUserGroups(2).GroupName = "Fire"
+        PutObject(11, "Truck 11", 33.19, -117.66)("UserGroup") = "Police"
+        PutObject(12, "Engine 12", 33.1, -117.8)("UserGroup") = "Fire"
         LoadObjects()
 
         Menu(Main.DisplayMenu, "Fences")
@@ -98,14 +103,11 @@ Public Class MapViewTests
         Main.ViewList.SelectedIndex = 0
         Assert.True(Main.Map1.Layers.GetByName("Fences").Enabled)
 
-        Menu(Main.GroupMenu, "Everyone")
-        Assert.Null(IconOf(11))
-        Assert.Null(IconOf(12))
-        Menu(Main.GroupMenu, "Boats")
-        Assert.Null(IconOf(11))
-        Assert.NotNull(IconOf(12))
-        Menu(Main.GroupMenu, "Everyone")
+        Menu(Main.GroupMenu, "Fire")
         Assert.NotNull(IconOf(11))
+        Assert.Null(IconOf(12))
+        Menu(Main.GroupMenu, "Fire")
+        Assert.NotNull(IconOf(12))
     End Sub
 
     ''' <summary>
@@ -190,9 +192,13 @@ Public Class MapViewTests
         Press(Keys.F11 Or Keys.Control)
         Assert.True(Forms.MessageForm.Visible)
         Forms.MessageForm.Hide()
+        Main.ShowObjInfo_dr(Row(12))
         Press(Keys.F6 Or Keys.Control)
-        Assert.True(Forms.EventView.Visible)
-        Forms.EventView.Hide()
+        Dim Listed As DataGridViewRowCollection = Forms.EventView.ObjectList.Rows
+        Assert.Equal({"Truck 11", "7.58mi", "0 mph"}, {Listed(0).Cells(0).Value, Listed(0).Cells(2).Value, Listed(0).Cells(3).Value})
+        Assert.Equal("", Listed(1).Cells(2).Value)
+        Forms.EventView.Button1.PerformClick()
+        Assert.False(Forms.EventView.Visible)
         Configuration.TotalMeasured = 1000
         Press(Keys.F12)
         Assert.Equal(0, Configuration.TotalMeasured)

@@ -59,7 +59,9 @@ Public Class ObjectInfoTests
         Assert.Equal("Track Dot: Truck 11", Main.ObjectInfo.Text)
         Assert.Contains("Speed: 45", Main.ClickedObject.Text)
         Dim Dot As Integer = Configuration.CurrentSelObjID
-        Assert.NotNull(Main.Map1.GetByID(Dot))
+        ' A new object's dots are drawn in its default colour, blue.
+        Dim Pen As GpsViewNET.Pen = CType(Main.Map1.GetByID(Dot), GpsViewNET.Ellipse).Pen
+        Assert.Equal({0, 0, 255}, {CInt(Pen.Red), CInt(Pen.Green), CInt(Pen.Blue)})
 
         Main.ClearTrackDotsFromMapToolStripMenuItem.PerformClick()
         Assert.Null(Main.Map1.GetByID(Dot))

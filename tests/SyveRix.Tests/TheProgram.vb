@@ -31,6 +31,7 @@ Module TheProgram
         Public MapDataCount, IconDataCount As Integer
         Public DatabasesOpen As Boolean()
         Public Initialized As Boolean
+        Public MouseMode, CursorMode As Integer
     End Class
 
     Public Start As TheStart
@@ -60,7 +61,8 @@ Module TheProgram
         Main.Timer2.Enabled = False
         Start = New TheStart With {.Boxes = Boxes, .LicenseType = Configuration.LicenseType, .Initialized = Configuration.ProgramInitialized,
             .MapDataCount = Main.Map1.MapLib.MapDataCount, .IconDataCount = Main.Map1.MapLib.IconDataCount,
-            .DatabasesOpen = {Configuration.SQLdatabase.ConnectedOK, Configuration.SystemDatabase.ConnectedOK, Configuration.LogConnectionOK}}
+            .DatabasesOpen = {Configuration.SQLdatabase.ConnectedOK, Configuration.SystemDatabase.ConnectedOK, Configuration.LogConnectionOK},
+            .MouseMode = Main.MouseModeList.SelectedIndex, .CursorMode = Configuration.CursorMode}
     End Sub
 
     ''' <summary>
