@@ -158,11 +158,10 @@ internal class gtRefresh : gtObject
                 break;
 
             // A timeout of zero or below waits without a limit; a positive value wakes
-            // periodically to redraw intermediate results.
-            if (timeout <= 0)
-                m_eventSynchronization.Wait();
-            else
-                m_eventSynchronization.WaitTimeout(timeout);
+            // periodically to redraw intermediate results. The wait goes in steps of 10 ms, doing
+            // the text work that the pass hands to the control's thread meanwhile.
+            for (int waited = 0; !m_eventSynchronization.WaitTimeout(10) && (timeout <= 0 || (waited += 10) < timeout); )
+                RunText();
 
             EnterLock();
             m_eventSynchronization.Reset();
@@ -203,6 +202,42 @@ internal class gtRefresh : gtObject
     }
 
 
+    /// <summary>
+    /// Does text work of a drawing pass (a label's measuring and drawing) on the control's thread,
+    /// which draws the forms' text, and waits for it: libgdiplus lays text out with pango, which
+    /// corrupts memory when two threads do so at once. That thread does it from its message loop,
+    /// or through RunText while it waits for the pass. False, with nothing done, when called on
+    /// the control's thread or before the control has a window.
+    /// </summary>
+    public System.Boolean OnControlThread(Action work)
+    {
+        Map control = m_control;
+        if (control == null || !control.InvokeRequired)
+            return false;
+        int taken = 0;
+        using (System.Threading.ManualResetEvent done = new System.Threading.ManualResetEvent(false))
+        {
+            Action once = () => { if (System.Threading.Interlocked.Exchange(ref taken, 1) == 0) try { work(); } finally { done.Set(); } };
+            m_text = once;
+            control.BeginInvoke(once);
+            done.WaitOne();
+            m_text = null;
+        }
+        return true;
+    }
+
+
+    /// <summary>
+    /// On the control's thread, does the text work that a drawing pass waits for, if any.
+    /// </summary>
+    public void RunText()
+    {
+        Action text = m_text;
+        if (text != null && !m_control.InvokeRequired)
+            text();
+    }
+
+
     [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)]
     public System.Boolean IsComplete()
     {
@@ -240,6 +275,7 @@ internal class gtRefresh : gtObject
     System.Boolean m_bComplete;
     gtEvent m_eventSynchronization;
     Map m_control;
+    Action m_text;
     public void Destroy()
     {
         System.GC.SuppressFinalize(this);

@@ -132,6 +132,10 @@ namespace GpsViewNET
         {
             if (m_pGtShape == null)
                 return;
+            // Objects at the nodes (labels) are drawn on the map control's thread, and so is the
+            // shape with them: its lock is held while they draw.
+            if (c != null && (m_pNodeTemplate != null || m_bNodeObjectUsed) && c.OnControlThread(() => Draw(a, b, null)))
+                return;
             m_pGtShape.LockObject();
             if (!m_bInit || m_is_modified())
                 m_calc_mapshape_dimension();

@@ -386,9 +386,19 @@ namespace GpsViewNET
             if (tpool != null && Environment.HasShutdownStarted == false)
                 if (tpool.ReleaseObject() == 0) tpool.qr();
 
-            /* Wait for a running callback to finish */
-            m_masterLock.Lock();
+            /* Wait for a running callback to finish, doing the text work it hands to this thread */
+            while (!Monitor.TryEnter(m_masterLock, 10))
+                m_refresh.RunText();
             m_masterLock.Unlock();
+        }
+
+        /// <summary>
+        /// Does text work of a pass on the map control's thread (gtRefresh.OnControlThread); false
+        /// when the caller is to do it.
+        /// </summary>
+        public bool OnControlThread(Action work)
+        {
+            return m_refresh.OnControlThread(work);
         }
 
         public void SetDrawObject(gtDrawObject draw_object)

@@ -271,6 +271,11 @@ namespace GpsViewNET
 		/// </summary>
 		public override void Draw(gtDrawHandle a, gtWindow b, gtThreadDrawing c)
 		{
+			// A drawing pass measures and draws the text on the map control's thread.
+			if (c != null && c.OnControlThread(() => this.Draw(a, b, null)))
+			{
+				return;
+			}
 			if (this.m_draw_handle == null)
 			{
 				a.AddReference();

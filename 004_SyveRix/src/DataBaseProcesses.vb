@@ -320,8 +320,11 @@ Public Module DataBaseProcesses
                         Try
                             MyTimeSpan = Now.Subtract(LastBackupCheck)
                             ' Old backup tables are checked at most once an hour, and never while
-                            ' LogDatabase.Visible is True.
-                            If MyTimeSpan.TotalHours > 1 And Not LogDatabase.Visible Then
+                            ' the LogDatabase window is shown. On this worker thread My.Forms would
+                            ' make another LogDatabase form, so the window is found among the open
+                            ' forms and old tables are deleted on the UI thread.
+                            Dim LogWindow As Form = Application.OpenForms("LogDatabase")
+                            If MyTimeSpan.TotalHours > 1 And (LogWindow Is Nothing OrElse Not LogWindow.Visible) Then
                                 Dim mycol As System.Data.DataColumn
                                 Dim tis As New List(Of TableInformation)
                                 Dim ti As TableInformation
@@ -374,7 +377,7 @@ Public Module DataBaseProcesses
                                             If (MakeAdate(backupname).Length = 8) And backupname <> "Log" _
                                           And backupname <> "LocationInfo" And backupname <> "ObjectData" Then
                                                 ProcessStatus = "Deleting table " & backupname
-                                                LogDatabase.DeleteLogTable(backupname)
+                                                Application.OpenForms("frmMain").Invoke(New MethodInvoker(Sub() LogDatabase.DeleteLogTable(backupname)))
                                                 MyLogger.WriteLogEntry("Deleted old LOG table: " & backupname)
                                             End If
                                             tis.RemoveAt(0)

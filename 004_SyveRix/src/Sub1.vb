@@ -565,7 +565,8 @@ Module Sub1
     ''' <summary>
     ''' Runs on the worker thread and never returns. It reads Application.OpenForms and writes
     ''' viewer properties, not controls, through DataToForm; UpdateObjectForms copies those
-    ''' properties into the controls.
+    ''' properties into the controls. It names the viewer's type with GetType: on this thread
+    ''' My.Forms.ObjectViewer would make another viewer form.
     ''' </summary>
     Private Sub ObjectView_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles BackgroundViewUpdate.DoWork
         Dim ID As Integer = -1
@@ -578,7 +579,7 @@ Module Sub1
                 Dim ObjViewer As ObjectViewer = Nothing
                 UpdatedOK = False
                 For Each item As Form In Application.OpenForms
-                    If item.GetType.ToString = My.Forms.ObjectViewer.GetType.ToString Then
+                    If item.GetType.ToString = GetType(ObjectViewer).ToString Then
                         UpdatedOK = True
                     End If
                 Next
@@ -598,7 +599,7 @@ Module Sub1
 
                             ' Update the screen text
 
-                            If item.GetType.ToString = My.Forms.ObjectViewer.GetType.ToString Then
+                            If item.GetType.ToString = GetType(ObjectViewer).ToString Then
                                 ObjViewer = CType(item, ObjectViewer)
                                 ID = ObjViewer.ID
                                 Try

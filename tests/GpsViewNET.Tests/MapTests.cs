@@ -212,5 +212,20 @@ namespace GpsViewNET.Tests
             m_map.Press(at.X + 100, at.Y);
             Assert.True(mouseDown);
         }
+
+        [Fact]
+        public void ADrawingPassLeavesALabelsTextToTheFormsThread()
+        {
+            // libgdiplus lays text out with pango, which corrupts memory when two threads do so at once
+            var label = m_map.NewLabel(); label.Position = At(-25, 134); label.Text = "Australia";
+            bool drawn = false;
+            m_map.OnDrawComplete += (sender, e) => drawn = true;
+            m_map.UpdateAsync();
+            System.Threading.Thread.Sleep(2000);          // the form's thread takes no messages
+            Assert.Equal(0, label.Width);                   // so the text is not measured yet
+            for (var until = DateTime.Now.AddSeconds(20); !drawn && DateTime.Now < until;) Application.DoEvents();
+            Assert.True(drawn);
+            Assert.True(label.Width > 0);
+        }
     }
 }
