@@ -144,8 +144,8 @@ Public Class ReceiveTests
         Dim Form As Communications = Forms.Communications
 
         Main.configIO_Click(Main.configIO, EventArgs.Empty)
-        ' Activating the form lists the ports again; without a window manager it is not activated.
-        Form.BuildComList()
+        ' Activated, as a window manager activates the window shown: it lists the ports again.
+        Raise(Form, "OnActivated", EventArgs.Empty)
         Form.ComTabs.SelectedIndex = 0
         Form.EnabledCheck1.Checked = True
         Assert.True(Form.SerFrame1.Enabled)
