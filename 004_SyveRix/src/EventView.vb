@@ -25,7 +25,7 @@ Public Class EventView
         For Each dr As DataRow In dtObjects.Rows
             If dr.RowState <> DataRowState.Deleted Then
                 Dim P As New GpsToolsNET.Position With {.Latitude = dr("Latitude"), .Longitude = dr("Longitude")}
-                ObjectList.Rows.Add(dr("Name"), PosToString(P), MakeDistance(P.Distance(Here, GpsToolsNET.DistanceMethod.dmEllipsoidal)), dr("Speed") & " " & SpeedUnits())
+                ObjectList.Rows.Add(dr("Name"), PosToString(P), MakeDistance(DistaceBetween(P, Here)), dr("Speed") & " " & SpeedUnits())
             End If
         Next
     End Sub
