@@ -42,19 +42,65 @@ namespace GpsViewNET
         }
 
         /// <summary>
-        /// Tests the box around the nodes, which is worked out first if the shape changed or was
-        /// never placed.
+        /// A map shape is hit where it is drawn: within half its pen's width of a part's line, in a
+        /// part that its brush fills, or on the object drawn at a node. The nodes' points are worked
+        /// out first if the shape changed or was never placed.
         /// </summary>
         [return: MarshalAs(UnmanagedType.U1)]
-        public override bool IsInside(gtPoint a)
+        public override unsafe bool IsInside(gtPoint a)
         {
             if (m_err_num != 0)
                 m_clear_err0();
+            bool bInside = false;
             m_pGtShape.LockObject();
             if (!m_bInit || m_is_modified())
                 m_calc_mapshape_dimension();
+            m_save_shape_state();
+            int x = a.GetX(), y = a.GetY(), n = 0;
+            float halfThickness = (float)m_pen.GetWidth() * 0.5f;
+            bool bFilled = !m_brush.GetTransparent();
+            int iParts = m_pGtShape.GetPartCount();
+            for (int iPart = 0; iPart < iParts && iPart < m_iMaxParts && !bInside; iPart++)
+            {
+                int iCount = (int)m_pVerticesNumber[iPart];
+                bool bInFill = false;
+                m_pGtShape.SetPartIndex(iPart);
+                for (int i = 0; i < iCount && !bInside; i++)
+                {
+                    // the line from the node before (a filled part is closed from its last node)
+                    tagPOINT p = m_pPointList[n + i], q = m_pPointList[n + (i + iCount - 1) % iCount];
+                    bInside = (i > 0 || bFilled) && m_near_line(p, q, x, y, halfThickness);
+                    if ((p.y > y) != (q.y > y) && x < q.x + (float)(p.x - q.x) * (y - q.y) / (p.y - q.y))
+                        bInFill = !bInFill;
+                    m_pGtShape.SetNodeIndex(i);
+                    gtDrawObject pDrawObject = m_node_object();
+                    if (pDrawObject == null)
+                        continue;
+                    pDrawObject.SetPoint(p.x, p.y);
+                    bInside |= pDrawObject.GetLeft() <= x && x <= pDrawObject.GetRight() && pDrawObject.GetTop() <= y && y <= pDrawObject.GetBottom();
+                    pDrawObject.SetPosition(null);
+                    if (!System.Environment.HasShutdownStarted)
+                    if (pDrawObject.ReleaseObject() == 0)
+                        pDrawObject.DestroyDrawObject();
+                }
+                bInside |= bFilled && bInFill;
+                n += iCount;
+            }
+            m_restore_shape_state();
             m_pGtShape.UnlockObject();
-            return base.IsInside(a);
+            return bInside;
+        }
+
+        /// <summary>
+        /// Whether (x, y) lies within halfThickness of the line from p to q, measured as gtLine
+        /// measures a line: across its longer axis, between its ends.
+        /// </summary>
+        private static bool m_near_line(tagPOINT p, tagPOINT q, int x, int y, float halfThickness)
+        {
+            float dx = q.x - p.x, dy = q.y - p.y;
+            if (Math.Abs(dx) > Math.Abs(dy))
+                return Math.Min(p.x, q.x) <= x && x <= Math.Max(p.x, q.x) && Math.Abs(p.y + dy / dx * (x - p.x) - y) <= halfThickness;
+            return dy != 0 && Math.Min(p.y, q.y) <= y && y <= Math.Max(p.y, q.y) && Math.Abs(p.x + dx / dy * (y - p.y) - x) <= halfThickness;
         }
 
         /// <summary>

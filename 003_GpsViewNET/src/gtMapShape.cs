@@ -388,6 +388,29 @@ namespace GpsViewNET
 			                        int x,int y,
                                     gtThreadDrawing thread)
         {
+            gtDrawObject pDrawObject = m_node_object();
+            if (pDrawObject == null)
+                return;
+
+            pDrawObject.SetPoint(x, y);
+            pDrawObject.Draw(draw_handle, seg_win, thread);
+            // The position is cleared so the shared object keeps no node-specific placement for
+            // the next use.
+            pDrawObject.SetPosition(null);
+
+            if (pDrawObject != null)
+            if (!System.Environment.HasShutdownStarted)
+            if (pDrawObject.ReleaseObject() == 0)
+                pDrawObject.DestroyDrawObject();
+        }
+
+        /// <summary>
+        /// The object drawn at the current node, with a reference for the caller: the per-node
+        /// object when one is registered for its ID, otherwise the shared template; null with
+        /// neither.
+        /// </summary>
+        private gtDrawObject m_node_object()
+        {
             gtDrawObject pDrawObject = null;
 
             if (m_bNodeObjectUsed)
@@ -407,24 +430,14 @@ namespace GpsViewNET
             if (pDrawObject == null)
             {
                 if (m_pNodeTemplate == null)
-                    return;
+                    return null;
 
-                // The extra reference balances the release at the end, so the template survives
-                // the draw.
+                // The extra reference balances the caller's release, so the template survives
+                // its use.
                 m_pNodeTemplate.AddReference();
                 pDrawObject = m_pNodeTemplate;
             }
-
-            pDrawObject.SetPoint(x, y);
-            pDrawObject.Draw(draw_handle, seg_win, thread);
-            // The position is cleared so the shared object keeps no node-specific placement for
-            // the next use.
-            pDrawObject.SetPosition(null);
-
-            if (pDrawObject != null)
-            if (!System.Environment.HasShutdownStarted)
-            if (pDrawObject.ReleaseObject() == 0)
-                pDrawObject.DestroyDrawObject();
+            return pDrawObject;
         }
 
         /// <summary>

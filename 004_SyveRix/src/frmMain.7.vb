@@ -15,6 +15,17 @@ Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
+    ''' Ctrl+click on a fence or point of interest whose info was shown: Edit Fence Data opens with its
+    ''' row.
+    ''' </summary>
+    Private Sub EditFence(ByVal FenceID As Integer)
+        Dim dr As DataRow = Nothing
+        FindDr(FenceID, dr, dtFences)
+        EditFenceData.SetupEditing(dr)
+        EditFenceData.Show()
+    End Sub
+
+    ''' <summary>
     ''' Handles a press on a map object. It shows the object's details, selects its grid row, and
     ''' arms an administrator drag that Map1_OnMouseMove carries out and Map1_MouseUp saves.
     ''' </summary>
@@ -123,6 +134,7 @@ Partial Friend Class frmMain
                         ' Tried in order: fence, then dot, then track dot. The first that reports
                         ' success is the only one shown.
                         OK = ShowFenceInfo(el.ID)
+                        If Shift = 2 And OK Then EditFence(el.ID)
                         If Not OK Then
                             OK = ShowDotInfo(el.ID)
                             If Not OK Then
@@ -180,11 +192,7 @@ Partial Friend Class frmMain
                             Dim XX As Boolean = ShowFenceInfo(ic.ID)
                             Dim InfoFound As Boolean = XX
 
-                            If Shift = 2 And InfoFound Then
-                                FindDr(ic.ID, dr, dtFences)
-                                EditFenceData.SetupEditing(dr)
-                                EditFenceData.Show()
-                            End If
+                            If Shift = 2 And InfoFound Then EditFence(ic.ID)
 
                             ' The direction arrow icon also shows this unit's own GPS info.
                             If CurrentSelObjID = DirectionArrowIconID Then
@@ -221,7 +229,7 @@ Partial Friend Class frmMain
                     Case ObjectType.otRectangle
                         rect = SelThingBeta
                         Msg = "Rectangle ID: " & CStr(rect.ID)
-                        ShowFenceInfo(rect.ID)
+                        If ShowFenceInfo(rect.ID) And Shift = 2 Then EditFence(rect.ID)
                         CurrentSelObjID = rect.ID
 
                         ObjectClickedOn = True

@@ -154,6 +154,23 @@ namespace GpsViewNET.Tests
         }
 
         [Fact]
+        public void AMapShapeIsHitOnItsLinesNodesAndFill_NotElsewhereInItsBox()
+        {
+            var icon = m_map.NewIcon("Car"); icon.Position = At(20, 20);
+            var route = new Shape { DatumGridTemplate = new Position() };
+            route.AddNode(0, 0, 0, 0); route.AddNode(40, 0, 0, 0); route.AddNode(40, 40, 0, 0);
+            var mapShape = m_map.NewMapShape(route);          // above the icon, as SyveRix's routes
+            mapShape.Border = new GpsViewNET.Pen { Width = 2 };
+            mapShape.NodeTemplate = m_map.NewIcon("Default");
+            Assert.Equal(icon.ID, ((GpsViewNET.Icon)m_map.GetByPosition(At(20, 20), null)).ID);
+            Assert.Null(m_map.GetByPosition(At(10, 30), null));
+            Assert.Equal(mapShape.ID, ((MapShape)m_map.GetByPosition(At(0, 20), null)).ID);
+            Assert.Equal(mapShape.ID, ((MapShape)m_map.GetByPosition(At(3, 37), null)).ID);   // the corner's icon
+            mapShape.Background = new GpsViewNET.Brush(0, 0, 255) { Transparent = false };
+            Assert.Equal(mapShape.ID, ((MapShape)m_map.GetByPosition(At(10, 30), null)).ID);
+        }
+
+        [Fact]
         public void ZoomRotationAndOffset_MoveWherePositionsShow()
         {
             Position east = At(0, 30);

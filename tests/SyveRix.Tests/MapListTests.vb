@@ -56,6 +56,30 @@ Public Class MapListTests
     End Sub
 
     ''' <summary>
+    ''' Ctrl and a click on an ellipse or a rectangle fence open its editor on that fence; Save renames
+    ''' it in its row and on the map.
+    ''' </summary>
+    <Fact>
+    Public Sub CtrlClickEditsTheFenceClicked()
+        NewMainWindow()
+        Configuration.CursorMode = Configuration.C_MODE_INFO
+        For Each Shape As String In {"ELLIPSE", "RECTANGE"}
+            Dim Centre As GpsToolsNET.Position = At(50, If(Shape = "ELLIPSE", -10, 10))
+            DataBases.dtFences.Rows.Add(-1 - DataBases.dtFences.Rows.Count, Shape, "Fences", Shape, "", 255, 2, True, False, 200000, 200000, 0, "", 0, 0, Centre.Latitude, Centre.Longitude)
+            Sub1.Load_fences()
+            Dim Fence As GpsViewNET.IDrawObject = Main.Map1.GetByID(Sub1.FindFenceID(Shape))
+            Raise(Main, "Map1_OnObjectDown", MouseButtons.Left, 2S, Centre, Main.Map1.Position2Point(Centre), Fence)
+
+            Assert.True(Forms.EditFenceData.Visible)
+            Assert.Equal({"Edit Fence Data", Shape}, {Forms.EditFenceData.Text, Forms.EditFenceData.NameBox.Text})
+            Forms.EditFenceData.NameBox.Text = Shape & " yard"
+            Forms.EditFenceData.Command2.PerformClick()
+            Assert.Single(SavedFences.Select("Name = '" & Shape & " yard'"))
+            Assert.Equal(Fence.ObjectType, Main.Map1.GetByID(Sub1.FindFenceID(Shape & " yard")).ObjectType)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' A group deleted from the user group list is gone from the database once the list is saved.
     ''' </summary>
     <Fact>
