@@ -737,7 +737,7 @@ Module Sub4
             If Not NewNode Is Nothing Then
                 If NewNode.ObjectType = GpsViewNET.ObjectType.MapShapeType Then
                     oShape = NewNode
-                    oShape.GetNodeObject(NodeNumber)
+                    oShape.Shape.NodeIndex = NodeNumber
                     OldPosition = oShape.Shape.Position
                 End If
             End If
@@ -748,7 +748,7 @@ Module Sub4
             If Not ocaption Is Nothing And Not OldPosition Is Nothing Then
                 If ocaption.ObjectType = GpsViewNET.ObjectType.MapShapeType Then
                     oShape = ocaption
-                    oShape.GetNodeObject(NodeNumber)
+                    oShape.Shape.NodeIndex = NodeNumber
                     oShape.Shape.Position = OldPosition
                 End If
             End If

@@ -64,7 +64,8 @@ Public Class DrawingTests
     ''' <summary>
     ''' A route clicked on the map keeps every waypoint, the first included, in the database, and is
     ''' drawn again with all of them; a waypoint that an administrator drags, pressed where the
-    ''' route's caption lies over it, is saved where it is let go.
+    ''' route's caption lies over it, is saved where it is let go; one pressed on its icon moves the
+    ''' caption at its node and no other.
     ''' </summary>
     <Fact>
     Public Sub ARouteKeepsEveryWaypoint()
@@ -90,6 +91,18 @@ Public Class DrawingTests
         DataBases.LoadSystemTables()
         Nodes = DataBases.dtRouteData.Select("RouteName = 'FERRY'", "TableIndex")
         Assert.Equal({50.0, 53.0, 54.0}, Nodes.Select(Function(Node) CDbl(Node("Latitude"))))
+
+        ' Pressed on the first waypoint's icon, up and left of the node, away from the captions,
+        ' the route's own shape is found; the caption at that node follows, and no other.
+        Configuration.PanTimer = 0
+        MapEvent("OnObjectDown", MouseButtons.Left, 3S, 51, -1, Route)
+        MapEvent("OnMouseMove", MouseButtons.Left, 3S, 49, 1)
+        Raise(Main.Map1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+        Dim Captions As GpsViewNET.MapShape = Main.Map1.GetByID(Sub4.FindRouteRow("FERRY")("CaptionID"))
+        Assert.Equal({49.0, 53.0, 54.0}, Enumerable.Range(0, 3).Select(Function(Node)
+                                                                           Captions.Shape.NodeIndex = Node
+                                                                           Return Captions.Shape.Position.Latitude
+                                                                       End Function))
     End Sub
 
     ''' <summary>
