@@ -96,13 +96,13 @@ namespace GpsShapeNET
             {
                 m_clear_err0();
             }
-            byte* src = (byte*)Module1.@new((uint)m_iRecordSize);
+            byte* src = (byte*)Module1.@new((uint)((m_iRecordSize + 3) & ~3));
             int num;
             int* ptr;
             ptr = (int*)src;
             num = 0;
             // Zeroes in 4-byte steps, so a record size not divisible by 4 writes past it up to the
-            // next multiple; a size of 6 writes 8 bytes.
+            // next multiple, which the allocation above covers; a size of 6 writes 8 bytes.
             if (0 < m_iRecordSize)
             {
                 do
