@@ -49,9 +49,9 @@ namespace GpsShapeNET
 					}
 				}
 				m_iActiveIndex += 1;
-				// m_iCurrent counts requested bytes, not chunk capacity, so unused tail space of a
-				// previous chunk is not counted.
-				m_iCurrent = m_iCurrent + size;
+				// m_iCurrent is measured in chunk capacity, so unused tail space of a previous chunk
+				// is counted and flat indexes match the mapping used by MemoryAt.
+				m_iCurrent = m_iChunkSize * m_iActiveIndex + size;
 				m_iTotalChunkSize += m_iChunkSize;
 				return m_pActiveChunk.GetMemoryChunk(size);
 			}
