@@ -874,6 +874,8 @@ namespace GpsViewNET
         // The lock is held for the whole native draw so an update cannot swap the handle while
         // drawing.
         draw_lock.Lock();
+        try
+        {
 
         // With an OnDraw subscriber, the map is drawn into a bitmap first so the handler can draw
         // over it before it reaches the screen.
@@ -895,6 +897,7 @@ namespace GpsViewNET
 
             g.Dispose();
             e.Graphics.DrawImage(b, 0, 0);
+            b.Dispose();
         }
         else
         {
@@ -907,7 +910,11 @@ namespace GpsViewNET
             e.Graphics.ReleaseHdc(hdc);
 
         }
-        draw_lock.Unlock();
+        }
+        finally
+        {
+            draw_lock.Unlock();
+        }
         // Clears the flag that Update and UpdateAsync set.
         pending_update = false;
     }

@@ -13,12 +13,13 @@ namespace GpsViewNET.Tests
     // The map control as SyveRix uses it, on the map libraries that ship with it, in a window.
     public class MapTests : IDisposable
     {
-        // a Map whose mouse can be pressed
+        // a Map whose mouse can be pressed and that can be painted
         private class ClickMap : GpsViewNET.Map
         {
             // Control.OnMouseDown, which the event of the same name hides
             public void Press(int x, int y) => typeof(Control).GetMethod("OnMouseDown", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
                 .Invoke(this, new object[] { new MouseEventArgs(MouseButtons.Left, 1, x, y, 0) });
+            public void Paint() => OnPaint(new PaintEventArgs(CreateGraphics(), ClientRectangle));
         }
 
         private static readonly string Maps = FindMaps();
@@ -206,9 +207,11 @@ namespace GpsViewNET.Tests
             var ellipse = m_map.NewEllipse();
             ellipse.Position = At(20, 40); ellipse.Width = 21; ellipse.Height = 21;
             ellipse.Brush = new GpsViewNET.Brush(255, 0, 0) { Transparent = false };
-            bool drawn = false;
+            bool drawn = false, thrown = false;
+            m_map.OnDraw += (sender, g) => { if (!thrown) { thrown = true; throw new InvalidOperationException(); } };
+            Assert.Throws<InvalidOperationException>(() => m_map.Paint());
             m_map.OnDrawComplete += (sender, e) => drawn = true;
-            m_map.UpdateAsync();
+            m_map.UpdateAsync();                            // a paint whose OnDraw threw leaves the map drawing
             for (var until = DateTime.Now.AddSeconds(20); !drawn && DateTime.Now < until;) Application.DoEvents();
             Assert.True(drawn);
             var shot = new System.Drawing.Bitmap(m_map.Width, m_map.Height);
