@@ -134,7 +134,7 @@ internal class gtRefresh : gtObject
 
     public void DoDraw([MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)] System.Boolean v)
     {
-        m_bDoDraw = true;
+        m_bDoDraw = v;
     }
 
 
