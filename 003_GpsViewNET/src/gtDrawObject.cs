@@ -178,11 +178,19 @@ public void SetPoint(int x, int y)
 	//lock
 	this.EnterLock();
 	// Edits the current point in place, so anyone holding this gtPoint sees the new coordinates;
-	// the cached spatial window is not cleared here.
+	// the cached spatial window is cleared when the point moves.
 	gtPoint po = this.m_point;
 	if (po.GetX() != x || po.GetY() != y)
 	{
 		this.m_dirty = true;
+		if (this.m_seg_win != null && !System.Environment.HasShutdownStarted)
+		{
+			if (this.m_seg_win.ReleaseObject() == 0)
+			{
+				this.m_seg_win.pq();
+			}
+			this.m_seg_win = null;
+		}
 		po.SetX(x);
 		this.m_point.SetY(y);
 	}
@@ -807,14 +815,14 @@ public gtWindow GetSegWin()
 		//  (left, top) -> (right, bottom)
 		this.m_seg_win = this.m_map.MakeSegWin(this.GetLeft(), this.GetTop(), this.m_width, this.m_height);
 	}
-	this.ExitLock();
-	// The field is read after leaving the lock; the caller gets its own reference and must release
+	// The field is read before leaving the lock; the caller gets its own reference and must release
 	// it.
 	gtWindow retVal = this.m_seg_win;
 	if (retVal != null)
 	{
 		retVal.AddReference();
 	}
+	this.ExitLock();
 	return retVal;
 }
 
