@@ -349,7 +349,7 @@ return new gtPoint(this.GetWidth(), this.GetHeight());
 			{
 				shh = -hc;
 			}
-			// Rotated bounding box: width = zoom*(|h·cos|+|w·sin|), height =
+			// Rotated bounding box: height = zoom*(|h·cos|+|w·sin|), width =
 			// zoom*(|w·cos|+|h·sin|); for 90 degrees a 40x20 bitmap becomes 20x40.
 			double scw = this.GetZoom() * (shh + shw);
 			double swh;
@@ -412,7 +412,7 @@ return new gtPoint(this.GetWidth(), this.GetHeight());
 			}
 			// Offsets and sizes are truncated to whole pixels before rendering at 24 bits per
 			// pixel.
-			this.m_alt_bitmap = bitmap.ZoomRotate((float)((int)osx), (float)((int)osy), (int)scw, (int)sch, (float)this.GetZoom(), this.GetRotationRads(), 24);
+			this.m_alt_bitmap = bitmap.ZoomRotate((float)((int)osx), (float)((int)osy), (int)sch, (int)scw, (float)this.GetZoom(), this.GetRotationRads(), 24);
 			// On an error from the source bitmap the partial result is dropped and the icon keeps
 			// its previous size.
 			if (this.m_copy_err(this.m_bitmap) != 0)
