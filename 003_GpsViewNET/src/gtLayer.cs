@@ -139,8 +139,11 @@ namespace GpsViewNET
 		public void Clear()
 		{
 			m_dirty = true;
-			// Cleared without the layer lock and without resetting m_iBufferObjects.
+			// Cleared under the layer lock; m_iBufferObjects is reset with the list.
+			m_csLayer.Lock();
 			m_objects.Clear();
+			m_iBufferObjects = 0;
+			m_csLayer.Unlock();
 		}
 
 		public int GetObjectIndex(gtDrawObject a)
@@ -248,12 +251,12 @@ namespace GpsViewNET
 		}
 
 		/// <summary>
-		/// An explicit ALWAYS mode still reports NEVER here; only AUTO is resolved against the
+		/// An explicit ALWAYS or NEVER mode is reported as set; only AUTO is resolved against the
 		/// object count.
 		/// </summary>
 		public int GetInternalBufferMode()
 		{
-			int retval = GT_BUFFERMODE_NEVER;
+			int retval = (m_bufferMode == GT_BUFFERMODE_ALWAYS) ? GT_BUFFERMODE_ALWAYS : GT_BUFFERMODE_NEVER;
 			if (m_bufferMode == GT_BUFFERMODE_AUTO)
 			{
 				retval = (m_iBufferObjects > 0) ? GT_BUFFERMODE_ALWAYS : GT_BUFFERMODE_NEVER;
