@@ -609,7 +609,7 @@ namespace GpsViewNET
 		public gtDrawObject GetObjectByIndex(int index)
 		{
 			this.m_layersLock.Lock();
-			gtDrawObject ret = this.m_active_layer.GetObjectByIndex(index);
+			gtDrawObject ret = (this.m_active_layer != null) ? this.m_active_layer.GetObjectByIndex(index) : null;
 			this.m_layersLock.Unlock();
 			return ret;
 		}
