@@ -55,6 +55,11 @@ namespace GpsViewNET
     /// <param name="use_priority">優先順位での挿入/挿入位置</param>
     public new void Insert(gtObject obj, int priority, bool use_priority)
     {
+        if(!use_priority)
+        {
+            Insert(obj, priority);
+            return;
+        }
         base.Insert(obj, priority, use_priority);
     }
 
