@@ -251,6 +251,10 @@ namespace GpsViewNET
                 else
                 {
                     m_pGtShape.UnlockObject();
+                    if (pShapePosition != null)
+                    if (!System.Environment.HasShutdownStarted)
+                    if (pShapePosition.ReleaseObject() == 0)
+                        pShapePosition.DestroyPosition();
                     // A null position is passed straight through and skips the grid/datum
                     // conversion below.
                     if (a == null)
