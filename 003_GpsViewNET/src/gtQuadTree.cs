@@ -137,7 +137,7 @@ namespace GpsViewNET
               {
                 int tmp=0;
                 tmp = m_iBottomRightY;
-                m_nodeBottomLeft = new gtQuadTreeNode(m_iTopLeftX,    tmp - m_iWidth,   m_iTopLeftX +  m_iWidth ,    tmp );
+                m_nodeBottomLeft = new gtQuadTreeNode(m_iTopLeftX,    tmp - m_iHeight,   m_iTopLeftX +  m_iWidth ,    tmp );
               }
               returnValue = m_nodeBottomLeft.Add(obj, (currentDeapth-1), topLeftX, topLeftY, lowerRightX, lowerRightY);
 
@@ -147,7 +147,7 @@ namespace GpsViewNET
                 {
                   int tmp=0;
                   tmp = m_iBottomRightY;
-                  m_nodeBottomRight = new gtQuadTreeNode(m_iTopLeftX + m_iWidth,   tmp - m_iWidth, m_iBottomRightX,               tmp              );
+                  m_nodeBottomRight = new gtQuadTreeNode(m_iTopLeftX + m_iWidth,   tmp - m_iHeight, m_iBottomRightX,               tmp              );
 
                 }
                 returnValue = m_nodeBottomRight.Add(obj, (currentDeapth-1), topLeftX, topLeftY, lowerRightX, lowerRightY);
