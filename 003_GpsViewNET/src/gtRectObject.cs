@@ -37,12 +37,14 @@ namespace GpsViewNET
 		public override void MapRescaled()
 		{
 
-			// Positions are reprojected only when both are set; with one or neither set, the base
-			// class handles the rescale.
-			if (m_position1 != null && m_position2 != null)
+			// Each position that is set is reprojected; with neither set, the base class handles
+			// the rescale.
+			if (m_position1 != null || m_position2 != null)
 			{
-				SetPosition1(m_position1);
-				SetPosition2(m_position2);
+				if (m_position1 != null)
+					SetPosition1(m_position1);
+				if (m_position2 != null)
+					SetPosition2(m_position2);
 			}
 			else
 			{
