@@ -739,6 +739,9 @@ namespace GpsViewNET
 		
 		public double PartArea()
 		{
+			if (m_err_num != 0)
+				m_clear_err0();
+
 			try
 			{
 				return m_pNetShape.PartArea();
