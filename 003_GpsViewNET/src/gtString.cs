@@ -535,6 +535,9 @@ internal unsafe class gtString : gtObject
     {
         System.Int32 len;
 
+        if (target == null)
+            return -1;
+
         if (target != null)
             len = (System.Int16)target.m_pString.Length;
         else
