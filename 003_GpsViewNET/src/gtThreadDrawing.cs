@@ -191,7 +191,7 @@ namespace GpsViewNET
                     if (list != null)
                     {
                         /* For each object in the list do */
-                        for (int i = 1; i <= paint_list.Count(); i++)
+                        for (int i = paint_list.Count(); i >= 1; i--)
                         {
                             /* Remove the object and set the abort draw flag to false for it */
                             draw_object = (gtDrawObject)paint_list.GetByIndex(i);
@@ -293,11 +293,7 @@ namespace GpsViewNET
                 do
                 {
                     draw_object.SetAbortDraw(true);
-                    // Releases one reference per object while it stays in the list; the list no
-                    // longer owns that reference afterwards.
-                    if (draw_object != null && Environment.HasShutdownStarted == false)
-                        if (draw_object.ReleaseObject() == 0)
-                            draw_object.py();
+                    // The list keeps its reference; the next pass removes and releases each object.
                 }
                 while ((draw_object = (gtDrawObject)paint_list.Next()) != null);
             }
