@@ -224,6 +224,22 @@ namespace GpsViewNET
     /// </summary>
     public void DestroyTimerEvent()
     {
+        if(m_instance != null && Environment.HasShutdownStarted == false)
+        {
+            if(m_instance.ReleaseObject() == 0)
+            {
+                m_instance.DestroyObject();
+            }
+            m_instance = null;
+        }
+        if(m_param != null && Environment.HasShutdownStarted == false)
+        {
+            if(m_param.ReleaseObject() == 0)
+            {
+                m_param.DestroyObject();
+            }
+            m_param = null;
+        }
         GC.SuppressFinalize(this);
     }
 }
