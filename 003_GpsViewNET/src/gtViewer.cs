@@ -1049,7 +1049,7 @@ namespace GpsViewNET
                 m_clear_err0();
             gtLayers pAPIList = m_layers;
             if (pAPIList != null)
-                pAPIList.GetObjectIndex(a);
+                return pAPIList.GetObjectIndex(a);
             return 0;
         }
 
@@ -1546,14 +1546,14 @@ namespace GpsViewNET
                 bDirty = ((modified = m_iModifications) == m_iLastAskedModifications) ? false : true;
 
                 if (bDirty != true)
-                    pMap.GetBitmapDirty();
+                    bDirty = pMap.GetBitmapDirty();
 
                 if (bDirty == false)
                 {
                     if (m_last_seg != null)
                     {
                         pWin = GetSegWin();
-                        bDirty = true;
+                        bDirty = !m_last_seg.Compare(pWin);
 
                         if (pWin != null && !System.Environment.HasShutdownStarted) //There are multiple ways to unref a FreeOnRelease object
                         {

@@ -123,6 +123,9 @@ namespace GpsViewNET.Tests
             route.AddNode(120, -10, 0, 0); route.AddNode(140, -20, 0, 0);
             var mapShape = m_map.NewMapShape(route);
             Assert.Throws<GpsException>(() => m_map.NewIcon("no such icon"));
+            m_map.SetIndex(ellipse, -1);                   // the draw order, as SyveRix puts an object on top
+            Assert.Equal(6, m_map.GetIndex(ellipse));
+            Assert.Equal(4, m_map.GetIndex(icon));
 
             var objects = new IDrawObject[] { ellipse, rectangle, line, label, icon, mapShape };
             var at = new[] { At(10, 10), At(35, -35), At(-15, 5), At(-40, 100), At(50, 100), At(-15, 130) };
