@@ -32,9 +32,8 @@ namespace GpsViewNET {
 
       m_pCriticalSection.Lock ();
       gtAssignment assignment = m_pCurrentAssignment;
-      m_pCriticalSection.Unlock ();
-
       if (assignment!=null) assignment.AddReference ();
+      m_pCriticalSection.Unlock ();
 
       return assignment;
     }
@@ -262,6 +261,7 @@ namespace GpsViewNET {
                 break;
               assignment.Callback (m_pThread, null);
 
+              m_pCriticalSection.Lock ();
               if ((m_pCurrentAssignment!=null)&&(!Environment.HasShutdownStarted)) {
                 if (m_pCurrentAssignment.ReleaseObject ()==0) {
                   assignment = m_pCurrentAssignment;
@@ -270,6 +270,7 @@ namespace GpsViewNET {
                 }
                 m_pCurrentAssignment = null;
               }
+              m_pCriticalSection.Unlock ();
             } while (m_bAlive);
         } else {
           gtAssignment assignment;
@@ -282,6 +283,7 @@ namespace GpsViewNET {
               if (assignment!=null) {
                 assignment.Callback (m_pThread, null);
 
+                m_pCriticalSection.Lock ();
                 if ((m_pCurrentAssignment!=null)&&(!Environment.HasShutdownStarted)) {
                   if (m_pCurrentAssignment.ReleaseObject ()==0) {
                     assignment = m_pCurrentAssignment;
@@ -290,6 +292,7 @@ namespace GpsViewNET {
                   }
                   m_pCurrentAssignment = null;
                 }
+                m_pCriticalSection.Unlock ();
               }
 
               // Keeps taking jobs from the dedicated queue until it is empty, so the jobs of this
