@@ -33,7 +33,7 @@ internal partial class gtArrayList : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}
@@ -50,7 +50,7 @@ internal partial class gtArrayList : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}
@@ -67,7 +67,7 @@ internal partial class gtArrayList : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}
@@ -84,7 +84,7 @@ internal partial class gtArrayList : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}
@@ -187,7 +187,7 @@ internal partial class gtArrayList : gtObject
 				// with oc.
 				if (gtObject != null && !System.Environment.HasShutdownStarted && 0 == gtObject.ReleaseObject())
 				{
-					gtObject.oc();
+					gtObject.DestroyObject();
 				}
 				num = num + 1;
 			}
@@ -248,7 +248,7 @@ internal partial class gtArrayList : gtObject
         if (gtObject != null && !System.Environment.HasShutdownStarted &&
                0 == gtObject.ReleaseObject())
         {
-            gtObject.oc();
+            gtObject.DestroyObject();
         }
         this.m_pObjects[index] = @object;
         if (@object != null)

@@ -23,7 +23,7 @@ namespace GpsShapeNET
             {
                 if (!flag)
                 {
-                    oc();
+                    DestroyObject();
                 }
             }
         }

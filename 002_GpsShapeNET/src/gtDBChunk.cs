@@ -129,7 +129,7 @@ namespace GpsShapeNET
             m_iUsedRecords = iUsedCount;
         }
 
-        public void oj()
+        public void DestroyDBChunk()
         {
             GC.SuppressFinalize(this);
             GetType().GetMethod("Finalize", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(this, null);

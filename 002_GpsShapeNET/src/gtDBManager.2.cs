@@ -25,7 +25,7 @@ namespace GpsShapeNET
                 m_iLastIndex = 0;
                 if (!Environment.HasShutdownStarted && first.ReleaseObject() == 0)
                 {
-                    first.oj();
+                    first.DestroyDBChunk();
                 }
             }
             if (index < 0 || index > m_iTotalUsedRecord)
@@ -82,7 +82,7 @@ namespace GpsShapeNET
                 m_iLastIndex = 0;
                 if (!Environment.HasShutdownStarted && first.ReleaseObject() == 0)
                 {
-                    first.oj();
+                    first.DestroyDBChunk();
                 }
             }
         }

@@ -38,7 +38,7 @@ namespace GpsShapeNET
             {
                 if (!flag)
                 {
-                    oc();
+                    DestroyObject();
                 }
             }
         }
@@ -61,7 +61,7 @@ namespace GpsShapeNET
 			{
 				if (!flag)
 				{
-					oc();
+					DestroyObject();
 				}
 			}
 		}
@@ -102,18 +102,18 @@ namespace GpsShapeNET
                         // Drops any earlier held copy before replacing it.
                         if (val2 != null && !Environment.HasShutdownStarted && val2.ReleaseObject() == 0)
                         {
-                            val2.oj();
+                            val2.DestroyDBChunk();
                         }
                         val2 = val;
                     }
                     i = checked(i + 1);
                     if (val != null && !Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                     {
-                        val.oj();
+                        val.DestroyDBChunk();
                     }
                     if (val4 != null && !Environment.HasShutdownStarted && val4.ReleaseObject() == 0)
                     {
-                        val4.oj();
+                        val4.DestroyDBChunk();
                     }
                     val4 = (gtDBChunk)m_pChunkList.Next();
                 }
@@ -124,7 +124,7 @@ namespace GpsShapeNET
                 val3.m_set_active_chunk(m_iActiveChunkIndex, val2, m_iActiveRecordIndex);
                 if (!Environment.HasShutdownStarted && val2.ReleaseObject() == 0)
                 {
-                    val2.oj();
+                    val2.DestroyDBChunk();
                 }
             }
             val3.m_iLastIndex = m_iLastIndex;
@@ -146,7 +146,7 @@ namespace GpsShapeNET
                 gtLinkedList val = m_pChunkList;
                 if (val != null)
                 {
-                    val.oi();
+                    val.DestroyObject();
                 }
             }
             m_pChunkList = null;
@@ -185,7 +185,7 @@ namespace GpsShapeNET
                 gtDBChunk val = m_pActiveChunk;
                 if (val != null)
                 {
-                    val.oj();
+                    val.DestroyDBChunk();
                 }
             }
             m_pActiveChunk = pDBChunk;
@@ -263,7 +263,7 @@ namespace GpsShapeNET
                     m_iLastIndex = 0;
                     if (!Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                     {
-                        val.oj();
+                        val.DestroyDBChunk();
                     }
                     return true;
                 }
@@ -281,7 +281,7 @@ namespace GpsShapeNET
                     m_set_active_chunk(num7, val, usedCount);
                     if (!Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                     {
-                        val.oj();
+                        val.DestroyDBChunk();
                     }
                     m_iLastIndex = index;
                     return true;
@@ -303,13 +303,13 @@ namespace GpsShapeNET
                             m_iLastIndex = index;
                             if (!Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                             {
-                                val.oj();
+                                val.DestroyDBChunk();
                             }
                             return true;
                         }
                         if (!Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                         {
-                            val.oj();
+                            val.DestroyDBChunk();
                         }
                     }
                 }
@@ -327,13 +327,13 @@ namespace GpsShapeNET
                             m_iLastIndex = index;
                             if (!Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                             {
-                                val.oj();
+                                val.DestroyDBChunk();
                             }
                             return true;
                         }
                         if (!Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                         {
-                            val.oj();
+                            val.DestroyDBChunk();
                         }
                     }
                 }
@@ -355,7 +355,7 @@ namespace GpsShapeNET
                         }
                         if (!Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                         {
-                            val.oj();
+                            val.DestroyDBChunk();
                         }
                         val = (gtDBChunk)m_pChunkList.Next();
                         if (val == null)
@@ -369,7 +369,7 @@ namespace GpsShapeNET
                     m_iLastIndex = index;
                     if (!Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                     {
-                        val.oj();
+                        val.DestroyDBChunk();
                     }
                 }
                 return result;
@@ -402,7 +402,7 @@ namespace GpsShapeNET
             {
                 if (val != null && !Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                 {
-                    val.oj();
+                    val.DestroyDBChunk();
                 }
                 return;
             }
@@ -417,7 +417,7 @@ namespace GpsShapeNET
                     m_set_active_chunk(chunkindex + 1, val, 0);
                     if (val != null && !Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                     {
-                        val.oj();
+                        val.DestroyDBChunk();
                     }
                 }
                 else
@@ -427,7 +427,7 @@ namespace GpsShapeNET
                     m_split(pDBChunk, val, m_iActiveRecordIndex);
                     if (val != null && !Environment.HasShutdownStarted && val.ReleaseObject() == 0)
                     {
-                        val.oj();
+                        val.DestroyDBChunk();
                     }
                     m_pActiveChunk.InsertRecord(m_iActiveRecordIndex, data);
                 }
@@ -490,7 +490,7 @@ namespace GpsShapeNET
             m_iLastIndex = iLastIndex;
         }
 
-        public void ok()
+        public void DestroyDBManager()
         {
             GC.SuppressFinalize(this);
             GetType().GetMethod("Finalize", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(this, null);

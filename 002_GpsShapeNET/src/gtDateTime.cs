@@ -15,7 +15,7 @@ namespace GpsShapeNET
 				m_date_time = dateTime;
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 		public gtDateTime(gtString time)
 		{
@@ -25,7 +25,7 @@ namespace GpsShapeNET
 				m_set_date_time(null, time);
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 		public gtDateTime(gtString date, gtString time)
 		{
@@ -35,7 +35,7 @@ namespace GpsShapeNET
 				m_set_date_time(date, time);
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 		public gtDateTime(gtDateTime a)
 		{
@@ -46,7 +46,7 @@ namespace GpsShapeNET
 				m_date_time = result;
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 		public gtDateTime()
 		{
@@ -57,7 +57,7 @@ namespace GpsShapeNET
 				m_date_time = dt;
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 		public gtDateTime Add(gtTimeSpan time_span)
 		{

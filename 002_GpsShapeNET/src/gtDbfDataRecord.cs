@@ -24,7 +24,7 @@ namespace GpsShapeNET
 			finally
 			{
 				// Calls oc only when the constructor body did not complete.
-				if(func == false) {oc();}
+				if(func == false) {DestroyObject();}
 			}
 		}
 

@@ -55,7 +55,7 @@ namespace GpsShapeNET
 				{
 					if (m_pMainFile.ReleaseObject() == 0)
 					{
-						m_pMainFile?.om();
+						m_pMainFile?.DestroyObject();
 					}
 					m_pMainFile = null;
 				}
@@ -69,7 +69,7 @@ namespace GpsShapeNET
 				{
 					if (m_pFileName.ReleaseObject() == 0)
 					{
-						m_pFileName?.od();
+						m_pFileName?.DestroyObject();
 					}
 					m_pFileName = null;
 				}

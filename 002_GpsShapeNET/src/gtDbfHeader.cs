@@ -26,7 +26,7 @@ namespace GpsShapeNET
 				m_iRecordCount = 0;
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 		public gtVersion GetVersion()
 		{

@@ -33,7 +33,7 @@ namespace GpsShapeNET
 					if(m_pActiveChunk.ReleaseObject()==0)
 					{
 						gtSimpleChunk dummyproperty = m_pActiveChunk;
-						if(dummyproperty != null) dummyproperty.oo();
+						if(dummyproperty != null) dummyproperty.DestroyObject();
 					}
 					m_pActiveChunk = null;
 				}
@@ -45,7 +45,7 @@ namespace GpsShapeNET
 				{
 					if(NewChunk.ReleaseObject()==0)
 					{
-						if(NewChunk != null) NewChunk.oo();
+						if(NewChunk != null) NewChunk.DestroyObject();
 					}
 				}
 				m_iActiveIndex += 1;
@@ -120,7 +120,7 @@ namespace GpsShapeNET
 					if(m_pActiveChunk.ReleaseObject()==0)
 					{
 						gtSimpleChunk dummyproperty = m_pActiveChunk;
-						if(dummyproperty != null) dummyproperty.oo();
+						if(dummyproperty != null) dummyproperty.DestroyObject();
 					}
 					m_pActiveChunk = null;
 				}
@@ -129,7 +129,7 @@ namespace GpsShapeNET
 				{
 					if(NewChunk.ReleaseObject()==0)
 					{
-						if(NewChunk != null) NewChunk.oo();
+						if(NewChunk != null) NewChunk.DestroyObject();
 					}
 				}
 			}

@@ -53,7 +53,7 @@ internal partial class gtFile : gtObject
 			// finalizer-time teardown does not touch other objects.
 			if (gtString != null && !System.Environment.HasShutdownStarted && 0 == gtString.ReleaseObject())
 			{
-				gtString.od();
+				gtString.DestroyObject();
 			}
 			flag = true;
 		}
@@ -63,7 +63,7 @@ internal partial class gtFile : gtObject
 			// holds.
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}
@@ -81,7 +81,7 @@ internal partial class gtFile : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}
@@ -107,7 +107,7 @@ internal partial class gtFile : gtObject
 			this.Open(gtString, 1);
 			if (gtString != null && !System.Environment.HasShutdownStarted && 0 == gtString.ReleaseObject())
 			{
-				gtString.od();
+				gtString.DestroyObject();
 			}
 			flag = true;
 		}
@@ -115,7 +115,7 @@ internal partial class gtFile : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}
@@ -133,7 +133,7 @@ internal partial class gtFile : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}
@@ -150,7 +150,7 @@ internal partial class gtFile : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}
@@ -169,7 +169,7 @@ internal partial class gtFile : gtObject
 		this.Open(gtString, mode);
 		if (gtString != null && !System.Environment.HasShutdownStarted && 0 == gtString.ReleaseObject())
 		{
-			gtString.od();
+			gtString.DestroyObject();
 		}
 	}
 
@@ -187,7 +187,7 @@ internal partial class gtFile : gtObject
 		this.Open(path, gtString, mode);
 		if (gtString != null && !System.Environment.HasShutdownStarted && 0 == gtString.ReleaseObject())
 		{
-			gtString.od();
+			gtString.DestroyObject();
 		}
 	}
 
@@ -415,7 +415,7 @@ internal partial class gtFile : gtObject
 		this.Delete(path, gtString);
 		if (gtString != null && !System.Environment.HasShutdownStarted && 0 == gtString.ReleaseObject())
 		{
-			gtString.od();
+			gtString.DestroyObject();
 		}
 	}
 
@@ -436,7 +436,7 @@ internal partial class gtFile : gtObject
 		this.Delete(gtString);
 		if (gtString != null && !System.Environment.HasShutdownStarted && 0 == gtString.ReleaseObject())
 		{
-			gtString.od();
+			gtString.DestroyObject();
 		}
 	}
 

@@ -43,7 +43,7 @@ internal class gtManagedShapeCache : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}
@@ -144,7 +144,7 @@ internal class gtManagedShapeCache : gtObject
 						// cleared.
 						if (!System.Environment.HasShutdownStarted && 0 == gtShape.ReleaseObject())
 						{
-							gtShape.ol();
+							gtShape.DestroyObject();
 						}
 					}
 					num = num + 1;

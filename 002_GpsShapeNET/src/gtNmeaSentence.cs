@@ -39,14 +39,14 @@ namespace GpsShapeNET
 					if(sentence.ReleaseObject()==0)
 					{
 						gtString dummyproperty = sentence;
-						if(dummyproperty != null) dummyproperty.od();
+						if(dummyproperty != null) dummyproperty.DestroyObject();
 					}
 				}
 				func = true;
 			}
 			finally
 			{
-				if(func == false) {oc();}
+				if(func == false) {DestroyObject();}
 			}
 		}
 
@@ -61,7 +61,7 @@ namespace GpsShapeNET
 			}
 			finally
 			{
-				if(func == false) {oc();}
+				if(func == false) {DestroyObject();}
 			}
 		}
 
@@ -78,14 +78,14 @@ namespace GpsShapeNET
 					if(sentence.ReleaseObject()==0)
 					{
 						gtString dummyproperty = sentence;
-						if(dummyproperty != null) dummyproperty.od();
+						if(dummyproperty != null) dummyproperty.DestroyObject();
 					}
 				}
 				func = true;
 			}
 			finally
 			{
-				if(func == false) {oc();}
+				if(func == false) {DestroyObject();}
 			}
 		}
 
@@ -99,7 +99,7 @@ namespace GpsShapeNET
 			}
 			finally
 			{
-				if(func == false) {oc();}
+				if(func == false) {DestroyObject();}
 			}
 		}
 
@@ -111,7 +111,7 @@ namespace GpsShapeNET
 				if(m_sentence.ReleaseObject()==0)
 				{
 					gtString dummyproperty = m_sentence;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_sentence = null;
 			}
@@ -120,7 +120,7 @@ namespace GpsShapeNET
 				if(m_sentence_crlf.ReleaseObject()==0)
 				{
 					gtString dummyproperty = m_sentence_crlf;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_sentence_crlf = null;
 			}
@@ -129,7 +129,7 @@ namespace GpsShapeNET
 				if(m_strCmd.ReleaseObject()==0)
 				{
 					gtString dummyproperty = m_strCmd;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_strCmd = null;
 			}
@@ -138,7 +138,7 @@ namespace GpsShapeNET
 				if(m_strFullCmd.ReleaseObject()==0)
 				{
 					gtString dummyproperty = m_strFullCmd;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_strFullCmd = null;
 			}
@@ -147,7 +147,7 @@ namespace GpsShapeNET
 				if(m_strCommandIncludingPrefix.ReleaseObject()==0)
 				{
 					gtString dummyproperty = m_strCommandIncludingPrefix;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_strCommandIncludingPrefix = null;
 			}
@@ -174,7 +174,7 @@ namespace GpsShapeNET
 				if(strSentence.ReleaseObject()==0)
 				{
 					gtString dummyproperty = strSentence;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 		}
@@ -193,7 +193,7 @@ namespace GpsShapeNET
 				if(strBuffer.ReleaseObject()==0)
 				{
 					gtString dummyproperty = strBuffer;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 			return iReturn;
@@ -210,7 +210,7 @@ namespace GpsShapeNET
 				if(strBuffer.ReleaseObject()==0)
 				{
 					gtString dummyproperty = strBuffer;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 			return dResult;
@@ -225,7 +225,7 @@ namespace GpsShapeNET
 				if(strValue.ReleaseObject()==0)
 				{
 					gtString dummyproperty = strValue;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 		}
@@ -240,7 +240,7 @@ namespace GpsShapeNET
 				if(strValue.ReleaseObject()==0)
 				{
 					gtString dummyproperty = strValue;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 		}
@@ -256,7 +256,7 @@ namespace GpsShapeNET
 				if(p_sfield.ReleaseObject()==0)
 				{
 					gtString dummyproperty = p_sfield;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 		}
@@ -308,7 +308,7 @@ namespace GpsShapeNET
 				if(sBuffer.ReleaseObject()==0)
 				{
 					gtString dummyproperty = sBuffer;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 			return dLen;
@@ -325,7 +325,7 @@ namespace GpsShapeNET
 				if(pStrCmd.ReleaseObject()==0)
 				{
 					gtString dummyproperty = pStrCmd;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 		}
@@ -392,7 +392,7 @@ namespace GpsShapeNET
 				if(strStatus.ReleaseObject()==0)
 				{
 					gtString dummyproperty = strStatus;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 			return result;

@@ -48,7 +48,7 @@ namespace GpsShapeNET
 				{
 					if (m_pMainFile.ReleaseObject() == 0)
 					{
-						m_pMainFile?.om();
+						m_pMainFile?.DestroyObject();
 					}
 					m_pMainFile = null;
 				}
@@ -71,7 +71,7 @@ namespace GpsShapeNET
 					{
 						if (m_elementTop.ReleaseObject() == 0)
 						{
-							m_elementTop?.pq();
+							m_elementTop?.DestroyObject();
 						}
 						m_elementTop = null;
 					}
@@ -126,7 +126,7 @@ namespace GpsShapeNET
 				{
 					if (m_gtCustomGrid.ReleaseObject() == 0)
 					{
-						m_gtCustomGrid?.of();
+						m_gtCustomGrid?.DestroyObject();
 					}
 					m_gtCustomGrid = null;
 				}

@@ -116,7 +116,7 @@ namespace GpsShapeNET
 				}
 			}
 			if(mpos!=null && !System.Environment.HasShutdownStarted && mpos.ReleaseObject()==0) {
-				mpos.og();
+				mpos.DestroyObject();
 			}
 			ExitLock();
 		}
@@ -231,7 +231,7 @@ namespace GpsShapeNET
 			gtDBManager pDatabase=new gtDBManager(m_shape_size, 20, 50, 100);
 			m_pPartList.Insert(pDatabase, index+1, false);
 			if(!System.Environment.HasShutdownStarted && pDatabase.ReleaseObject()==0) {
-				pDatabase.ok();
+				pDatabase.DestroyDBManager();
 			}
 			m_bIsPartOK=true;
 			m_set_part_index(index);
@@ -437,7 +437,7 @@ namespace GpsShapeNET
 						}
 						m_pPartList.Insert(pDatabase, -1, false);
 						if(!System.Environment.HasShutdownStarted && pDatabase.ReleaseObject()==0) {
-							pDatabase.ok();
+							pDatabase.DestroyDBManager();
 						}
 					}
 					m_bDBInitiated=true;
@@ -531,7 +531,7 @@ namespace GpsShapeNET
 							m_put_node(i, rec);
 						}
 						if(!System.Environment.HasShutdownStarted && pos.ReleaseObject()==0) {
-							pos.og();
+							pos.DestroyObject();
 						}
 					}
 				}
@@ -919,7 +919,7 @@ namespace GpsShapeNET
 				gtPosition pos=m_pTemplatePosition.Copy();
 				copy.SetDatumGridTemplate(pos);
 				if(!System.Environment.HasShutdownStarted && pos.ReleaseObject()==0) {
-					pos.og();
+					pos.DestroyObject();
 				}
 			}
 			copy.m_shapeFile=m_shapeFile;
@@ -998,7 +998,7 @@ namespace GpsShapeNET
 		private void m_free_parts ()
 		{
 			if(m_pPartList!=null && !System.Environment.HasShutdownStarted && m_pPartList.ReleaseObject()==0) {
-				m_pPartList.oi();
+				m_pPartList.DestroyObject();
 			}
 			m_pPartList=null;
 			m_pPartDBManager=null;

@@ -73,7 +73,7 @@ namespace GpsShapeNET
 			}
 			finally {
 				if(!ok) {
-					oc();
+					DestroyObject();
 				}
 			}
 		}
@@ -89,7 +89,7 @@ namespace GpsShapeNET
 			}
 			finally {
 				if(!ok) {
-					oc();
+					DestroyObject();
 				}
 			}
 		}
@@ -104,7 +104,7 @@ namespace GpsShapeNET
 			}
 			finally {
 				if(!ok) {
-					oc();
+					DestroyObject();
 				}
 			}
 		}
@@ -262,7 +262,7 @@ namespace GpsShapeNET
 				// A failed conversion may still have returned an object. Its reference is dropped
 				// here, and the method reports false, meaning outside.
 				if(mpos!=null && !System.Environment.HasShutdownStarted && mpos.ReleaseObject()==0) {
-					mpos.og();
+					mpos.DestroyObject();
 				}
 				ExitLock();
 				return false;
@@ -278,7 +278,7 @@ namespace GpsShapeNET
 				ok=IsInside(mpos.GetLongitudeDecDeg(), mpos.GetLatitudeDecDeg());
 			}
 			if(mpos!=null && !System.Environment.HasShutdownStarted && mpos.ReleaseObject()==0) {
-				mpos.og();
+				mpos.DestroyObject();
 			}
 			ExitLock();
 			return ok;
@@ -495,7 +495,7 @@ namespace GpsShapeNET
 				// A conversion error returns 0.0, which is the same value as a point lying on a
 				// node. Callers cannot tell the two apart from the return value.
 				if(mpos!=null && !System.Environment.HasShutdownStarted && mpos.ReleaseObject()==0) {
-					mpos.og();
+					mpos.DestroyObject();
 				}
 				ExitLock();
 				return 0.0;
@@ -511,7 +511,7 @@ namespace GpsShapeNET
 				distance=FindClosestNode(mpos.GetLongitudeDecDeg(), mpos.GetLatitudeDecDeg());
 			}
 			if(mpos!=null && !System.Environment.HasShutdownStarted && mpos.ReleaseObject()==0) {
-				mpos.og();
+				mpos.DestroyObject();
 			}
 			ExitLock();
 			return distance;
@@ -526,7 +526,7 @@ namespace GpsShapeNET
 
 			if(m_err_num!=0) {
 				if(mpos!=null && !System.Environment.HasShutdownStarted && mpos.ReleaseObject()==0) {
-					mpos.og();
+					mpos.DestroyObject();
 				}
 				ExitLock();
 				return 0.0;
@@ -539,7 +539,7 @@ namespace GpsShapeNET
 				trueDistance=FindClosestVector(mpos.GetLongitudeDecDeg(), mpos.GetLatitudeDecDeg() );
 			}
 			if(mpos!=null && !System.Environment.HasShutdownStarted && mpos.ReleaseObject()==0) {
-				mpos.og();
+				mpos.DestroyObject();
 			}
 			ExitLock();
 			return trueDistance;
@@ -564,7 +564,7 @@ namespace GpsShapeNET
 				pPosition.AddReference();
 			}
 			if(temp!=null && !System.Environment.HasShutdownStarted && temp.ReleaseObject()==0) {
-				temp.og();
+				temp.DestroyObject();
 			}
 			gtPosition val=m_pTemplatePosition;
 			ExitLock();
@@ -590,7 +590,7 @@ namespace GpsShapeNET
 				if(m_pTemplatePosition.ReleaseObject()==0) {
 					gtPosition cleanup=m_pTemplatePosition;
 					if(cleanup!=null) {
-						cleanup.og();
+						cleanup.DestroyObject();
 					}
 				}
 				m_pTemplatePosition=null;
@@ -858,7 +858,7 @@ namespace GpsShapeNET
 			if(m_pNodePosition.ReleaseObject()==0) {
 				gtPosition cleanup=m_pNodePosition;
 				if(cleanup!=null) {
-					cleanup.og();
+					cleanup.DestroyObject();
 				}
 			}
 			m_pNodePosition=null;
@@ -867,7 +867,7 @@ namespace GpsShapeNET
 			if(m_pTemplatePosition.ReleaseObject()==0) {
 				gtPosition cleanup=m_pTemplatePosition;
 				if(cleanup!=null) {
-					cleanup.og();
+					cleanup.DestroyObject();
 				}
 			}
 			m_pTemplatePosition=null;
@@ -876,7 +876,7 @@ namespace GpsShapeNET
 			if(m_shapeAttribute.ReleaseObject()==0) {
 				gtDbfDataRecord cleanup=m_shapeAttribute;
 				if(cleanup!=null) {
-					cleanup.pk();
+					cleanup.DestroyObject();
 				}
 			}
 			m_shapeAttribute=null;
@@ -1119,7 +1119,7 @@ namespace GpsShapeNET
 				}
 			}
 			if(pos!=null && !System.Environment.HasShutdownStarted && pos.ReleaseObject()==0) {
-				pos.og();
+				pos.DestroyObject();
 			}
 			return ok;
 		}

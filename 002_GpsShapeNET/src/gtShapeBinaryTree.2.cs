@@ -38,7 +38,7 @@ internal partial class gtShapeBinaryTree
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}

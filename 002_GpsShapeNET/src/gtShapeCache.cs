@@ -34,7 +34,7 @@ namespace GpsShapeNET
 				m_partActive = null;
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 		public void Add(double minX, double maxX, double minY, double maxY, double size, int index)
 		{
@@ -57,7 +57,7 @@ namespace GpsShapeNET
 					{
 						if (m_partActive.ReleaseObject() == 0)
 						{
-							m_partActive?.ou();
+							m_partActive?.DestroyObject();
 						}
 						m_partActive = null;
 					}
@@ -89,7 +89,7 @@ namespace GpsShapeNET
 						{
 							if (obj.ReleaseObject() == 0)
 							{
-								obj.oc();
+								obj.DestroyObject();
 							}
 						}
 					}
@@ -107,7 +107,7 @@ namespace GpsShapeNET
 				{
 					if (m_partActive.ReleaseObject() == 0)
 					{
-						m_partActive?.ou();
+						m_partActive?.DestroyObject();
 					}
 					m_partActive = null;
 				}
@@ -188,7 +188,7 @@ namespace GpsShapeNET
 					// next index.
 					if (!Environment.HasShutdownStarted && pPart.ReleaseObject() == 0)
 					{
-						pPart.ou();
+						pPart.DestroyObject();
 					}
 					++m_iPartIndex;
 					int cached = m_iPartIndex;
@@ -212,7 +212,7 @@ namespace GpsShapeNET
 				pResult = pPart;
 				if (!Environment.HasShutdownStarted && pPart.ReleaseObject() == 0)
 				{
-					pPart.ou();
+					pPart.DestroyObject();
 				}
 			}
 			return pResult;
@@ -257,7 +257,7 @@ namespace GpsShapeNET
 				}
 				if (!Environment.HasShutdownStarted && pPart.ReleaseObject() == 0)
 				{
-					pPart.ou();
+					pPart.DestroyObject();
 				}
 				++m_iPartIndex;
 				if (m_iPartIndex <= m_pCachePartList.Count())
@@ -312,7 +312,7 @@ namespace GpsShapeNET
 					{
 						if (pPart.ReleaseObject() == 0)
 						{
-							pPart.ou();
+							pPart.DestroyObject();
 						}
 					}
 				}
@@ -345,7 +345,7 @@ namespace GpsShapeNET
 					{
 						if (pPart != null && pPart.ReleaseObject() == 0)
 						{
-							pPart.ou();
+							pPart.DestroyObject();
 						}
 					}
 #pragma warning disable 
@@ -356,7 +356,7 @@ namespace GpsShapeNET
 						// here.
 						if (pCopy != null && pCopy.ReleaseObject() == 0)
 						{
-							pCopy.ou();
+							pCopy.DestroyObject();
 						}
 					}
 					pPart = (gtShapeCachePart)m_pCachePartList.Next();
@@ -383,7 +383,7 @@ namespace GpsShapeNET
 				{
 					if (m_partActive.ReleaseObject() == 0)
 					{
-						m_partActive?.ou();
+						m_partActive?.DestroyObject();
 					}
 					m_partActive = null;
 				}

@@ -66,7 +66,7 @@ internal class gtShapeCachePart : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}

@@ -309,7 +309,7 @@ namespace GpsShapeNET
 			pos?.AddReference();
 			if(m_pTemplatePosition != null && !System.Environment.HasShutdownStarted && m_pTemplatePosition.ReleaseObject() == 0)
 			{
-				m_pTemplatePosition.og();
+				m_pTemplatePosition.DestroyObject();
 			}
 			m_pTemplatePosition = pos;
 			// cached shapes carry the old template

@@ -150,7 +150,7 @@ namespace GpsShapeNET
 				if(fileName.ReleaseObject()==0)
 				{
 					gtString dummyproperty = fileName;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 		}
@@ -185,7 +185,7 @@ namespace GpsShapeNET
 				if(m_pMainFile.ReleaseObject()==0)
 				{
 					gtFile dummyproperty = m_pMainFile;
-					if(dummyproperty != null) dummyproperty.om();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_pMainFile = null;
 			}
@@ -194,7 +194,7 @@ namespace GpsShapeNET
 				if(m_pIndexFile.ReleaseObject()==0)
 				{
 					gtFile dummyproperty = m_pIndexFile;
-					if(dummyproperty != null) dummyproperty.om();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_pIndexFile = null;
 			}
@@ -203,7 +203,7 @@ namespace GpsShapeNET
 				if(m_pFileName.ReleaseObject()==0)
 				{
 					gtString dummyproperty = m_pFileName;
-					if(dummyproperty != null) dummyproperty.od();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_pFileName = null; // file_name
 			}
@@ -215,7 +215,7 @@ namespace GpsShapeNET
 					if(m_gtDbfFile.ReleaseObject()==0)
 					{
 						gtDbfFile dummyproperty = m_gtDbfFile;
-						if(dummyproperty != null) dummyproperty.pf();
+						if(dummyproperty != null) dummyproperty.DestroyObject();
 					}
 					m_gtDbfFile = null;
 				}
@@ -228,7 +228,7 @@ namespace GpsShapeNET
 					if(m_gtPrjFile.ReleaseObject()==0)
 					{
 						gtPrjFile dummyproperty = m_gtPrjFile;
-						if(dummyproperty != null) dummyproperty.pc();
+						if(dummyproperty != null) dummyproperty.DestroyObject();
 					}
 					m_gtPrjFile = null;
 				}
@@ -238,7 +238,7 @@ namespace GpsShapeNET
 				if(m_pShapeCache.ReleaseObject()==0)
 				{
 					gtShapeCache dummyproperty = m_pShapeCache;
-					if(dummyproperty != null) dummyproperty.ov();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_pShapeCache = null;
 			}
@@ -254,7 +254,7 @@ namespace GpsShapeNET
 				if(m_pReturnShape.ReleaseObject()==0)
 				{
 					gtShape dummyproperty = m_pReturnShape;
-					if(dummyproperty != null) dummyproperty.ol();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_pReturnShape = null;
 			}
@@ -305,7 +305,7 @@ namespace GpsShapeNET
 				if(TempReturnValue.ReleaseObject()==0)
 				{
 					gtPosition dummyproperty = TempReturnValue;
-					if(dummyproperty != null) dummyproperty.og();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 			}
 			return m_pTemplatePosition;
@@ -334,7 +334,7 @@ namespace GpsShapeNET
 				if(m_pShapeCache.ReleaseObject()==0)
 				{
 					gtShapeCache dummyproperty = m_pShapeCache;
-					if(dummyproperty != null) dummyproperty.ov();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_pShapeCache = null;
 			}
@@ -388,7 +388,7 @@ namespace GpsShapeNET
 					{
 						if(shape.ReleaseObject()==0)
 						{
-							shape.ol();
+							shape.DestroyObject();
 						}
 					}
 					shape = m_readNextShapeInCache(-1.0);
@@ -407,7 +407,7 @@ namespace GpsShapeNET
 				if(m_pReturnShape.ReleaseObject()==0)
 				{
 					gtShape dummyproperty = m_pReturnShape;
-					if(dummyproperty != null) dummyproperty.ol();
+					if(dummyproperty != null) dummyproperty.DestroyObject();
 				}
 				m_pReturnShape = null;
 			}
@@ -466,7 +466,7 @@ namespace GpsShapeNET
 						if(m_pReturnShape.ReleaseObject()==0)
 						{
 							gtShape dummyproperty = m_pReturnShape;
-							if(dummyproperty != null) dummyproperty.ol();
+							if(dummyproperty != null) dummyproperty.DestroyObject();
 						}
 						m_pReturnShape = null;
 					}
@@ -477,7 +477,7 @@ namespace GpsShapeNET
 					{
 						if(pShape.ReleaseObject()==0)
 						{
-							pShape.ol();
+							pShape.DestroyObject();
 						}
 					}
 				}
@@ -485,7 +485,7 @@ namespace GpsShapeNET
 				{
 					if(pCacheFields.ReleaseObject()==0)
 					{
-						pCacheFields.ou();
+						pCacheFields.DestroyObject();
 					}
 				}
 			}

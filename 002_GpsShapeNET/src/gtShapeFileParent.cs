@@ -19,7 +19,7 @@ namespace GpsShapeNET
 				m_bIsOpen = false;
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 
 		public unsafe static double BytesToDouble(sbyte* bytes, int iByteOrder, int*index)

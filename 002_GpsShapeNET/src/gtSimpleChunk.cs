@@ -30,7 +30,7 @@ internal class gtSimpleChunk : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}

@@ -25,7 +25,7 @@ internal class gtStackNode : gtObject
 		{
 			if (!flag)
 			{
-				this.oc();
+				this.DestroyObject();
 			}
 		}
 	}

@@ -16,7 +16,7 @@ namespace GpsShapeNET
 				m_time_span = span;
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 		public gtTimeSpan()
 		{

@@ -36,13 +36,13 @@ namespace GpsShapeNET
 					{
 						if (strVersion.ReleaseObject() == 0)
 						{
-							strVersion.od();
+							strVersion.DestroyObject();
 						}
 					}
 				}
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 		public gtVersion(gtString strVersion, gtString separator)
 		{
@@ -63,7 +63,7 @@ namespace GpsShapeNET
 				m_parse_version_string(strVersion);
 				constructed = true;
 			}
-			finally { if (!constructed) this.oc(); }
+			finally { if (!constructed) this.DestroyObject(); }
 		}
 		public int GetMajor()
 		{
@@ -188,7 +188,7 @@ namespace GpsShapeNET
 					{
 						if (strBuffer.ReleaseObject() == 0)
 						{
-							strBuffer?.pm();
+							strBuffer?.DestroyObject();
 						}
 					}
 				}
@@ -212,7 +212,7 @@ namespace GpsShapeNET
 				{
 					if (m_strSeparator.ReleaseObject() == 0)
 					{
-						m_strSeparator?.od();
+						m_strSeparator?.DestroyObject();
 					}
 					m_strSeparator = null;
 				}
@@ -233,7 +233,7 @@ namespace GpsShapeNET
 				{
 					if (separator.ReleaseObject() == 0)
 					{
-						separator?.od();
+						separator?.DestroyObject();
 					}
 				}
 			}
@@ -276,7 +276,7 @@ namespace GpsShapeNET
 						{
 							if (number.ReleaseObject() == 0)
 							{
-								number?.od();
+								number?.DestroyObject();
 							}
 						}
 					}

@@ -137,7 +137,7 @@ namespace GpsViewNET
         // is attempted, because native objects may already be gone.
         if(help != null && !Environment.HasShutdownStarted)
         { if(help.ReleaseObject() == 0)
-          {help.ok(); }
+          {help.DestroyObject(); }
         }
         return  Result;
       }
@@ -191,7 +191,7 @@ namespace GpsViewNET
         Result = help != null ? new Point(help) : null;
         if(help != null && !Environment.HasShutdownStarted)
         { if(help.ReleaseObject() == 0)
-          {help.pr(); }
+          {help.DestroyPoint(); }
         }
         return Result;
       }
@@ -227,7 +227,7 @@ namespace GpsViewNET
         // string does not depend on the native one.
         if(help != null && !Environment.HasShutdownStarted)
         { if(help.ReleaseObject() == 0)
-          {help.oh(); }
+          {help.DestroyObject(); }
         }
         return sRes;
       }
@@ -253,7 +253,7 @@ namespace GpsViewNET
         Result = help != null ? new Brush(help) : null;
         if(help != null && !Environment.HasShutdownStarted)
         { if(help.ReleaseObject() == 0)
-          {help.pt(); }
+          {help.DestroyBrush(); }
         }
         return Result;
       }
@@ -285,7 +285,7 @@ namespace GpsViewNET
                 if (m_gtIcon.ReleaseObject() == 0)
                 {gtIcon help = m_gtIcon;
                     if (help != null)
-                    help.qa();
+                    help.DestroyObject();
                 }
                 m_gtIcon = null;
             }
@@ -335,11 +335,11 @@ namespace GpsViewNET
       // so a null result does not leak it.
       if(help1 != null && !Environment.HasShutdownStarted)
       { if(help1.ReleaseObject() == 0)
-        {help1.oh(); }
+        {help1.DestroyObject(); }
       }
       if(help != null && !Environment.HasShutdownStarted)
       { if(help.ReleaseObject() == 0)
-        {help.pv(); }
+        {help.DestroyObject(); }
       }
       return Result;
     }
@@ -355,7 +355,7 @@ namespace GpsViewNET
       // afterwards, since the count may have reached zero.
       if(help != null && !Environment.HasShutdownStarted)
       { if(help.ReleaseObject() == 0)
-        {help.qa(); }
+        {help.DestroyObject(); }
       }
       m_check_error();
     }
@@ -370,7 +370,7 @@ namespace GpsViewNET
       // shares this handle is left dangling if the count reaches zero.
       if(help != null && !Environment.HasShutdownStarted)
       { if(help.ReleaseObject() == 0)
-        {help.pv(); }
+        {help.DestroyObject(); }
       }
       m_check_error();
     }
@@ -387,7 +387,7 @@ namespace GpsViewNET
       Result = help != null ? new MapData(help) : null;
       if(help != null && !Environment.HasShutdownStarted)
       { if(help.ReleaseObject() == 0)
-        {help.pv(); }
+        {help.DestroyObject(); }
       }
       return Result;
     }
@@ -404,7 +404,7 @@ namespace GpsViewNET
       Result = help != null ? new MapData(help) : null;
       if(help != null && !Environment.HasShutdownStarted)
       { if(help.ReleaseObject() == 0)
-        {help.pv(); }
+        {help.DestroyObject(); }
       }
       return Result;
     }
@@ -421,7 +421,7 @@ namespace GpsViewNET
       Result = help != null ? new IconData(help) : null;
       if(help != null && !Environment.HasShutdownStarted)
       { if(help.ReleaseObject() == 0)
-        {help.qa(); }
+        {help.DestroyObject(); }
       }
       return Result;
     }
@@ -437,12 +437,12 @@ namespace GpsViewNET
       Result = help != null ? new IconData(help) : null;
       if(help != null && !Environment.HasShutdownStarted)
       { if(help.ReleaseObject() == 0)
-        {help.qa(); }
+        {help.DestroyObject(); }
       }
       // The name string is released last and is freed even when no icon is found.
       if(help1 != null && !Environment.HasShutdownStarted)
       { if(help1.ReleaseObject() == 0)
-        {help1.oh(); }
+        {help1.DestroyObject(); }
       }
       return Result;
     }
@@ -546,7 +546,7 @@ namespace GpsViewNET
         Result = help != null ? new Brush(help) : null;
         if(help != null && !Environment.HasShutdownStarted)
         { if(help.ReleaseObject() == 0)
-          {help.pt(); }
+          {help.DestroyBrush(); }
         }
         return Result;
       } 
@@ -570,7 +570,7 @@ namespace GpsViewNET
         Result = (help != null)? new Pen(help): null;
         if(help != null && !Environment.HasShutdownStarted)
         { if(help.ReleaseObject() == 0)
-          {help.ps(); }
+          {help.DestroyPen(); }
         }
         return Result;
       }
@@ -688,7 +688,7 @@ namespace GpsViewNET
         m_check_error();
         if(help != null && !Environment.HasShutdownStarted)
         { if(help.ReleaseObject() == 0)
-          {help.qh(); }
+          {help.DestroyObject(); }
         }
         return Result;
       }
@@ -893,7 +893,7 @@ namespace GpsViewNET
       { if(m_gtMapShapeFile.ReleaseObject() == 0)
         {gtMapShapeFile help = m_gtMapShapeFile;
           if(help != null)
-          help.qp();
+          help.DestroyObject();
         }
         m_gtMapShapeFile = null;
       }

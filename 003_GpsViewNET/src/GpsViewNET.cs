@@ -174,7 +174,7 @@ namespace GpsViewNET {
         m_last_chunk = 0;
         exit = true;
       } finally {
-        if (!exit) nw ();
+        if (!exit) DestroyObject ();
       }
     }
     /// <summary>
@@ -249,7 +249,7 @@ namespace GpsViewNET {
         m_input_size = 0;
         exit = true;
       } finally {
-        if (!exit) nw ();
+        if (!exit) DestroyObject ();
       }
     }
 
@@ -275,7 +275,7 @@ namespace GpsViewNET {
         m_height = win.GetHeight ();
         exit = true;
       } finally {
-        if (!exit) nw ();
+        if (!exit) DestroyObject ();
       }
     }
     public gtDrawInfo () {
@@ -288,7 +288,7 @@ namespace GpsViewNET {
         m_left = 0;
         exit = true;
       } finally {
-        if (!exit) nw ();
+        if (!exit) DestroyObject ();
       }
     }
     public int GetHDC () { return m_hdc; }

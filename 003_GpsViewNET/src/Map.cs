@@ -45,7 +45,7 @@ namespace GpsViewNET
     r.OnDrawCompleted += new OnDrawCompleted(Map_OnDrawComplete);
     // Reference-counted release pattern used throughout: drop one reference and delete the native
     // object only when the count reaches zero, and skip it during runtime shutdown.
-    if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.__DELETE__();
+    if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.DestroyObject();
   }
   /// \brief Sets or gets the position that the map is centered on.
   /// \sa GpsToolsNET.Position
@@ -58,7 +58,7 @@ namespace GpsViewNET
       GpsToolsNET.Position result;
       // A null native position yields a null result instead of an exception.
       if (r != null) result = r.GetNetPosition(); else result = null;
-      if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.__DELETE__();
+      if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.DestroyObject();
       return result;
     }
     set
@@ -110,7 +110,7 @@ namespace GpsViewNET
     gtString key = new gtString(EncryptionKey);
     gt_viewer.Open(file, key);
     // Only the file string is released here; the key string is not.
-    if (file != null && !System.Environment.HasShutdownStarted &&  file.ReleaseObject()==0) file.__DELETE__();
+    if (file != null && !System.Environment.HasShutdownStarted &&  file.ReleaseObject()==0) file.DestroyObject();
     m_check_error();
   }
   /// <summary> Opens a map file. See Open(string U1,string U2).
@@ -121,7 +121,7 @@ namespace GpsViewNET
     gtString file = new gtString(FileName);
     // Passing null as the key opens the file without decryption.
     gt_viewer.Open(file, null);
-    if (file != null && !System.Environment.HasShutdownStarted &&  file.ReleaseObject()==0) file.__DELETE__();
+    if (file != null && !System.Environment.HasShutdownStarted &&  file.ReleaseObject()==0) file.DestroyObject();
     m_check_error();
   }
   /// <summary> Merges a map file. See Merge(string U1,string U2).
@@ -133,8 +133,8 @@ namespace GpsViewNET
     gtString file = new gtString(FileName);
     key = new gtString(EncryptionKey);
     gt_viewer.Merge(file, key);
-    if (file != null && !System.Environment.HasShutdownStarted &&  file.ReleaseObject()==0) file.__DELETE__();
-    if (key != null && !System.Environment.HasShutdownStarted &&  key.ReleaseObject()==0) key.__DELETE__();
+    if (file != null && !System.Environment.HasShutdownStarted &&  file.ReleaseObject()==0) file.DestroyObject();
+    if (key != null && !System.Environment.HasShutdownStarted &&  key.ReleaseObject()==0) key.DestroyObject();
     m_check_error();
   }
   /// <summary> Merges a map file. See Merge(string U1,string U2).
@@ -144,7 +144,7 @@ namespace GpsViewNET
     m_check_disposed();
     gtString file = new gtString(FileName);
     gt_viewer.Merge(file, null);
-    if (file != null && !System.Environment.HasShutdownStarted &&  file.ReleaseObject()==0) file.__DELETE__();
+    if (file != null && !System.Environment.HasShutdownStarted &&  file.ReleaseObject()==0) file.DestroyObject();
     m_check_error();
   }
   /// <summary> Closes the current map file before a new open.
@@ -311,7 +311,7 @@ namespace GpsViewNET
     if (line != null) result = new Line(line);else result = null;
     // The Line wrapper is created from the native object before this reference is released, so the
     // count does not fall to zero while it is still needed.
-    if (line != null && !System.Environment.HasShutdownStarted &&  line.ReleaseObject()==0) line.__DELETE__();
+    if (line != null && !System.Environment.HasShutdownStarted &&  line.ReleaseObject()==0) line.DestroyObject();
     return result;
   }
   /// <summary> Creates a new Label on this Map. A label must have a position, a text string, a font name, a font size,
@@ -397,8 +397,8 @@ namespace GpsViewNET
     result = gt_viewer.GetByPosition(position, draw);
     IDrawObject r = convIDrawObject.MakeIDrawObject(result);
     // The result is released only after it is wrapped; the lookup position is released last.
-    if (result != null && !System.Environment.HasShutdownStarted &&  result.ReleaseObject()==0) result.__DELETE__();
-    if (position != null && !System.Environment.HasShutdownStarted &&  position.ReleaseObject()==0) position.__DELETE__();
+    if (result != null && !System.Environment.HasShutdownStarted &&  result.ReleaseObject()==0) result.DestroyObject();
+    if (position != null && !System.Environment.HasShutdownStarted &&  position.ReleaseObject()==0) position.DestroyObject();
     return r;
   }
   /// <summary>
@@ -445,7 +445,7 @@ namespace GpsViewNET
     draw_lock.Unlock();
     // This releases only the reference obtained here; the viewer keeps its own reference to the
     // handle.
-    if (draw_handle != null && !System.Environment.HasShutdownStarted &&  draw_handle.ReleaseObject()==0) draw_handle.__DELETE__();
+    if (draw_handle != null && !System.Environment.HasShutdownStarted &&  draw_handle.ReleaseObject()==0) draw_handle.DestroyObject();
 
     // The size is pushed on every update so a resized control redraws at its new dimensions.
     gt_viewer.SetSize(Width, Height);
@@ -468,7 +468,7 @@ namespace GpsViewNET
       gt_viewer.SetDrawHandle(draw_handle);
     }
     draw_lock.Unlock();
-    if (draw_handle != null && !System.Environment.HasShutdownStarted &&  draw_handle.ReleaseObject()==0) draw_handle.__DELETE__();
+    if (draw_handle != null && !System.Environment.HasShutdownStarted &&  draw_handle.ReleaseObject()==0) draw_handle.DestroyObject();
 
     gt_viewer.SetSize(Width, Height);
     gt_viewer.UpdateAsync();
@@ -498,8 +498,8 @@ namespace GpsViewNET
     m_check_error();
     Point s;
     if (r != null) s = new Point(r);else s = null;
-    if (p != null && !System.Environment.HasShutdownStarted &&  p.ReleaseObject()==0) p.__DELETE__();
-    if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.__DELETE__();
+    if (p != null && !System.Environment.HasShutdownStarted &&  p.ReleaseObject()==0) p.DestroyObject();
+    if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.DestroyObject();
     return s;
   }
 
@@ -518,8 +518,8 @@ namespace GpsViewNET
     m_check_error();
     GpsToolsNET.Position s;
     if (r != null) s = r.GetNetPosition();else s = null;
-    if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.__DELETE__();
-    if (p != null && !System.Environment.HasShutdownStarted &&  p.ReleaseObject()==0) p.__DELETE__();
+    if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.DestroyObject();
+    if (p != null && !System.Environment.HasShutdownStarted &&  p.ReleaseObject()==0) p.DestroyObject();
     return s;
   }
   /// <summary>
@@ -595,8 +595,8 @@ namespace GpsViewNET
     if (layer != null) result = new Layer(layer);else result = null;
     // The name is released after the layer is wrapped, so the layer reference is not dropped
     // early.
-    if (name != null && !System.Environment.HasShutdownStarted &&  name.ReleaseObject()==0) name.__DELETE__();
-    if (layer != null && !System.Environment.HasShutdownStarted &&  layer.ReleaseObject()==0) layer.__DELETE__();
+    if (name != null && !System.Environment.HasShutdownStarted &&  name.ReleaseObject()==0) name.DestroyObject();
+    if (layer != null && !System.Environment.HasShutdownStarted &&  layer.ReleaseObject()==0) layer.DestroyObject();
     return result;
   }
   /// <summary>
@@ -610,7 +610,7 @@ namespace GpsViewNET
       m_check_error();
       Layers s;
       if (r != null) s = new Layers(r);else s = null;
-      if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.__DELETE__();
+      if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.DestroyObject();
       return s;
     }
   }
@@ -668,8 +668,8 @@ namespace GpsViewNET
     m_check_error();
     MapData result;
     if (map != null) result = new MapData(map);else result = null;
-    if (map != null && !System.Environment.HasShutdownStarted &&  map.ReleaseObject()==0) map.__DELETE__();
-    if (name != null && !System.Environment.HasShutdownStarted &&  name.ReleaseObject()==0) name.__DELETE__();
+    if (map != null && !System.Environment.HasShutdownStarted &&  map.ReleaseObject()==0) map.DestroyObject();
+    if (name != null && !System.Environment.HasShutdownStarted &&  name.ReleaseObject()==0) name.DestroyObject();
     return result;
   }
   /// <summary> Retrieves the MapLib object for this viewer. This is the object containing all the draw objects on this map.
@@ -683,7 +683,7 @@ namespace GpsViewNET
       m_check_error();
       MapLib s;
       if (r != null) s = new MapLib(r);else s = null;
-      if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.__DELETE__();
+      if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.DestroyObject();
       return s;
     }
   }
@@ -705,7 +705,7 @@ namespace GpsViewNET
       m_check_error();
       Brush s;
       if (r != null) s = new Brush(r);else s = null;
-      if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.__DELETE__();
+      if (r != null && !System.Environment.HasShutdownStarted &&  r.ReleaseObject()==0) r.DestroyObject();
       return s;
     }
   }
@@ -823,7 +823,7 @@ namespace GpsViewNET
   {
     gtThreadPool pool = gtThreadPool.GetSingleton();
     pool.Close();
-    if (pool != null && !System.Environment.HasShutdownStarted &&  pool.ReleaseObject()==0) pool.__DELETE__();
+    if (pool != null && !System.Environment.HasShutdownStarted &&  pool.ReleaseObject()==0) pool.DestroyObject();
   }
   private IDrawObject m_check_click(Point objPoint)
   {
@@ -944,7 +944,7 @@ namespace GpsViewNET
       if (gt_viewer.ReleaseObject() == 0)
       {
         released = gt_viewer;
-        if (released != null) released.__DELETE__();
+        if (released != null) released.DestroyObject();
       }
       // The field is cleared so later paints or calls cannot reach the deleted viewer.
       gt_viewer = null;

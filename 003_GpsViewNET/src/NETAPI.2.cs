@@ -23,7 +23,7 @@ namespace GpsViewNET
 			gtMapShape map_shape = gt_viewer.NewMapShape(new gtShape(Shape));
 			m_check_error();
 			MapShape result = map_shape != null ? new MapShape(map_shape) : null;
-			if (map_shape != null && !Environment.HasShutdownStarted && map_shape.ReleaseObject() == 0) map_shape.__DELETE__();
+			if (map_shape != null && !Environment.HasShutdownStarted && map_shape.ReleaseObject() == 0) map_shape.DestroyObject();
 			return result;
 		}
 	}

@@ -22,7 +22,7 @@ internal class gtRefresh : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 

@@ -65,7 +65,7 @@ internal partial class gtArrayList {
 			m_pObjects.RemoveAt(index);
 			m_nLength--;
 			if (obj != null && !Environment.HasShutdownStarted) {
-				if (obj.ReleaseObject() == 0) obj.nw();
+				if (obj.ReleaseObject() == 0) obj.DestroyObject();
 			}
 		}
 		m_pCriticalSection.Unlock();

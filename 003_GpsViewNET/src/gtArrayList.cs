@@ -73,7 +73,7 @@ ArrayList
 			m_init(allow_null, capacity);
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtArrayList() - v2.3
 
@@ -92,7 +92,7 @@ ArrayList
 			m_init(false, capacity);
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtArrayList() - v6.0
 
@@ -111,7 +111,7 @@ ArrayList
 			m_init(allow_null, 8);
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtArrayList() - v2.3
 
@@ -126,7 +126,7 @@ ArrayList
 			m_init(false, 8);
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtArrayList() - v6.0
 
@@ -239,14 +239,14 @@ ArrayList
 		gtObject obj;
 		
 		// Each item gives up the reference the list took when it was added, and is disposed
-		// through nw() when its count reaches zero.
+		// through DestroyObject() when its count reaches zero.
 		m_pCriticalSection.Lock();
 		
 		for(int i=0; i<m_nLength; i++) {
 			obj = m_pObjects[i] as gtObject;
 			if( obj != null ) {
 				if (!Environment.HasShutdownStarted) {
-					if (obj.ReleaseObject() == 0) obj.nw();
+					if (obj.ReleaseObject() == 0) obj.DestroyObject();
 				}
 			}
 		}
@@ -332,7 +332,7 @@ ArrayList
 		gtObject obj = m_pObjects[index] as gtObject;
 		if (obj != null) {
 			if (!Environment.HasShutdownStarted) {
-				if (obj.ReleaseObject() == 0) obj.nw();
+				if (obj.ReleaseObject() == 0) obj.DestroyObject();
 			}
 		}
 		// The old item is released before the new one is stored. The length stays the same because
@@ -346,7 +346,7 @@ ArrayList
 
 	public void Destroy() {
 		GC.SuppressFinalize(this);
-		nw();
+		DestroyObject();
 	}
 
 	///////////////////////////////////////////////////////////////////////////

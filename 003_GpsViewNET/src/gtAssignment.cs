@@ -28,7 +28,7 @@ internal partial class gtAssignment : gtObject {
 			m_init(callback, null, -1);
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
   } //gtAssignment() - v3.0
 
@@ -47,7 +47,7 @@ internal partial class gtAssignment : gtObject {
 			m_init(callback, defaultParameter, -1);
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
   } //gtAssignment() - v3.0
 
@@ -69,7 +69,7 @@ internal partial class gtAssignment : gtObject {
 			m_init(callback, defaultParameter, pipeline);
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
   } //gtAssignment() - v3.0
 
@@ -212,7 +212,7 @@ internal partial class gtAssignment : gtObject {
 
 	public void Destroy() {
 		GC.SuppressFinalize(this);
-		nw();
+		DestroyObject();
 	}
 
 } //class gtAssignment

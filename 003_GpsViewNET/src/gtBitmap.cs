@@ -175,7 +175,7 @@ namespace GpsViewNET
             {
                 v.AddReference();
 
-                if (m_background != null && Environment.HasShutdownStarted == false) if (m_background.ReleaseObject() == 0) m_background.pt();
+                if (m_background != null && Environment.HasShutdownStarted == false) if (m_background.ReleaseObject() == 0) m_background.DestroyBrush();
                 m_background = null;
 
                 m_background = v;
@@ -284,7 +284,7 @@ namespace GpsViewNET
             }
         }
 
-        public void pu()
+        public void DestroyBitmap()
         {
             GC.SuppressFinalize(this);
             this.Finalize();

@@ -33,7 +33,7 @@ namespace GpsViewNET
             finally
             {
                 if (fConstruct == false)
-                    nw();
+                    DestroyObject();
             }
         }
 
@@ -57,7 +57,7 @@ namespace GpsViewNET
             finally
             {
                 if (fConstruct == false)
-                    nw();
+                    DestroyObject();
             }
         }
 
@@ -135,7 +135,7 @@ namespace GpsViewNET
             return m_style;
         }
 
-        public void pt()
+        public void DestroyBrush()
         {
             GC.SuppressFinalize(this);
             this.Finalize();

@@ -29,7 +29,7 @@ internal class gtCustomGrid : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -45,7 +45,7 @@ internal class gtCustomGrid : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 

@@ -88,7 +88,7 @@ private void m_clear_seg_win()
 	{
 		if (this.m_seg_win.ReleaseObject() == 0)
 		{
-			this.m_seg_win.pq();
+			this.m_seg_win.DestroyWindow();
 		}
 		this.m_seg_win = null;
 	}

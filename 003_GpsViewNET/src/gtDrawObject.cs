@@ -50,7 +50,7 @@ public gtDrawObject(int type):base()
 		if (!initializeIsOk)
 		{
 			//dispose of this object, since it didn't finish its initialization
-			nw();
+			DestroyObject();
 		}
 	}
 }
@@ -93,7 +93,7 @@ public virtual void SetPosition(gtPosition a)
 		{
 			if (this.m_seg_win.ReleaseObject() == 0)
 			{
-				this.m_seg_win.pq();
+				this.m_seg_win.DestroyWindow();
 			}
 			this.m_seg_win = null;
 		}
@@ -107,7 +107,7 @@ public virtual void SetPosition(gtPosition a)
 				//release the point
 				if (this.m_point.ReleaseObject() == 0)
 				{
-					this.m_point.pr();
+					this.m_point.DestroyPoint();
 				}
 				this.m_point = null;
 			}
@@ -129,7 +129,7 @@ public virtual void SetPosition(gtPosition a)
 			if (this.m_position.ReleaseObject() == 0)
 			{
 				//release
-				this.m_position.ok();
+				this.m_position.DestroyObject();
 			}
 			this.m_position = null;
 		}
@@ -187,7 +187,7 @@ public void SetPoint(int x, int y)
 		{
 			if (this.m_seg_win.ReleaseObject() == 0)
 			{
-				this.m_seg_win.pq();
+				this.m_seg_win.DestroyWindow();
 			}
 			this.m_seg_win = null;
 		}
@@ -218,7 +218,7 @@ public void SetPoint(gtPoint a)
 		{
 			if (this.m_point.ReleaseObject() == 0)
 			{
-				this.m_point.pr();
+				this.m_point.DestroyPoint();
 			}
 			this.m_point = null;
 		}
@@ -227,7 +227,7 @@ public void SetPoint(gtPoint a)
 		{
 			if (this.m_seg_win.ReleaseObject() == 0)
 			{
-				this.m_seg_win.pq();
+				this.m_seg_win.DestroyWindow();
 			}
 			this.m_seg_win = null;
 		}
@@ -314,7 +314,7 @@ public virtual bool OverlapsSegWin(gtWindow seg_win)
 		bool overlaps = segWin.Overlaps(seg_win);
 		if (segWin != null && !System.Environment.HasShutdownStarted && segWin.ReleaseObject() == 0)
 		{
-			segWin.pq();
+			segWin.DestroyWindow();
 		}
 		bRet = overlaps;
 	}
@@ -412,7 +412,7 @@ public void SetOffsetX(int v)
 		{
 			if (this.m_seg_win.ReleaseObject() == 0)
 			{
-				this.m_seg_win.pq();
+				this.m_seg_win.DestroyWindow();
 			}
 			this.m_seg_win = null;
 		}
@@ -435,7 +435,7 @@ public void SetOffsetY(int v)
 		{
 			if (this.m_seg_win.ReleaseObject() == 0)
 			{
-				this.m_seg_win.pq();
+				this.m_seg_win.DestroyWindow();
 			}
 			this.m_seg_win = null;
 		}
@@ -478,7 +478,7 @@ public void SetWidth(int v)
 		{
 			if (this.m_seg_win.ReleaseObject() == 0)
 			{
-				this.m_seg_win.pq();
+				this.m_seg_win.DestroyWindow();
 			}
 			this.m_seg_win = null;
 		}
@@ -501,7 +501,7 @@ public void SetHeight(int v)
 		{
 			if (this.m_seg_win.ReleaseObject() == 0)
 			{
-				this.m_seg_win.pq();
+				this.m_seg_win.DestroyWindow();
 			}
 			this.m_seg_win = null;
 		}
@@ -678,7 +678,7 @@ public void SetLeft(int v)
 		{
 			if (this.m_seg_win.ReleaseObject() == 0)
 			{
-				this.m_seg_win.pq();
+				this.m_seg_win.DestroyWindow();
 			}
 			this.m_seg_win = null;
 		}
@@ -701,7 +701,7 @@ public void SetTop(int v)
 		{
 			if (this.m_seg_win.ReleaseObject() == 0)
 			{
-				this.m_seg_win.pq();
+				this.m_seg_win.DestroyWindow();
 			}
 			this.m_seg_win = null;
 		}
@@ -842,7 +842,7 @@ public void SetMap(gtMap a)
 	{
 		if (this.m_map.ReleaseObject() == 0)
 		{
-			this.m_map.pv();
+			this.m_map.DestroyObject();
 		}
 		this.m_map = null;
 	}

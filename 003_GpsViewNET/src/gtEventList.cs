@@ -24,7 +24,7 @@ internal class gtEventList : gtObject {
 			m_events = new gtLinkedList();
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtEventList() - v4.1
     	
@@ -109,7 +109,7 @@ internal class gtEventList : gtObject {
 			waitHandles[i-1] = e.GetNETObject();
 			if (e != null) {
 				if (!Environment.HasShutdownStarted) {
-					if (e.ReleaseObject() == 0) e.oc();
+					if (e.ReleaseObject() == 0) e.DestroyObject();
 				}
 			}
 		}
@@ -134,7 +134,7 @@ internal class gtEventList : gtObject {
 
 	public void Destroy() {
 		GC.SuppressFinalize(this);
-		nw();
+		DestroyObject();
 	}
 
 } //class gtEventList

@@ -27,7 +27,7 @@ internal class gtFifoList : gtObject {
 			m_listLinked = new gtLinkedList();
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtFifoList() - v4.5
 
@@ -166,7 +166,7 @@ internal class gtFifoList : gtObject {
 
 	public void Destroy() {
 		GC.SuppressFinalize(this);
-		nw();
+		DestroyObject();
 	}
 
 } //class gtFifoList

@@ -30,7 +30,7 @@ internal class gtHashNode : gtObject {
 			m_hashNodeNext = null;
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtHashNode() - v2.0
 
@@ -50,7 +50,7 @@ internal class gtHashNode : gtObject {
 				key.AddReference();
 			if( m_strKey != null ) {
 				if (!Environment.HasShutdownStarted) {
-					if (m_strKey.ReleaseObject() == 0) m_strKey.oh();
+					if (m_strKey.ReleaseObject() == 0) m_strKey.DestroyObject();
 					m_strKey = null;
 				}
 			}
@@ -59,7 +59,7 @@ internal class gtHashNode : gtObject {
 				@object.AddReference();
 			if( m_object != null ) {
 				if (!Environment.HasShutdownStarted) {
-					if( m_object.ReleaseObject() == 0) m_object.nw();
+					if( m_object.ReleaseObject() == 0) m_object.DestroyObject();
 					m_object = null;
 				}
 			}
@@ -139,7 +139,7 @@ internal class gtHashNode : gtObject {
 
 	public void Destroy() {
 		GC.SuppressFinalize(this);
-		nw();
+		DestroyObject();
 	}
 } //class gtHash
 

@@ -28,7 +28,7 @@ internal class gtHashTable : gtObject {
 			m_CreateBuckets(buckets);
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtHashTable() - v2.0
 
@@ -193,7 +193,7 @@ internal class gtHashTable : gtObject {
 
 	public void Destroy() {
 		GC.SuppressFinalize(this);
-		nw();
+		DestroyObject();
 	}
 
 	///////////////////////////////////////////////////////////////////////////

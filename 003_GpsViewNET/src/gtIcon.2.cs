@@ -38,7 +38,7 @@ public void SetName(gtString a)
 	}
 	if (this.m_name != null && !System.Environment.HasShutdownStarted && this.m_name.ReleaseObject() == 0)
 	{
-		this.m_name.oh();
+		this.m_name.DestroyObject();
 	}
 	this.m_name = a;
 }
@@ -149,7 +149,7 @@ public override void Draw(gtDrawHandle a, gtWindow b, gtThreadDrawing c)
 	gtBitmap bitmap = this.GetBitmap();
 	if (bitmap != null && !System.Environment.HasShutdownStarted && bitmap.ReleaseObject() == 0)
 	{
-		bitmap.pu();
+		bitmap.DestroyBitmap();
 	}
 	bitmap = this.m_alt_bitmap != null ? this.m_alt_bitmap : this.m_bitmap;
 	if (bitmap != null)

@@ -107,7 +107,7 @@ public override void Close()
 	{
 		if (this.m_metadata.ReleaseObject() == 0)
 		{
-			this.m_metadata.qw();
+			this.m_metadata.DestroyObject();
 		}
 		this.m_metadata = null;
 	}
@@ -128,7 +128,7 @@ public override void Close()
 	{
 		if (this.m_description.ReleaseObject() == 0)
 		{
-			this.m_description.oh();
+			this.m_description.DestroyObject();
 		}
 		this.m_description = null;
 	}
@@ -169,7 +169,7 @@ return new gtPoint(this.GetWidth(), this.GetHeight());
 		{
 			if (po.ReleaseObject() == 0)
 			{
-				po.pu();
+				po.DestroyBitmap();
 			}
 		}
 		if (this.m_bitmap != null)
@@ -200,7 +200,7 @@ return new gtPoint(this.GetWidth(), this.GetHeight());
 	{
 		if (po.ReleaseObject() == 0)
 		{
-			po.pu();
+			po.DestroyBitmap();
 		}
 	}
 	gtBrush retVal = null;
@@ -247,7 +247,7 @@ return new gtPoint(this.GetWidth(), this.GetHeight());
 		{
 			if (pair.ReleaseObject() == 0)
 			{
-				pair.qx();
+				pair.DestroyObject();
 			}
 		}
 	}
@@ -307,7 +307,7 @@ return new gtPoint(this.GetWidth(), this.GetHeight());
 	{
 		if (this.m_file.ReleaseObject() == 0)
 		{
-			this.m_file.oo();
+			this.m_file.DestroyObject();
 		}
 		this.m_file = null;
 	}
@@ -406,7 +406,7 @@ return new gtPoint(this.GetWidth(), this.GetHeight());
 			{
 				if (this.m_alt_bitmap.ReleaseObject() == 0)
 				{
-					this.m_alt_bitmap.pu();
+					this.m_alt_bitmap.DestroyBitmap();
 				}
 				this.m_alt_bitmap = null;
 			}
@@ -421,7 +421,7 @@ return new gtPoint(this.GetWidth(), this.GetHeight());
 				{
 					if (this.m_alt_bitmap.ReleaseObject() == 0)
 					{
-						this.m_alt_bitmap.pu();
+						this.m_alt_bitmap.DestroyBitmap();
 					}
 					this.m_alt_bitmap = null;
 				}
@@ -443,7 +443,7 @@ return new gtPoint(this.GetWidth(), this.GetHeight());
 		{
 			if (this.m_alt_bitmap.ReleaseObject() == 0)
 			{
-				this.m_alt_bitmap.pu();
+				this.m_alt_bitmap.DestroyBitmap();
 			}
 			this.m_alt_bitmap = null;
 		}

@@ -25,7 +25,7 @@ internal class gtIterator : gtObject {
 			m_node = node_root;
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	}
 
@@ -48,7 +48,7 @@ internal class gtIterator : gtObject {
 
 	public void Destroy() {
 		GC.SuppressFinalize(this);
-		nw();
+		DestroyObject();
 	}
 } //class gtIterator - v3.0
 

@@ -76,7 +76,7 @@ namespace GpsViewNET
 					this.SetActiveLayer(last);
 					if (last != null && !System.Environment.HasShutdownStarted && last.ReleaseObject() == 0)
 					{
-						last.qf();
+						last.DestroyObject();
 					}
 				}
 				this.m_dirty = true;
@@ -113,7 +113,7 @@ namespace GpsViewNET
 			}
 			if (this.m_active_layer != null && !System.Environment.HasShutdownStarted && this.m_active_layer.ReleaseObject() == 0)
 			{
-				this.m_active_layer.qf();
+				this.m_active_layer.DestroyObject();
 			}
 			this.m_active_layer = layer;
 		}
@@ -154,7 +154,7 @@ namespace GpsViewNET
 					// comparison is done.
 					if (layerName != null && !System.Environment.HasShutdownStarted && layerName.ReleaseObject() == 0)
 					{
-						layerName.oh();
+						layerName.DestroyObject();
 					}
 					if (found)
 					{
@@ -164,7 +164,7 @@ namespace GpsViewNET
 					// layer keeps a reference.
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					this.m_layersLock.Lock();
 					layer = this.m_list.Prev() as gtLayer;
@@ -189,7 +189,7 @@ namespace GpsViewNET
 				{
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					layer = this.m_list.Prev() as gtLayer;
 					if (layer == null)
@@ -216,7 +216,7 @@ namespace GpsViewNET
 				{
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					layer = this.m_list.Prev() as gtLayer;
 					if (layer == null)
@@ -239,7 +239,7 @@ namespace GpsViewNET
 				{
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					layer = this.m_list.Next() as gtLayer;
 					if (layer == null)
@@ -266,7 +266,7 @@ namespace GpsViewNET
 				{
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					layer = this.m_list.Next() as gtLayer;
 					if (layer == null)
@@ -318,7 +318,7 @@ namespace GpsViewNET
 					drawObject = layer.GetLastObject();
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					if (drawObject != null)
 					{
@@ -351,7 +351,7 @@ namespace GpsViewNET
 				{
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					layer = this.GetPrevEnabledLayer();
 					if (layer == null)
@@ -364,7 +364,7 @@ namespace GpsViewNET
 			}
 			if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 			{
-				layer.qf();
+				layer.DestroyObject();
 			}
 			this.m_layersLock.Unlock();
 			return drawObject;
@@ -382,7 +382,7 @@ namespace GpsViewNET
 					drawObject = layer.GetFirstObject();
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					if (drawObject != null)
 					{
@@ -413,7 +413,7 @@ namespace GpsViewNET
 				{
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					layer = this.GetNextEnabledLayer();
 					if (layer == null)
@@ -426,7 +426,7 @@ namespace GpsViewNET
 			}
 			if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 			{
-				layer.qf();
+				layer.DestroyObject();
 			}
 			this.m_layersLock.Unlock();
 			return drawObject;
@@ -449,7 +449,7 @@ namespace GpsViewNET
 					drawObject = layer.GetLastObject();
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					if (drawObject != null)
 					{
@@ -478,7 +478,7 @@ namespace GpsViewNET
 				{
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					this.m_layersLock.Lock();
 					layer = this.m_list.Prev() as gtLayer;
@@ -493,7 +493,7 @@ namespace GpsViewNET
 			}
 			if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 			{
-				layer.qf();
+				layer.DestroyObject();
 			}
 			this.m_layersLock.Unlock();
 			return drawObject;
@@ -520,14 +520,14 @@ namespace GpsViewNET
 					layer.InsertObject(draw_object, index);
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					ret = true;
 					break;
 				}
 				if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 				{
-					layer.qf();
+					layer.DestroyObject();
 				}
 				this.m_layersLock.Lock();
 				layer = this.m_list.Prev() as gtLayer;
@@ -556,7 +556,7 @@ namespace GpsViewNET
 					objectIndex = layer.GetObjectIndex(draw_object);
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					if (objectIndex != 0)
 					{
@@ -586,7 +586,7 @@ namespace GpsViewNET
 					drawObject = layer.GetObjectByHandle(handle);
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					if (drawObject != null)
 					{
@@ -667,7 +667,7 @@ namespace GpsViewNET
 					bool removed = layer.RemoveObject(draw_object);
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					if (removed)
 					{
@@ -704,7 +704,7 @@ namespace GpsViewNET
 					dirty = layer.GetDirty();
 					if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 					{
-						layer.qf();
+						layer.DestroyObject();
 					}
 					if (dirty)
 					{
@@ -741,7 +741,7 @@ namespace GpsViewNET
 						layer.SetDirty(false);
 						if (layer != null && !System.Environment.HasShutdownStarted && layer.ReleaseObject() == 0)
 						{
-							layer.qf();
+							layer.DestroyObject();
 						}
 						this.m_layersLock.Lock();
 						layer = this.m_list.Prev() as gtLayer;

@@ -73,7 +73,7 @@ public unsafe void Open(gtString FilePath, [MarshalAs(UnmanagedType.U1)] bool me
 			this.AddMap(map);
 			if (!System.Environment.HasShutdownStarted && map.ReleaseObject() == 0)
 			{
-				map.pv();
+				map.DestroyObject();
 			}
 		}
 		else if (id == GT_CHUNK_ICON)

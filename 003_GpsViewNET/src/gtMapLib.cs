@@ -34,7 +34,7 @@ public unsafe gtMapLib()
 		if (!initializeIsOk)
 		{
 			//please terminate this since it didn't finish initializing
-			nw();
+			DestroyObject();
 		}
 	}
 }
@@ -67,7 +67,7 @@ public gtMap NewMap(gtString Name)
 	{
 		if (retVal.ReleaseObject() == 0)
 		{
-			retVal.pv();
+			retVal.DestroyObject();
 		}
 		retVal = null;
 	}
@@ -113,7 +113,7 @@ public void RemoveMap(int handle)
 	{
 		if (map.ReleaseObject() == 0)
 		{
-			map.pv();
+			map.DestroyObject();
 		}
 	}
 }
@@ -186,7 +186,7 @@ if (1 <= numItems)
 		{
 			if (mapName.ReleaseObject() == 0)
 			{
-				mapName.oh();
+				mapName.DestroyObject();
 			}
 		}
 		// On a match the loop stops with the reference still held, so the caller owns the returned
@@ -200,7 +200,7 @@ if (1 <= numItems)
 		{
 			if (retVal.ReleaseObject() == 0)
 			{
-				retVal.pv();
+				retVal.DestroyObject();
 			}
 			retVal = null;
 		}
@@ -247,7 +247,7 @@ if (1 <= numItems)
 		{
 			if (name.ReleaseObject() == 0)
 			{
-				name.oh();
+				name.DestroyObject();
 			}
 		}
 		// On a match the caller receives the icon with its reference still held; otherwise each

@@ -33,7 +33,7 @@ namespace GpsViewNET
                         if (instance!=null)
                         {
                             {
-                                (instance).om();
+                                (instance).DestroyObject();
                             }
                         }
                     }
@@ -89,7 +89,7 @@ namespace GpsViewNET
                                 {
                                     if ((pBrush).ReleaseObject()==0)
                                     {
-                                        (pBrush).pt();
+                                        (pBrush).DestroyBrush();
                                     }
                                 }
                   
@@ -101,7 +101,7 @@ namespace GpsViewNET
                                 {
                                     if ((pPen).ReleaseObject()==0)
                                     {
-                                        (pPen).ps();
+                                        (pPen).DestroyPen();
                                     }
                                 }
                             }
@@ -128,7 +128,7 @@ namespace GpsViewNET
                                 {
                                     if ((pEllipse).ReleaseObject()==0)
                                     {
-                                        (pEllipse).qd();
+                                        (pEllipse).DestroyObject();
                                     }
                                 }
                                 gtPen pPen = GetPen();
@@ -137,7 +137,7 @@ namespace GpsViewNET
                                 {
                                     if ((pPen).ReleaseObject()==0)
                                     {
-                                        (pPen).ps();
+                                        (pPen).DestroyPen();
                                     }
                                 }
                         }
@@ -157,7 +157,7 @@ namespace GpsViewNET
                             {
                                 if ((pPen).ReleaseObject()==0)
                                 {
-                                    (pPen).ps();
+                                    (pPen).DestroyPen();
                                 }
                             }
                         }
@@ -177,7 +177,7 @@ namespace GpsViewNET
                 // back before the exception leaves the constructor.
                 if (!bConstructed)
                 {
-                    py();
+                    DestroyObject();
                 }
             }
         }
@@ -209,7 +209,7 @@ namespace GpsViewNET
                     if (pShapeFile!=null)
                     {
                         {
-                            (pShapeFile).om();
+                            (pShapeFile).DestroyObject();
                         }
                     }
                 }
@@ -223,7 +223,7 @@ namespace GpsViewNET
                         if (pLabelManager!=null)
                         {
                             {
-                                (pLabelManager).qo();
+                                (pLabelManager).DestroyObject();
                             }
                         }
                     }
@@ -237,7 +237,7 @@ namespace GpsViewNET
                     if (pMapShape!=null)
                     {
                         {
-                            (pMapShape).qj();
+                            (pMapShape).DestroyObject();
                         }
                     }
                 }
@@ -252,7 +252,7 @@ namespace GpsViewNET
                     if (pTemp!=null)
                     {
                         {
-                            (pTemp).py();
+                            (pTemp).DestroyObject();
                         }
                     }
                 }
@@ -472,7 +472,7 @@ namespace GpsViewNET
             }
             if (m_pNodeTemplate != null && !System.Environment.HasShutdownStarted && m_pNodeTemplate.ReleaseObject()==0)
             {
-                m_pNodeTemplate.py();
+                m_pNodeTemplate.DestroyObject();
             }
             m_pNodeTemplate = v;
             m_iModifications = (m_iModifications) + 1;

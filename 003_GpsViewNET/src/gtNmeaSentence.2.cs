@@ -24,7 +24,7 @@ internal partial class gtNmeaSentence {
 				body.Append(',');
 				if( field != null ) {
 					body.Append(field.NETGetString());
-					if (!System.Environment.HasShutdownStarted && field.ReleaseObject() == 0) field.oh();
+					if (!System.Environment.HasShutdownStarted && field.ReleaseObject() == 0) field.DestroyObject();
 				}
 			}
 			int checksum = 0;
@@ -56,7 +56,7 @@ internal partial class gtNmeaSentence {
 		string[] parts = body.Split(',');
 		gtString cmd = new gtString(parts[0]);
 		SetCmdStr(cmd);
-		if (!System.Environment.HasShutdownStarted && cmd.ReleaseObject() == 0) cmd.oh();
+		if (!System.Environment.HasShutdownStarted && cmd.ReleaseObject() == 0) cmd.DestroyObject();
 		m_iFieldsCount = parts.Length - 1;
 		m_set_sentence_text(text);
 		m_bSentenceDirty = false;
@@ -122,7 +122,7 @@ internal partial class gtNmeaSentence {
 			gtString field = new gtString(parts[i]);
 			field.SetHandle(i);
 			m_listFields.Insert( field, -1, false );
-			if (!System.Environment.HasShutdownStarted && field.ReleaseObject() == 0) field.oh();
+			if (!System.Environment.HasShutdownStarted && field.ReleaseObject() == 0) field.DestroyObject();
 		}
 	}
 
@@ -133,7 +133,7 @@ internal partial class gtNmeaSentence {
 
 	private static void m_set_string( ref gtString member, string text ) {
 		if( member != null && !System.Environment.HasShutdownStarted ) {
-			if( member.ReleaseObject() == 0 ) member.oh();
+			if( member.ReleaseObject() == 0 ) member.DestroyObject();
 		}
 		member = new gtString(text);
 	}

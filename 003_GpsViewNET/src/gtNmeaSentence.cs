@@ -32,7 +32,7 @@ internal partial class gtNmeaSentence : gtObject {
 	///	
 	public gtNmeaSentence(gtNmeaSentence p_sentence) {
 		// bExTmp becomes true only once construction completes; if any step throws, the finally
-		// block calls nw() so a half-built object is not left behind.
+		// block calls DestroyObject() so a half-built object is not left behind.
 		bool bExTmp = false;
 		try {
 			m_init();
@@ -41,13 +41,13 @@ internal partial class gtNmeaSentence : gtObject {
 			gtString tmp = p_sentence.GetSentence(false);
 			this.SetSentence(tmp);
 			// References are released only while the runtime is still running; during shutdown the
-			// release is skipped. oh() runs only when the count drops to zero.
+			// release is skipped. DestroyObject() runs only when the count drops to zero.
 			if (tmp != null && !System.Environment.HasShutdownStarted && tmp.ReleaseObject() == 0) {
-				tmp.oh();
+				tmp.DestroyObject();
 			}
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtNmeaSentence() - v5.0
     	
@@ -67,7 +67,7 @@ internal partial class gtNmeaSentence : gtObject {
 			SetSentence( strData );
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
   } //gtNmeaSentence() - v5.0
 
@@ -90,11 +90,11 @@ unsafe
 			gtString tmp = new gtString(data);
 			this.SetSentence(tmp);
 			if (tmp != null && !System.Environment.HasShutdownStarted && tmp.ReleaseObject() == 0) {
-				tmp.oh();
+				tmp.DestroyObject();
 			}
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtNmeaSentence() - v5.0
 
@@ -109,7 +109,7 @@ unsafe
 			m_init();
 			bExTmp = true;
 		} finally {
-			if (!bExTmp) nw();
+			if (!bExTmp) DestroyObject();
 		}
 	} //gtNmeaSentence() - v5.0
     	
@@ -123,31 +123,31 @@ unsafe
 		
 		if (m_sentence != null) {
 			if (! Environment.HasShutdownStarted) {
-				if (m_sentence.ReleaseObject() == 0) m_sentence.oh();
+				if (m_sentence.ReleaseObject() == 0) m_sentence.DestroyObject();
 				m_sentence = null;
 			}
 		}
 		if (m_sentence_crlf != null) {
 			if (! Environment.HasShutdownStarted) {
-				if (m_sentence_crlf.ReleaseObject() == 0) m_sentence_crlf.oh();
+				if (m_sentence_crlf.ReleaseObject() == 0) m_sentence_crlf.DestroyObject();
 				m_sentence_crlf = null;
 			}
 		}
 		if (m_strCmd != null) {
 			if (! Environment.HasShutdownStarted) {
-				if (m_strCmd.ReleaseObject() == 0) m_strCmd.oh();
+				if (m_strCmd.ReleaseObject() == 0) m_strCmd.DestroyObject();
 				m_strCmd = null;
 			}
 		}
 		if (m_strFullCmd != null) {
 			if (! Environment.HasShutdownStarted) {
-				if (m_strFullCmd.ReleaseObject() == 0) m_strFullCmd.oh();
+				if (m_strFullCmd.ReleaseObject() == 0) m_strFullCmd.DestroyObject();
 				m_strFullCmd = null;
 			}
 		}
 		if (m_strCommandIncludingPrefix != null) {
 			if (! Environment.HasShutdownStarted) {
-				if (m_strCommandIncludingPrefix.ReleaseObject() == 0) m_strCommandIncludingPrefix.oh();
+				if (m_strCommandIncludingPrefix.ReleaseObject() == 0) m_strCommandIncludingPrefix.DestroyObject();
 				m_strCommandIncludingPrefix = null;
 			}
 		}
@@ -184,7 +184,7 @@ unsafe
 		gtString tmp = new gtString(sentence);
 		this.SetSentence(tmp);
 		if (tmp != null && !System.Environment.HasShutdownStarted && tmp.ReleaseObject() == 0) {
-			tmp.oh();
+			tmp.DestroyObject();
 		}
 	}
 
@@ -209,7 +209,7 @@ unsafe
 			result = 0;
 		}
 		if (tmp != null && !System.Environment.HasShutdownStarted && tmp.ReleaseObject() == 0) {
-			tmp.oh();
+			tmp.DestroyObject();
 		}
         return result;
 	}
@@ -234,7 +234,7 @@ unsafe
 			DblValue = 0;
 		}
 		if (tmp != null && !System.Environment.HasShutdownStarted && tmp.ReleaseObject() == 0) {
-			tmp.oh();
+			tmp.DestroyObject();
 		}
         return DblValue;
 	}
@@ -262,7 +262,7 @@ unsafe
 		tmp = new gtString( v, decimals );
 		this.SetField( inx, tmp );
 		if (tmp != null && !System.Environment.HasShutdownStarted && tmp.ReleaseObject() == 0) {
-			tmp.oh();
+			tmp.DestroyObject();
 		}
 	}
 
@@ -284,7 +284,7 @@ unsafe
 		tmp = new gtString( v );
 		this.SetField( inx, tmp );
 		if (tmp != null && !System.Environment.HasShutdownStarted && tmp.ReleaseObject() == 0) {
-			tmp.oh();
+			tmp.DestroyObject();
 		}
 	}
 
@@ -312,7 +312,7 @@ unsafe
 		}
 		SetField(inx, tmp);
 		if (tmp != null && !System.Environment.HasShutdownStarted && tmp.ReleaseObject() == 0) {
-			tmp.oh();
+			tmp.DestroyObject();
 		}
 	} //SetField2() - v5.0
 
@@ -387,7 +387,7 @@ unsafe
 		tmpStr = GetSentence(true);
 		result = tmpStr.Len();
 		if (tmpStr != null && !System.Environment.HasShutdownStarted && tmpStr.ReleaseObject() == 0) {
-			tmpStr.oh();
+			tmpStr.DestroyObject();
 		}
 		return result;
 	} //GetByteLength() - v5.0
@@ -409,7 +409,7 @@ unsafe
 		}
 		this.SetCmdStr(tmp);
 		if (tmp != null && !System.Environment.HasShutdownStarted && tmp.ReleaseObject() == 0) {
-			tmp.oh();
+			tmp.DestroyObject();
 		}
 	} //SetCmd() - v5.0
 
@@ -487,7 +487,7 @@ unsafe
 		// code leaves it null and returns false.
 		if (strFix != null) {
 			if (!System.Environment.HasShutdownStarted) {
-				if (strFix.ReleaseObject() == 0) strFix.oh();
+				if (strFix.ReleaseObject() == 0) strFix.DestroyObject();
 			}
 		}
 		return result;
@@ -583,10 +583,10 @@ unsafe
 	} //ParseDDMM2() - v5.0
 
 	public void Destroy() {
-		// The finalizer is suppressed before nw() so cleanup does not run a second time on
+		// The finalizer is suppressed before DestroyObject() so cleanup does not run a second time on
 		// collection.
 		GC.SuppressFinalize(this);
-		nw();
+		DestroyObject();
 	}
 
 	/*----------------------- PRIVATE COMPONENTS GO HERE ----------------------*/

@@ -37,7 +37,7 @@ namespace GpsViewNET
             finally
             {
                 if (fConstruct == false)
-                    nw();
+                    DestroyObject();
             }
         }
 
@@ -117,7 +117,7 @@ namespace GpsViewNET
             return m_modified_count;
         }
 
-        public void ps()
+        public void DestroyPen()
         {
             GC.SuppressFinalize(this);
             this.Finalize();

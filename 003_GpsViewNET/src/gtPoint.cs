@@ -22,7 +22,7 @@ namespace GpsViewNET
             finally
             {
                 if (fConstruct == false)
-                    nw();
+                    DestroyObject();
             }
         }
 
@@ -40,7 +40,7 @@ namespace GpsViewNET
             finally
             {
                 if (fConstruct == false)
-                    nw();
+                    DestroyObject();
             }
         }
 
@@ -58,7 +58,7 @@ namespace GpsViewNET
             finally
             {
                 if (fConstruct == false)
-                    nw();
+                    DestroyObject();
             }
         }
 
@@ -116,7 +116,7 @@ namespace GpsViewNET
             return lTmp != 0;
         }
 
-        public void pr()
+        public void DestroyPoint()
         {
             GC.SuppressFinalize(this);
             this.Finalize();

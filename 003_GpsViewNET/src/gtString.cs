@@ -19,7 +19,7 @@ internal unsafe class gtString : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -37,7 +37,7 @@ internal unsafe class gtString : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -66,7 +66,7 @@ internal unsafe class gtString : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -83,7 +83,7 @@ internal unsafe class gtString : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -113,7 +113,7 @@ internal unsafe class gtString : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -140,7 +140,7 @@ internal unsafe class gtString : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -157,7 +157,7 @@ internal unsafe class gtString : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -187,7 +187,7 @@ internal unsafe class gtString : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -214,7 +214,7 @@ internal unsafe class gtString : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -230,7 +230,7 @@ internal unsafe class gtString : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 

@@ -100,7 +100,7 @@ internal class gtSysInfo : gtObject {
 
 	public void Destroy() {
 		GC.SuppressFinalize(this);
-		nw();
+		DestroyObject();
 	}
 
 } //class gtSysInfo - v11.2

@@ -42,7 +42,7 @@ namespace GpsViewNET
 
         public gtThreadDrawing(gtViewer viewer)
         {
-            // Stays false if anything below throws, so the finally block runs nw() on a partly
+            // Stays false if anything below throws, so the finally block runs DestroyObject() on a partly
             // built object.
             bool fConstruct = false;
 
@@ -63,7 +63,7 @@ namespace GpsViewNET
 
                 // m_viewer was just set to null, so this release never runs in the constructor.
                 if (m_viewer != null && Environment.HasShutdownStarted == false)
-                    if (m_viewer.ReleaseObject() == 0) m_viewer.qq();
+                    if (m_viewer.ReleaseObject() == 0) m_viewer.DestroyObject();
 
                 m_viewer = viewer;
                 m_assignment = null;
@@ -80,9 +80,9 @@ namespace GpsViewNET
                 tpool.Reopen();
                 m_iUpdateInterval = -1;
                 // GetSingleton hands back a reference that must be released here; once the count
-                // reaches zero, qr() is called on the pool.
+                // reaches zero, DestroyObject() is called on the pool.
                 if (tpool != null && Environment.HasShutdownStarted == false)
-                    if (tpool.ReleaseObject() == 0) tpool.qr();
+                    if (tpool.ReleaseObject() == 0) tpool.DestroyObject();
 
                 m_pPositionQueued = null;
                 m_dZoomQueued = 0;
@@ -101,7 +101,7 @@ namespace GpsViewNET
             {
                 // Reached only when an exception escaped the try block.
                 if (fConstruct == false)
-                    nw();
+                    DestroyObject();
             }
         }
 
@@ -136,7 +136,7 @@ namespace GpsViewNET
             new_viewer = m_viewer;
             if (new_viewer != null)
                 new_viewer.AddReference();
-            if (viewer != null && Environment.HasShutdownStarted == false) if (viewer.ReleaseObject() == 0) viewer.qq();
+            if (viewer != null && Environment.HasShutdownStarted == false) if (viewer.ReleaseObject() == 0) viewer.DestroyObject();
             viewer = m_viewer;
             m_classLock.Unlock();
 
@@ -204,7 +204,7 @@ namespace GpsViewNET
                                 paint_list.Remove(draw_object.GetHandle());
                                 if (Environment.HasShutdownStarted == false)
                                     if (draw_object.ReleaseObject() == 0)
-                                        draw_object.py();
+                                        draw_object.DestroyObject();
                             }
                         }
                     }
@@ -252,7 +252,7 @@ namespace GpsViewNET
             m_iAborted = 0;
             if (viewer != null && Environment.HasShutdownStarted == false)
                 if (viewer.ReleaseObject() == 0)
-                    viewer.qq();
+                    viewer.DestroyObject();
             m_classLock.Unlock();
 
             /* unlock the thread */
@@ -283,7 +283,7 @@ namespace GpsViewNET
                 if (tpool.GetPendingAssignments(m_threadID) > 1)
                     tpool.CancelAssignments(m_threadID);
                 if (tpool != null && Environment.HasShutdownStarted == false)
-                    if (tpool.ReleaseObject() == 0) tpool.qr();
+                    if (tpool.ReleaseObject() == 0) tpool.DestroyObject();
             }
 
             /* Abort all the Draw objects */
@@ -319,7 +319,7 @@ namespace GpsViewNET
                 tpool.CancelAssignments(m_threadID);
 
             if (tpool != null && Environment.HasShutdownStarted == false)
-                if (tpool.ReleaseObject() == 0) tpool.qr();
+                if (tpool.ReleaseObject() == 0) tpool.DestroyObject();
 
             gtThreadDrawing caller;
             // This value arrives as the callback's param, which Callback turns into the Complete
@@ -361,7 +361,7 @@ namespace GpsViewNET
                     draw_object.SetAbortDraw(true);
                     if (draw_object != null && Environment.HasShutdownStarted == false)
                         if (draw_object.ReleaseObject() == 0)
-                            draw_object.py();
+                            draw_object.DestroyObject();
                 }
                 while ((draw_object = (gtDrawObject)paint_list.Next()) != null);
             }
@@ -371,7 +371,7 @@ namespace GpsViewNET
             // its own reference.
             if (m_viewer != null && Environment.HasShutdownStarted == false)
             {
-                if (m_viewer.ReleaseObject() == 0) m_viewer.qq();
+                if (m_viewer.ReleaseObject() == 0) m_viewer.DestroyObject();
                 m_viewer = null;
             }
 
@@ -380,7 +380,7 @@ namespace GpsViewNET
             tpool.CancelAssignments(m_threadID);
 
             if (tpool != null && Environment.HasShutdownStarted == false)
-                if (tpool.ReleaseObject() == 0) tpool.qr();
+                if (tpool.ReleaseObject() == 0) tpool.DestroyObject();
 
             /* Wait for a running callback to finish, doing the text work it hands to this thread */
             while (!Monitor.TryEnter(m_masterLock, 10))
@@ -441,7 +441,7 @@ namespace GpsViewNET
             m_classLock.Lock();
 
             if (viewer != null) viewer.AddReference();
-            if (m_viewer != null && Environment.HasShutdownStarted == false) if (m_viewer.ReleaseObject() == 0) m_viewer.qq();
+            if (m_viewer != null && Environment.HasShutdownStarted == false) if (m_viewer.ReleaseObject() == 0) m_viewer.DestroyObject();
             m_viewer = null;
 
             m_viewer = viewer;
@@ -519,7 +519,7 @@ namespace GpsViewNET
                         gtValue.AddReference();
                     if (m_pPositionQueued != null && Environment.HasShutdownStarted == false)
                         if (m_pPositionQueued.ReleaseObject() == 0)
-                            m_pPositionQueued.ok();
+                            m_pPositionQueued.DestroyObject();
                     m_pPositionQueued = null;
                     m_pPositionQueued = gtValue;
                     break;
@@ -582,7 +582,7 @@ namespace GpsViewNET
                 // the next pass.
                 if (m_pPositionQueued != null && Environment.HasShutdownStarted == false)
                 {
-                    if (m_pPositionQueued.ReleaseObject() == 0) m_pPositionQueued.ok();
+                    if (m_pPositionQueued.ReleaseObject() == 0) m_pPositionQueued.DestroyObject();
                     m_pPositionQueued = null;
                 }
             }
@@ -607,7 +607,7 @@ namespace GpsViewNET
             m_classLock.Unlock();
         }
 
-        public void pp()
+        public void DestroyThreadDrawing()
         {
             GC.SuppressFinalize(this);
             this.Finalize();

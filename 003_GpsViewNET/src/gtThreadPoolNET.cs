@@ -7,7 +7,7 @@ namespace GpsViewNET {
   partial class gtThreadPool : gtObject {
     /// <summary>
     /// Starts with 10 worker threads at most, pipeline ids from 1024 and a 30000 ms idle life span;
-    /// if any step throws, nw() runs from the finally block.
+    /// if any step throws, DestroyObject() runs from the finally block.
     /// </summary>
     public gtThreadPool () {
       bool exit = false;
@@ -21,7 +21,7 @@ namespace GpsViewNET {
         m_nWorkerLifeSpan = 30000;
         exit = true;
       } finally {
-        if (!exit) nw ();
+        if (!exit) DestroyObject ();
       }
     }
     //closes working threads and releases queues
@@ -93,7 +93,7 @@ namespace GpsViewNET {
       // worker takes the job.
       if ((assignment!=null)&&(!Environment.HasShutdownStarted))
         if (assignment.ReleaseObject ()==0)
-          assignment.pe ();
+          assignment.DestroyObject ();
 
       if ((singleton!=null)&&(!Environment.HasShutdownStarted))
         if (singleton.ReleaseObject ()==0) {
@@ -115,7 +115,7 @@ namespace GpsViewNET {
         assignment = null;
       if ((assignment!=null)&&(!Environment.HasShutdownStarted))
         if (assignment.ReleaseObject ()==0)
-          assignment.pe ();
+          assignment.DestroyObject ();
 
       if ((singleton!=null)&&(!Environment.HasShutdownStarted))
         if (singleton.ReleaseObject ()==0) {
@@ -141,7 +141,7 @@ namespace GpsViewNET {
         }
       if ((assignment!=null)&&(!Environment.HasShutdownStarted))
         if (assignment.ReleaseObject ()==0)
-          assignment.pe ();
+          assignment.DestroyObject ();
     }
     /// <summary>
     /// Blocks the calling thread until the job's completion event is set, either by the job itself
@@ -166,7 +166,7 @@ namespace GpsViewNET {
         pEvent.Wait ();
         if ((pEvent!=null)&&(!Environment.HasShutdownStarted))
           if (pEvent.ReleaseObject ()==0)
-            pEvent.oc ();
+            pEvent.DestroyObject ();
       }
 
       if ((singleton!=null)&&(!Environment.HasShutdownStarted))
@@ -176,7 +176,7 @@ namespace GpsViewNET {
         }
       if ((assignment!=null)&&(!Environment.HasShutdownStarted))
         if (assignment.ReleaseObject ()==0)
-          assignment.pe ();
+          assignment.DestroyObject ();
     }
     #endregion
 
@@ -269,7 +269,7 @@ namespace GpsViewNET {
           }
           if ((assignment!=null)&&(!Environment.HasShutdownStarted))
             if (assignment.ReleaseObject ()==0)
-              assignment.pe ();
+              assignment.DestroyObject ();
         }
       }
                
@@ -314,13 +314,13 @@ namespace GpsViewNET {
             pEvent.Set ();
             if ((pEvent!=null)&&(!Environment.HasShutdownStarted))
               if (pEvent.ReleaseObject ()==0)
-                pEvent.oc ();
+                pEvent.DestroyObject ();
             assignment.SetCanceled (true);
           } else
             ++i;
           if ((assignment!=null)&&(!Environment.HasShutdownStarted))
             if (assignment.ReleaseObject ()==0)
-              assignment.pe ();
+              assignment.DestroyObject ();
         }
         m_pCriticalSection.Unlock ();
       }
@@ -336,7 +336,7 @@ namespace GpsViewNET {
           ++result;
         if ((assignment!=null)&&(!Environment.HasShutdownStarted))
           if (assignment.ReleaseObject ()==0)
-            assignment.pe ();
+            assignment.DestroyObject ();
       }
       m_pCriticalSection.Unlock ();
       return result;

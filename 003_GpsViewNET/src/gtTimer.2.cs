@@ -23,7 +23,7 @@ internal partial class gtTimer
         System.Int32 handle = pEvent.GetHandle();
         m_insert_timer_event(pEvent);
         if (!System.Environment.HasShutdownStarted && pEvent.ReleaseObject() == 0)
-            pEvent.oa();
+            pEvent.DestroyObject();
         return handle;
     }
 }

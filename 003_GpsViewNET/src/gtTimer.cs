@@ -11,7 +11,7 @@ using GpsShapeNET;
 internal partial class gtTimer : gtObject
 {
     /// <summary>
-    /// Builds the timer state; if any allocation throws, nw() runs from the finally block so a
+    /// Builds the timer state; if any allocation throws, DestroyObject() runs from the finally block so a
     /// partly built object is torn down rather than left half initialised.
     /// </summary>
     public gtTimer() : base()
@@ -29,7 +29,7 @@ internal partial class gtTimer : gtObject
         finally
         {
             if (!fSuccess)
-                nw();
+                DestroyObject();
         }
     }
 
@@ -199,10 +199,10 @@ internal partial class gtTimer : gtObject
                     // Releases the references taken when the instance and event were read from the
                     // list; when the count reaches zero the object is torn down.
                     if (!System.Environment.HasShutdownStarted && pInstance.ReleaseObject() == 0)
-                        pInstance.nw();
+                        pInstance.DestroyObject();
                 }
                 if (pEvent != null && !System.Environment.HasShutdownStarted && pEvent.ReleaseObject() == 0)
-                    pEvent.oa();
+                    pEvent.DestroyObject();
 
                 ++iTimerEvent;
                 pEvent = (gtTimerEvent)((gtLinkedList)m_listTimerEvents).GetByIndex(iTimerEvent);
@@ -296,18 +296,18 @@ internal partial class gtTimer : gtObject
                         {
                             pInstance.Callback(this, pParam);
                             if (!System.Environment.HasShutdownStarted && pInstance.ReleaseObject() == 0)
-                                pInstance.nw();
+                                pInstance.DestroyObject();
 
                         }
                         if (pParam != null && !System.Environment.HasShutdownStarted && pParam.ReleaseObject() == 0)
-                            pParam.nw();
+                            pParam.DestroyObject();
                     }
                 }
                 else
                     fQuit = true;
 
                 if (pEvent != null && !System.Environment.HasShutdownStarted && pEvent.ReleaseObject() == 0)
-                    pEvent.oa();
+                    pEvent.DestroyObject();
 
             }
             while (fTriggered == fDone && !fQuit);

@@ -26,7 +26,7 @@ namespace GpsViewNET
             finally
             {
                 if (fConstruct == false)
-                    nw();
+                    DestroyObject();
             }
         }
 
@@ -43,7 +43,7 @@ namespace GpsViewNET
 
                 fConstruct = true;
             }
-            finally { if (fConstruct == false) nw(); }
+            finally { if (fConstruct == false) DestroyObject(); }
         }
 
         /* Set Functions */
@@ -176,7 +176,7 @@ namespace GpsViewNET
             }
         }
 
-        public void pq()
+        public void DestroyWindow()
         {
             GC.SuppressFinalize(this);
             this.Finalize();

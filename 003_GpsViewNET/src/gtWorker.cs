@@ -15,7 +15,7 @@ namespace GpsViewNET {
         m_init (pool, -1);
         exit = true;
       } finally {
-        if (!exit) nw ();
+        if (!exit) DestroyObject ();
       }
     }
     public gtWorker (gtThreadPool pool, int pipeline) {
@@ -24,7 +24,7 @@ namespace GpsViewNET {
         m_init (pool, pipeline);
         exit = true;
       } finally {
-        if (!exit) nw ();
+        if (!exit) DestroyObject ();
       }
     }
     public gtAssignment GetCurrentAssignment () {
@@ -162,7 +162,7 @@ namespace GpsViewNET {
             if (m_pCurrentAssignment.ReleaseObject ()==0) {
               assignment = m_pCurrentAssignment;
               if (assignment!=null)
-                assignment.pe ();
+                assignment.DestroyObject ();
             }
             m_pCurrentAssignment = null;
           }
@@ -266,7 +266,7 @@ namespace GpsViewNET {
                 if (m_pCurrentAssignment.ReleaseObject ()==0) {
                   assignment = m_pCurrentAssignment;
                   if (assignment!=null)
-                    assignment.pe ();
+                    assignment.DestroyObject ();
                 }
                 m_pCurrentAssignment = null;
               }
@@ -288,7 +288,7 @@ namespace GpsViewNET {
                   if (m_pCurrentAssignment.ReleaseObject ()==0) {
                     assignment = m_pCurrentAssignment;
                     if (assignment!=null)
-                      assignment.pe ();
+                      assignment.DestroyObject ();
                   }
                   m_pCurrentAssignment = null;
                 }

@@ -62,22 +62,5 @@ namespace GpsViewNET
     public void Dispose() { m_delete(); }
     public void delete() { m_delete(); }
     public void m_destruct() { m_delete(); }
-    public void nw() { m_delete(); }
-    public void oc() { m_delete(); }
-    public void od() { m_delete(); }
-    public void of() { m_delete(); }
-    public void og() { m_delete(); }
-    public void oh() { m_delete(); }
-    public void oi() { m_delete(); }
-    public void ol() { m_delete(); }
-    public void om() { m_delete(); }
-    public void oo() { m_delete(); }
-    public void ou() { m_delete(); }
-    public void ov() { m_delete(); }
-    public void pc() { m_delete(); }
-    public void pf() { m_delete(); }
-    public void pk() { m_delete(); }
-    public void pm() { m_delete(); }
-    public void pq() { m_delete(); }
 }
 }

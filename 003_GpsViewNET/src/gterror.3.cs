@@ -16,36 +16,16 @@ namespace GpsViewNET
         /// More of the names the files use for the destroy call.
         /// </summary>
         public void Destroy() { m_delete(); }
-        public void __DELETE__() { m_delete(); }
         public void Destruct() { m_delete(); }
-        public void DestroyBrush() { m_delete(); }
         public void DestroyDrawHandle() { m_delete(); }
         public void DestroyDrawObject() { m_delete(); }
         public void DestroyMap() { m_delete(); }
         public void DestroyMessage() { m_delete(); }
-        public void DestroyPen() { m_delete(); }
-        public void DestroyPoint() { m_delete(); }
         public void DestroyPosition() { m_delete(); }
         public void DestroyQuadTree() { m_delete(); }
         public void DestroyShape() { m_delete(); }
         public void DestroyString() { m_delete(); }
         public void DestroySysInfo() { m_delete(); }
         public void DestroyTextFont() { m_delete(); }
-        public void oa() { m_delete(); }
-        public void ok() { m_delete(); }
-        public void pe() { m_delete(); }
-        public void pv() { m_delete(); }
-        public void py() { m_delete(); }
-        public void qa() { m_delete(); }
-        public void qd() { m_delete(); }
-        public void qf() { m_delete(); }
-        public void qh() { m_delete(); }
-        public void qj() { m_delete(); }
-        public void qo() { m_delete(); }
-        public void qp() { m_delete(); }
-        public void qq() { m_delete(); }
-        public void qr() { m_delete(); }
-        public void qw() { m_delete(); }
-        public void qx() { m_delete(); }
     }
 }

@@ -57,7 +57,7 @@ namespace GpsViewNET
 					gtString face2 = this.m_face;
 					if (face2 != null)
 					{
-						face2.oh();
+						face2.DestroyObject();
 					}
 				}
 				this.m_face = null;
@@ -88,7 +88,7 @@ namespace GpsViewNET
 					gtPen color2 = this.m_color;
 					if (color2 != null)
 					{
-						color2.ps();
+						color2.DestroyPen();
 					}
 				}
 				this.m_color = null;
@@ -151,7 +151,7 @@ namespace GpsViewNET
 			{
 				if (!flag)
 				{
-					this.py();
+					this.DestroyObject();
 				}
 			}
 		}
@@ -225,7 +225,7 @@ namespace GpsViewNET
 					gtString text2 = this.m_text;
 					if (text2 != null)
 					{
-						text2.oh();
+						text2.DestroyObject();
 					}
 				}
 				this.m_text = null;
@@ -287,7 +287,7 @@ namespace GpsViewNET
 			a.DrawLabel(win, this.m_text, this.m_text_font, this.m_text_halign, this.m_text_valign, this.m_pen, this.m_brush, true);
 			if (!Environment.HasShutdownStarted && win.ReleaseObject() == 0)
 			{
-				win.pq();
+				win.DestroyWindow();
 			}
 		}
 
@@ -395,7 +395,7 @@ namespace GpsViewNET
 					height = (this.m_manual_height == 0) ? textHeight : this.m_manual_height;
 					if (seg_win != null && !Environment.HasShutdownStarted && seg_win.ReleaseObject() == 0)
 					{
-						seg_win.pq();
+						seg_win.DestroyWindow();
 					}
 				}
 				base.SetWidth(width);
