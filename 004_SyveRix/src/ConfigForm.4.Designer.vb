@@ -1,4 +1,0 @@
-Partial Class ConfigForm
-    Inherits System.Windows.Forms.Form
-
-End Class
