@@ -29,9 +29,9 @@ namespace GpsViewNET.Tests
         private static string FindMaps()
         {
             for (var dir = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory); dir != null; dir = dir.Parent)
-                if (Directory.Exists(Path.Combine(dir.FullName, "004_SyveRix", "src", "Maps")))
-                    return Path.Combine(dir.FullName, "004_SyveRix", "src", "Maps");
-            throw new DirectoryNotFoundException("004_SyveRix/src/Maps");
+                if (Directory.Exists(Path.Combine(dir.FullName, "SyveRix", "src", "Maps")))
+                    return Path.Combine(dir.FullName, "SyveRix", "src", "Maps");
+            throw new DirectoryNotFoundException("SyveRix/src/Maps");
         }
 
         private static Position At(double latitude, double longitude) => new Position { Latitude = latitude, Longitude = longitude };

@@ -1,0 +1,3 @@
+// GpsShapeNET is built into GpsViewNET.dll with GpsViewNET's core (gtObject, gtString, gtLinkedList...),
+// which lives in namespace GpsViewNET.
+global using GpsViewNET;
