@@ -19,7 +19,7 @@ namespace GpsViewNET.Tests
             // Control.OnMouseDown, which the event of the same name hides
             public void Press(int x, int y) => typeof(Control).GetMethod("OnMouseDown", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
                 .Invoke(this, new object[] { new MouseEventArgs(MouseButtons.Left, 1, x, y, 0) });
-            public void Paint() => OnPaint(new PaintEventArgs(CreateGraphics(), ClientRectangle));
+            public void Repaint() => OnPaint(new PaintEventArgs(CreateGraphics(), ClientRectangle));
         }
 
         private static readonly string Maps = FindMaps();
@@ -212,7 +212,7 @@ namespace GpsViewNET.Tests
             ellipse.Brush = new GpsViewNET.Brush(255, 0, 0) { Transparent = false };
             bool drawn = false, thrown = false;
             m_map.OnDraw += (sender, g) => { if (!thrown) { thrown = true; throw new InvalidOperationException(); } };
-            Assert.Throws<InvalidOperationException>(() => m_map.Paint());
+            Assert.Throws<InvalidOperationException>(() => m_map.Repaint());
             m_map.OnDrawComplete += (sender, e) => drawn = true;
             m_map.UpdateAsync();                            // a paint whose OnDraw threw leaves the map drawing
             for (var until = DateTime.Now.AddSeconds(20); !drawn && DateTime.Now < until;) Application.DoEvents();

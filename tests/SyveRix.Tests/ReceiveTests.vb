@@ -15,13 +15,14 @@ Imports Xunit
 Public Class ReceiveTests
     Implements IDisposable
 
-    ''' <summary>Message boxes are answered with OK.</summary>
-    Private ReadOnly User As New Answerer("OK")
+    ''' <summary>Message boxes are answered with OK, once the start has answered its own.</summary>
+    Private ReadOnly User As Answerer
     ''' <summary>What ends the devices and peers of a test.</summary>
     Private ReadOnly Cleanup As New List(Of Action)
 
     Public Sub New()
         NewMainWindow()
+        User = New Answerer("OK")
         Assert.Equal(Configuration.LICENSE_INVALID, Start.LicenseType)
         Configuration.LicenseType = Configuration.LICENSE_UNLIMITED
         CloseTheChannels()
