@@ -32,8 +32,7 @@ namespace GpsShapeNET
 				{
 					if(m_pActiveChunk.ReleaseObject()==0)
 					{
-						gtSimpleChunk dummyproperty = m_pActiveChunk;
-						if(dummyproperty != null) dummyproperty.DestroyObject();
+						if(m_pActiveChunk != null) m_pActiveChunk.DestroyObject();
 					}
 					m_pActiveChunk = null;
 				}
@@ -75,8 +74,7 @@ namespace GpsShapeNET
 			{
 				if(m_pChunkList.ReleaseObject()==0)
 				{
-					gtLinkedListEx dummyproperty = m_pChunkList;
-					if(dummyproperty != null) dummyproperty.DestroyListEx();
+					if(m_pChunkList != null) m_pChunkList.DestroyListEx();
 				}
 				m_pChunkList = null;
 			}
@@ -119,8 +117,7 @@ namespace GpsShapeNET
 				{
 					if(m_pActiveChunk.ReleaseObject()==0)
 					{
-						gtSimpleChunk dummyproperty = m_pActiveChunk;
-						if(dummyproperty != null) dummyproperty.DestroyObject();
+						if(m_pActiveChunk != null) m_pActiveChunk.DestroyObject();
 					}
 					m_pActiveChunk = null;
 				}

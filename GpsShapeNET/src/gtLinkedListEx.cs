@@ -13,17 +13,17 @@ namespace GpsShapeNET
 		}
 		
 		// index starts on 0.
-		public void Insert(gtObject dummyproperty, int index)
+		public void Insert(gtObject obj, int index)
 		{
 			int rtindex;
 			if(index < 0) rtindex = -1;
 			else rtindex = index + 1;
-			base.Insert(dummyproperty, rtindex, false);
+			base.Insert(obj, rtindex, false);
 		}
 
-		public void Insert(gtObject dummyproperty, int priority, bool use_priority)
+		public void Insert(gtObject obj, int priority, bool use_priority)
 		{
-			base.Insert(dummyproperty, priority, (use_priority));
+			base.Insert(obj, priority, (use_priority));
 		}
 
 		public gtObject GetByIndex(int index)

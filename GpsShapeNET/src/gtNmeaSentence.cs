@@ -38,8 +38,7 @@ namespace GpsShapeNET
 				{
 					if(sentence.ReleaseObject()==0)
 					{
-						gtString dummyproperty = sentence;
-						if(dummyproperty != null) dummyproperty.DestroyObject();
+						if(sentence != null) sentence.DestroyObject();
 					}
 				}
 				func = true;
@@ -77,8 +76,7 @@ namespace GpsShapeNET
 				{
 					if(sentence.ReleaseObject()==0)
 					{
-						gtString dummyproperty = sentence;
-						if(dummyproperty != null) dummyproperty.DestroyObject();
+						if(sentence != null) sentence.DestroyObject();
 					}
 				}
 				func = true;
@@ -110,8 +108,7 @@ namespace GpsShapeNET
 			{
 				if(m_sentence.ReleaseObject()==0)
 				{
-					gtString dummyproperty = m_sentence;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_sentence != null) m_sentence.DestroyObject();
 				}
 				m_sentence = null;
 			}
@@ -119,8 +116,7 @@ namespace GpsShapeNET
 			{
 				if(m_sentence_crlf.ReleaseObject()==0)
 				{
-					gtString dummyproperty = m_sentence_crlf;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_sentence_crlf != null) m_sentence_crlf.DestroyObject();
 				}
 				m_sentence_crlf = null;
 			}
@@ -128,8 +124,7 @@ namespace GpsShapeNET
 			{
 				if(m_strCmd.ReleaseObject()==0)
 				{
-					gtString dummyproperty = m_strCmd;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_strCmd != null) m_strCmd.DestroyObject();
 				}
 				m_strCmd = null;
 			}
@@ -137,8 +132,7 @@ namespace GpsShapeNET
 			{
 				if(m_strFullCmd.ReleaseObject()==0)
 				{
-					gtString dummyproperty = m_strFullCmd;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_strFullCmd != null) m_strFullCmd.DestroyObject();
 				}
 				m_strFullCmd = null;
 			}
@@ -146,8 +140,7 @@ namespace GpsShapeNET
 			{
 				if(m_strCommandIncludingPrefix.ReleaseObject()==0)
 				{
-					gtString dummyproperty = m_strCommandIncludingPrefix;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_strCommandIncludingPrefix != null) m_strCommandIncludingPrefix.DestroyObject();
 				}
 				m_strCommandIncludingPrefix = null;
 			}
@@ -173,8 +166,7 @@ namespace GpsShapeNET
 			{
 				if(strSentence.ReleaseObject()==0)
 				{
-					gtString dummyproperty = strSentence;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(strSentence != null) strSentence.DestroyObject();
 				}
 			}
 		}
@@ -192,8 +184,7 @@ namespace GpsShapeNET
 			{
 				if(strBuffer.ReleaseObject()==0)
 				{
-					gtString dummyproperty = strBuffer;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(strBuffer != null) strBuffer.DestroyObject();
 				}
 			}
 			return iReturn;
@@ -209,8 +200,7 @@ namespace GpsShapeNET
 			{
 				if(strBuffer.ReleaseObject()==0)
 				{
-					gtString dummyproperty = strBuffer;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(strBuffer != null) strBuffer.DestroyObject();
 				}
 			}
 			return dResult;
@@ -224,8 +214,7 @@ namespace GpsShapeNET
 			{
 				if(strValue.ReleaseObject()==0)
 				{
-					gtString dummyproperty = strValue;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(strValue != null) strValue.DestroyObject();
 				}
 			}
 		}
@@ -239,8 +228,7 @@ namespace GpsShapeNET
 			{
 				if(strValue.ReleaseObject()==0)
 				{
-					gtString dummyproperty = strValue;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(strValue != null) strValue.DestroyObject();
 				}
 			}
 		}
@@ -255,8 +243,7 @@ namespace GpsShapeNET
 			{
 				if(p_sfield.ReleaseObject()==0)
 				{
-					gtString dummyproperty = p_sfield;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(p_sfield != null) p_sfield.DestroyObject();
 				}
 			}
 		}
@@ -307,8 +294,7 @@ namespace GpsShapeNET
 			{
 				if(sBuffer.ReleaseObject()==0)
 				{
-					gtString dummyproperty = sBuffer;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(sBuffer != null) sBuffer.DestroyObject();
 				}
 			}
 			return dLen;
@@ -324,8 +310,7 @@ namespace GpsShapeNET
 			{
 				if(pStrCmd.ReleaseObject()==0)
 				{
-					gtString dummyproperty = pStrCmd;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(pStrCmd != null) pStrCmd.DestroyObject();
 				}
 			}
 		}
@@ -391,8 +376,7 @@ namespace GpsShapeNET
 			{
 				if(strStatus.ReleaseObject()==0)
 				{
-					gtString dummyproperty = strStatus;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(strStatus != null) strStatus.DestroyObject();
 				}
 			}
 			return result;
@@ -407,8 +391,7 @@ namespace GpsShapeNET
 		public gtString GetCommandIncludingPrefix()
 		{
 			if(m_err_num != 0) m_clear_err0();
-			gtString dummyproperty = m_strCommandIncludingPrefix;
-			if(dummyproperty != null) dummyproperty.AddReference();
+			if(m_strCommandIncludingPrefix != null) m_strCommandIncludingPrefix.AddReference();
 			return m_strCommandIncludingPrefix;
 		}
 

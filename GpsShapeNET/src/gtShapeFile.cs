@@ -149,8 +149,7 @@ namespace GpsShapeNET
 			{
 				if(fileName.ReleaseObject()==0)
 				{
-					gtString dummyproperty = fileName;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(fileName != null) fileName.DestroyObject();
 				}
 			}
 		}
@@ -163,20 +162,18 @@ namespace GpsShapeNET
 			if(m_iFileMode > 1 && m_bMainFileOpen) m_write_headers();
 			if( m_bMainFileOpen == true)
 			{
-				gtFile dummyproperty = m_pMainFile;
-				if(dummyproperty != null)
+				if(m_pMainFile != null)
 				{
-					dummyproperty.Close();
+					m_pMainFile.Close();
 					m_bMainFileOpen = false;
 				}
 			}
 
 			if( m_bIndexFileOpen == true)
 			{
-				gtFile dummyproperty = m_pIndexFile;
-				if(dummyproperty != null)
+				if(m_pIndexFile != null)
 				{
-					dummyproperty.Close();
+					m_pIndexFile.Close();
 					m_bIndexFileOpen = false;
 				}
 			}
@@ -184,8 +181,7 @@ namespace GpsShapeNET
 			{
 				if(m_pMainFile.ReleaseObject()==0)
 				{
-					gtFile dummyproperty = m_pMainFile;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_pMainFile != null) m_pMainFile.DestroyObject();
 				}
 				m_pMainFile = null;
 			}
@@ -193,8 +189,7 @@ namespace GpsShapeNET
 			{
 				if(m_pIndexFile.ReleaseObject()==0)
 				{
-					gtFile dummyproperty = m_pIndexFile;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_pIndexFile != null) m_pIndexFile.DestroyObject();
 				}
 				m_pIndexFile = null;
 			}
@@ -202,8 +197,7 @@ namespace GpsShapeNET
 			{
 				if(m_pFileName.ReleaseObject()==0)
 				{
-					gtString dummyproperty = m_pFileName;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_pFileName != null) m_pFileName.DestroyObject();
 				}
 				m_pFileName = null; // file_name
 			}
@@ -214,8 +208,7 @@ namespace GpsShapeNET
 				{
 					if(m_gtDbfFile.ReleaseObject()==0)
 					{
-						gtDbfFile dummyproperty = m_gtDbfFile;
-						if(dummyproperty != null) dummyproperty.DestroyObject();
+						if(m_gtDbfFile != null) m_gtDbfFile.DestroyObject();
 					}
 					m_gtDbfFile = null;
 				}
@@ -227,8 +220,7 @@ namespace GpsShapeNET
 				{
 					if(m_gtPrjFile.ReleaseObject()==0)
 					{
-						gtPrjFile dummyproperty = m_gtPrjFile;
-						if(dummyproperty != null) dummyproperty.DestroyObject();
+						if(m_gtPrjFile != null) m_gtPrjFile.DestroyObject();
 					}
 					m_gtPrjFile = null;
 				}
@@ -237,8 +229,7 @@ namespace GpsShapeNET
 			{
 				if(m_pShapeCache.ReleaseObject()==0)
 				{
-					gtShapeCache dummyproperty = m_pShapeCache;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_pShapeCache != null) m_pShapeCache.DestroyObject();
 				}
 				m_pShapeCache = null;
 			}
@@ -253,8 +244,7 @@ namespace GpsShapeNET
 			{
 				if(m_pReturnShape.ReleaseObject()==0)
 				{
-					gtShape dummyproperty = m_pReturnShape;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_pReturnShape != null) m_pReturnShape.DestroyObject();
 				}
 				m_pReturnShape = null;
 			}
@@ -304,8 +294,7 @@ namespace GpsShapeNET
 			{
 				if(TempReturnValue.ReleaseObject()==0)
 				{
-					gtPosition dummyproperty = TempReturnValue;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(TempReturnValue != null) TempReturnValue.DestroyObject();
 				}
 			}
 			return m_pTemplatePosition;
@@ -333,8 +322,7 @@ namespace GpsShapeNET
 			{
 				if(m_pShapeCache.ReleaseObject()==0)
 				{
-					gtShapeCache dummyproperty = m_pShapeCache;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_pShapeCache != null) m_pShapeCache.DestroyObject();
 				}
 				m_pShapeCache = null;
 			}
@@ -406,8 +394,7 @@ namespace GpsShapeNET
 			{
 				if(m_pReturnShape.ReleaseObject()==0)
 				{
-					gtShape dummyproperty = m_pReturnShape;
-					if(dummyproperty != null) dummyproperty.DestroyObject();
+					if(m_pReturnShape != null) m_pReturnShape.DestroyObject();
 				}
 				m_pReturnShape = null;
 			}
@@ -465,8 +452,7 @@ namespace GpsShapeNET
 					{
 						if(m_pReturnShape.ReleaseObject()==0)
 						{
-							gtShape dummyproperty = m_pReturnShape;
-							if(dummyproperty != null) dummyproperty.DestroyObject();
+							if(m_pReturnShape != null) m_pReturnShape.DestroyObject();
 						}
 						m_pReturnShape = null;
 					}

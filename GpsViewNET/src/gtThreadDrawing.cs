@@ -209,10 +209,7 @@ namespace GpsViewNET
                         }
                     }
 
-                    {
-                        gtCriticalSection _atmplockname = m_classLock; if (_atmplockname != null)
-                            _atmplockname.Unlock();
-                    };
+                    m_classLock?.Unlock();
 
                     gtCriticalSection buffer_lock;
                     

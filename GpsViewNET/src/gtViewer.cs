@@ -1021,17 +1021,17 @@ namespace GpsViewNET
           SetIndex is used to set the draw order of specified
           gtDrawObject in the internal gtLayers object.
           </summary>
-          <param name="__unnamed000">the drawobject</param>
+          <param name="draw_object">the drawobject</param>
           <param name="index">the draw order</param>
          */
-        public void SetIndex(gtDrawObject __unnamed000, int index)
+        public void SetIndex(gtDrawObject draw_object, int index)
         {
             if (m_err_num != 0)
                 m_clear_err0();
             gtLayers layers = m_layers;
             // The view is marked dirty only when the index actually changed and the object
             // overlaps this viewer.
-            if (layers != null && layers.SetObjectIndex(__unnamed000, index) && Overlaps(__unnamed000))
+            if (layers != null && layers.SetObjectIndex(draw_object, index) && Overlaps(draw_object))
             {
                 m_iModifications++;
                 m_setBitmapDirty(true);
