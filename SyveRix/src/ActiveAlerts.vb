@@ -22,6 +22,7 @@ Public Class ActiveAlerts
         AlertFiler.Items.Clear()
 
         AlertFiler.Items.Add("Show all")
+        Bindingsource7.Filter = ""
 
         For Each row As DataGridViewRow In AlertViewer.Rows
             ' FindStringExact ignores case, so rule names differing only in case appear once in
@@ -35,6 +36,7 @@ Public Class ActiveAlerts
         Try
 
             ' The strip starts empty; its items are rebuilt per row in RowContextMenuStripNeeded.
+            If ContextMenuStrip2 IsNot Nothing Then ContextMenuStrip2.Dispose()
             ContextMenuStrip2 = New ContextMenuStrip
             AddHandler ContextMenuStrip2.ItemClicked, AddressOf AlertContextMenuHandler
             Me.AlertViewer.ContextMenuStrip = ContextMenuStrip2
@@ -188,7 +190,7 @@ Public Class ActiveAlerts
                     .Columns("ObjectName").DisplayIndex = i
                     i = i + 1
 
-                    .Columns("ID").DisplayIndex = i + 1
+                    .Columns("ID").DisplayIndex = i
                     i = i + 1
 
                     .Columns("RuleName").DisplayIndex = i
