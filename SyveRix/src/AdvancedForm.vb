@@ -65,10 +65,11 @@ Friend Class AdvancedForm
 
     ''' <summary>
     ''' Activated fires every time the form regains focus, so "+++" is resent and the counters are
-    ''' reset each time, not only when the form is first shown.
+    ''' reset each time no reply is pending, not only when the form is first shown.
     ''' </summary>
     Private Sub AdvancedForm_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
         Dim port As Short
+        If PendingCommand Then Exit Sub
         port = Val(PortNumText.Text) - 1
         Configuration.CommandMode(port) = Communications.OutputData(port, "+++")
         If Not Configuration.CommandMode(port) Then
@@ -220,8 +221,8 @@ Friend Class AdvancedForm
         Dim Shift As Short = CShort(eventArgs.KeyData \ &H10000)
         Dim i As Short
         If Len(RichTextBox1.Text) > 0 Then
-            ' Only the text before the first CR is kept, so a manual command stays on one line.
-            i = InStr(RichTextBox1.Text, Chr(13), CompareMethod.Text)
+            ' Only the text before the first line feed is kept, so a manual command stays on one line.
+            i = InStr(RichTextBox1.Text, Chr(10), CompareMethod.Text)
             If i > 0 Then
                 i = i - 1
                 RichTextBox1.Text = Strings.Left(RichTextBox1.Text, i)
@@ -328,9 +329,8 @@ Friend Class AdvancedForm
     Function FindNumber(ByRef NT As String) As String
         Dim FindChar As String
         Dim i As Short
-        ' The result starts as "0" and the digits are appended to it. A reply with no digits
-        ' therefore gives "0" plus the units, and the length test below counts this extra
-        ' character.
+        ' The result starts as "0", which is replaced by the first digit found. A reply with no
+        ' digits therefore gives "0" plus the units.
         FindNumber = CStr(0)
         Dim NewVar As Boolean = False
         Dim DigitFound As Boolean = False
@@ -338,6 +338,7 @@ Friend Class AdvancedForm
         Do While NewVar = False And i <= Len(NT)
             FindChar = Mid(NT, i, 1)
             If InStr("0123456789.+-", FindChar, CompareMethod.Text) > 0 Then
+                If Not DigitFound Then FindNumber = ""
                 FindNumber = FindNumber & FindChar
                 DigitFound = True
             Else
@@ -354,8 +355,8 @@ Friend Class AdvancedForm
             End If
             i = i + 1
         Loop
-        If Len(FindNumber) > 5 And CurrentCommand.Units = "MHz" Then
-            ' Worked example: the reply "ATFT" CR LF "450125000" CR LF "OK" collects "0450125000".
+        If Len(FindNumber) > 4 And CurrentCommand.Units = "MHz" Then
+            ' Worked example: the reply "ATFT" CR LF "450125000" CR LF "OK" collects "450125000".
             ' Val gives 450125000, which is divided by 1000000 and trimmed to "450.125", so the
             ' result is "450.125MHz".
             FindNumber = Trim(Str(Val(FindNumber) / 1000000))
