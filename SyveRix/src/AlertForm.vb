@@ -30,6 +30,7 @@ Friend Class AlertForm
 		Select Case KeyCode
 			Case System.Windows.Forms.Keys.Escape
 				Me.Hide()
+				frmMain.Activate()
 		End Select
 	End Sub
 
