@@ -288,16 +288,16 @@ Partial Friend Class Communications
             For K = 0 To UBound(GpsDevice) - 1
                 If Len(GpsDevice(K).TypeText) > 0 Then
                     Channel(I).DeviceCombo.Items.Add(GpsDevice(K).TypeText)
-                    Channel(I).DeviceCombo.SelectedIndex = K
+                    Channel(I).DeviceCombo.SelectedIndex = Channel(I).DeviceCombo.Items.Count - 1
                     Channel(I).DeviceCombo.SelectedValue = K
                 End If
             Next
             ' Whatever was selected in the loop, the first device is selected in the end.
             Channel(I).DeviceCombo.SelectedIndex = 0
 
-            ' FindString does a case-insensitive prefix match and returns -1 when no item starts
-            ' with the saved name. In that case the first item is selected instead.
-            K = Channel(I).ComCombos.FindString(DataChannel(I).ComName)
+            ' FindStringExact does a case-insensitive whole-name match and returns -1 when no item
+            ' equals the saved name. In that case the first item is selected instead.
+            K = Channel(I).ComCombos.FindStringExact(DataChannel(I).ComName)
             If K = -1 Then
                 If Channel(I).ComCombos.Items.Count > 0 Then
                     Try
@@ -458,10 +458,9 @@ Partial Friend Class Communications
         Try
             'We need to close channels even if they're disabled, for the case where we
             'change channel status on the fly.
-            If MyPorts(I) Is Nothing Then
-                Exit Sub
+            If MyPorts(I) IsNot Nothing Then
+                MyPorts(I).Dispose()
             End If
-            MyPorts(I).Dispose()
 
         Catch uae As UnauthorizedAccessException
         Catch ex As Exception

@@ -194,6 +194,13 @@ Public Class ReceiveTests
         Assert.Equal(48.1173, IconOf(42).Position.Latitude, 5)
         Assert.Equal(-123.185333, IconOf(42).Position.Longitude, 5)
         Assert.Equal(1, Configuration.DataChannel(3).PRAVEcount)
+
+        ' A channel closed stops listening.
+        Configuration.DataChannel(3).Enabled = False
+        Forms.Communications.CloseAChannel(3)
+        Using Device As New TcpClient
+            Assert.Throws(Of SocketException)(Sub() Device.Connect(IPAddress.Loopback, 47003))
+        End Using
     End Sub
 
     <Fact>
