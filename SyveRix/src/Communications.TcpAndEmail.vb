@@ -77,6 +77,10 @@ Partial Friend Class Communications
         ' The handler is attached before SendAsync, so every completed send is reported, including
         ' cancelled and failed ones.
         AddHandler smtpClient.SendCompleted, AddressOf SMTPServer_OnCompleted
+        AddHandler smtpClient.SendCompleted, Sub(s As Object, ev As AsyncCompletedEventArgs)
+                                                 message.Dispose()
+                                                 smtpClient.Dispose()
+                                             End Sub
 
         If ValidMail = True Then
             Try
@@ -97,6 +101,10 @@ Partial Friend Class Communications
         End If
 
         Try
+            If x = -1 Then
+                message.Dispose()
+                smtpClient.Dispose()
+            End If
         Catch ex As Exception
         End Try
 
@@ -301,12 +309,16 @@ Partial Friend Class Communications
 
 
                 'Set port number
-                Try
-                    Tasks(Index).ServerPort = DataChannel(Index).RemotePort
-                    Tasks(Index).TaskJob = MyTCPio.TaskFunction.TASK_CLIENT
-                    Tasks(Index).InitializedOK = True
-                Catch ex As Exception
-                End Try
+                If Err4 = False Then
+                    Try
+                        Tasks(Index).ServerPort = DataChannel(Index).RemotePort
+                        Tasks(Index).TaskJob = MyTCPio.TaskFunction.TASK_CLIENT
+                        Tasks(Index).InitializedOK = True
+                    Catch ex As Exception
+                    End Try
+                Else
+                    MsgBox("Error. Cannot start channel " & Index.ToString & " " & ErrMsg4)
+                End If
 
             Case Else
                 Tasks(Index).TaskJob = MyTCPio.TaskFunction.TASK_UNUSED
@@ -383,8 +395,8 @@ Partial Friend Class Communications
 
         Try
             If Not Tasks(Index) Is Nothing Then
-                Tasks(Index) = Nothing
                 Tasks(Index).Dispose()
+                Tasks(Index) = Nothing
             End If
         Catch ex As Exception
         End Try
@@ -528,7 +540,6 @@ Partial Friend Class Communications
                         Channel(ComChan).IPPortNumber.Enabled = False
                         Channel(ComChan).PortNumLabel.Enabled = False
                         Channel(ComChan).ComLabel.Enabled = False
-                        Channel(ComChan).SerialComSelected.Checked = False
                         Channel(ComChan).TCPlistenButton.Enabled = False
                         Channel(ComChan).TCPtalkerButton.Enabled = False
                     End If

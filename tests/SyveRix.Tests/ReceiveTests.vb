@@ -150,7 +150,10 @@ Public Class ReceiveTests
         Form.ComTabs.SelectedIndex = 0
         Form.EnabledCheck1.Checked = True
         Assert.True(Form.SerFrame1.Enabled)
+        ' Ticking the serial port unticks the network, and the serial tick stays.
+        Form.WinSockCheck1.Checked = True
         Form.UseSerialCom1.Checked = True
+        Assert.False(Form.WinSockCheck1.Checked)
         Form.COMcombo1.SelectedIndex = Form.COMcombo1.FindStringExact(Line.PortName)
         Form.DeviceList1.SelectedIndex = 1
         Form.ObjButton1.Checked = True
