@@ -340,7 +340,7 @@ Partial Class ConfigForm
                 Case LATLONFORMAT.Degrees_Minutes_Seconds
                     DegMinSecButton.Checked = True
                     LatFormatLabel.Text = "dd mm ss.ss"
-                    LonFormatLabel.Text = "dd mm ss.ss"
+                    LonFormatLabel.Text = "ddd mm ss.ss"
 
             End Select
 
@@ -399,7 +399,7 @@ Partial Class ConfigForm
                 IgnitionInListBox.Items.Add(InputFunction(i))
             Next
 
-            If IgnitionInListBox.Items.Count >= IgnitionInput Then
+            If IgnitionInListBox.Items.Count > IgnitionInput Then
                 IgnitionInListBox.SelectedIndex = IgnitionInput
             Else
                 IgnitionInListBox.SelectedIndex = 0
@@ -424,9 +424,9 @@ Partial Class ConfigForm
         UGdrop.Items.Add("Everyone")
         For Each ug As UserGroup In TheUserGroups
             If Not ug.GroupName Is Nothing Then
-                ' FindString matches by prefix, so a name that starts an already listed name is
-                ' not added.
-                If ug.GroupName <> "" And ug.GroupName <> "Everyone" And UGdrop.FindString(ug.GroupName) < 0 Then
+                ' FindStringExact matches the whole name, so a name that is already listed is
+                ' not added again.
+                If ug.GroupName <> "" And ug.GroupName <> "Everyone" And UGdrop.FindStringExact(ug.GroupName) < 0 Then
                     UGdrop.Items.Add(ug.GroupName)
                 End If
             End If
@@ -456,10 +456,10 @@ Partial Class ConfigForm
                     ' Fields of deleted rows cannot be read, so these rows are skipped.
                     If row.RowState <> DataRowState.Deleted Then
 
-                        If Not row("GroupName") Is Nothing Then
+                        If Not row("GroupName") Is Nothing AndAlso Not IsDBNull(row("GroupName")) Then
 
 
-                            If row("GroupName") <> "" And UGlist.FindString(row("GroupName")) < 0 Then
+                            If row("GroupName") <> "" And UGlist.FindStringExact(row("GroupName")) < 0 Then
 
                                 Try
                                     index = RestrictedGroupList.IndexOf(row("GroupName"))
@@ -599,7 +599,7 @@ Partial Class ConfigForm
 
                     BuildUgDropDown(UserGroupList)
                     Try
-                        index = UserGroupList.FindString(tmpname)
+                        index = UserGroupList.FindStringExact(tmpname)
                         If index >= 0 Then UserGroupList.SelectedIndex = index
                     Catch
                     End Try
@@ -613,7 +613,7 @@ Partial Class ConfigForm
                     UserGroupList.Items.Add("Everyone")
                     For Each ug As UserGroup In TheUserGroups
                         Try
-                            If ug.GroupName <> "" And Not ug.GroupName Is Nothing And ug.GroupName <> "Everyone" And UserGroupList.FindString(ug.GroupName) < 0 Then
+                            If ug.GroupName <> "" And Not ug.GroupName Is Nothing And ug.GroupName <> "Everyone" And UserGroupList.FindStringExact(ug.GroupName) < 0 Then
                                 UserGroupList.Items.Add(ug.GroupName)
                             End If
                         Catch

@@ -367,7 +367,7 @@ Partial Public Class ReportBuilder
             UserGroupCombo.Items.Clear()
             UserGroupCombo.Items.Add("Everyone")
             For Each Ugroup As Configuration.UserGroup In Configuration.TheUserGroups
-                If Ugroup.GroupName <> "" And Ugroup.GroupName IsNot Nothing And Ugroup.GroupName <> "Everyone" And UserGroupCombo.FindString(Ugroup.GroupName) < 0 Then
+                If Ugroup.GroupName <> "" And Ugroup.GroupName IsNot Nothing And Ugroup.GroupName <> "Everyone" And UserGroupCombo.FindStringExact(Ugroup.GroupName) < 0 Then
                     UserGroupCombo.Items.Add(Ugroup.GroupName)
                 End If
             Next
