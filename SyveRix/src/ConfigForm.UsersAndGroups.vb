@@ -201,7 +201,7 @@ SKIP_A_LOT:
                                         MakeHTML("Port     : " & CStr(EmailPortNum), "P") + _
                                         MakeHTML("User Name: " + EmailUserName, "P")
             ' A negative result means the send failed.
-            If Communications.SendEmail(EmailDefaultTo, EmailDefaultFrom, "Test Email from GaldaVik PC", "Test Email. sent " & Now.ToString) < 0 Then
+            If Communications.SendEmail(EmailDefaultTo, EmailDefaultFrom, "Test Email from GaldaVik PC", TheMessage) < 0 Then
                 TestEmailStatus.Text = "Invalid Mail Settings. " & EmailErrorMessage
             End If
         Catch exc As Exception
@@ -330,7 +330,7 @@ SKIP_A_LOT:
                 LonFormatLabel.Text = "ddd mm.mmmm"
             Case LATLONFORMAT.DMS
                 LatFormatLabel.Text = "dd mm ss.ss"
-                LonFormatLabel.Text = "dd mm ss.ss"
+                LonFormatLabel.Text = "ddd mm ss.ss"
         End Select
     End Sub
 
@@ -344,7 +344,7 @@ SKIP_A_LOT:
                 LonFormatLabel.Text = "ddd mm.mmmm"
             Case LATLONFORMAT.DMS
                 LatFormatLabel.Text = "dd mm ss.ss"
-                LonFormatLabel.Text = "dd mm ss.ss"
+                LonFormatLabel.Text = "ddd mm ss.ss"
         End Select
     End Sub
 
@@ -358,7 +358,7 @@ SKIP_A_LOT:
                 LonFormatLabel.Text = "ddd mm.mmmm"
             Case LATLONFORMAT.DMS
                 LatFormatLabel.Text = "dd mm ss.ss"
-                LonFormatLabel.Text = "dd mm ss.ss"
+                LonFormatLabel.Text = "ddd mm ss.ss"
         End Select
     End Sub
 
