@@ -34,9 +34,9 @@ Partial Friend Class ConfigForm
 
     Private Sub MinLogTime_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MinLogTime.KeyPress
         Try
-            ' Setting Handled drops every key outside 0 to 9 before it reaches the box. Option
-            ' Compare Text applies to this comparison.
-            If (e.KeyChar < "0" Or e.KeyChar > "9") Then
+            ' Setting Handled drops every key outside 0 to 9, other than control keys such as
+            ' backspace, before it reaches the box. Option Compare Text applies to this comparison.
+            If (e.KeyChar < "0" Or e.KeyChar > "9") AndAlso Not Char.IsControl(e.KeyChar) Then
                 e.Handled = True
             End If
         Catch ex As Exception
@@ -49,7 +49,7 @@ Partial Friend Class ConfigForm
 
     Private Sub MinLogDX_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MinLogDX.KeyPress
         Try
-            If (e.KeyChar < "0" Or e.KeyChar > "9") Then
+            If (e.KeyChar < "0" Or e.KeyChar > "9") AndAlso Not Char.IsControl(e.KeyChar) Then
                 e.Handled = True
             End If
         Catch ex As Exception
