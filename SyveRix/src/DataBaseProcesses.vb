@@ -173,6 +173,7 @@ Public Module DataBaseProcesses
                 ' try to open the log file
                 Try
                     MyDBinfo = GetDataBaseType(MyDatabaseType)
+                    If oleConnection1 IsNot Nothing Then oleConnection1.Dispose()
                     oleConnection1 = New OleDb.OleDbConnection
                     oleConnection1.ConnectionString = MyDBinfo.LogConnectionString
                     oleConnection1.Open()
@@ -254,8 +255,8 @@ Public Module DataBaseProcesses
                                     ' one day.
                                     If Not LastBackupTime.Month = Now.Month Then DoBackup = True
                                 Case BackupInterval.QUARTERLY.ToString
-                                    ' A quarterly interval is counted as 120 days.
-                                    If MyTimeSpan.Days >= 120 Then DoBackup = True
+                                    ' A quarterly interval is counted as three months.
+                                    If Now >= LastBackupTime.AddMonths(3) Then DoBackup = True
                                 Case BackupInterval.YEARLY.ToString
                                     If MyTimeSpan.Days >= 365 Then DoBackup = True
                             End Select
@@ -456,6 +457,7 @@ Public Module DataBaseProcesses
                         If LogRecordCount < 0 Then LogRecordCount = 0
                         Try
                             MyDBinfo.LogConnectionString = BuildSQLconnectionString(Configuration.MyLogFile, MyDBinfo.ConnectionInfo)
+                            If oleConnection1 IsNot Nothing Then oleConnection1.Dispose()
                             oleConnection1 = New OleDb.OleDbConnection
                             oleConnection1.ConnectionString = MyDBinfo.LogConnectionString
                             If oleConnection1.State = ConnectionState.Closed Then
@@ -488,6 +490,7 @@ Public Module DataBaseProcesses
                         ' open the connection to the LogTable if it is open. 
                         Try
                             MyDBinfo.LogConnectionString = BuildSQLconnectionString(Configuration.MyLogFile, MyDBinfo.ConnectionInfo)
+                            If oleConnection1 IsNot Nothing Then oleConnection1.Dispose()
                             oleConnection1 = New OleDb.OleDbConnection
                             oleConnection1.ConnectionString = MyDBinfo.LogConnectionString
                             If oleConnection1.State = ConnectionState.Closed Then
@@ -535,6 +538,7 @@ Public Module DataBaseProcesses
                                         Configuration.EventLogger.WriteLogEntry("Error saving the new Log entries. " & ex.ToString)
                                         MyLogString = ""
                                         For Each row As DataRow In dtLogTemp.Rows
+                                            MyLogString = ""
                                             For i = 0 To row.ItemArray.Count - 1
                                                 If IsDBNull(row.Item(i)) Then
                                                     MyLogString = MyLogString & i.ToString & "|" & "NULL" & "{" & dtLogTemp.Columns(i).DataType.ToString & "}" & "  " & vbCrLf
@@ -551,7 +555,7 @@ Public Module DataBaseProcesses
                                 ' ContinueUpdateOnError, so bad rows are skipped and the rest are
                                 ' inserted. NumberOfLogEntriesSaved still adds the full row count,
                                 ' bad rows included.
-                                If MyLogString.Contains("Invalid character value") Then
+                                If ex.Message.Contains("Invalid character value") Then
                                     Try
                                         DataAdapter1.ContinueUpdateOnError = True
                                         result = DataAdapter1.Update(datasetLogEntriesIN, "Log")
