@@ -66,6 +66,7 @@ Public Class DisposableSerialPort
     ''' </summary>
     Public Sub Dispose()
         If Not disposedValue Then   'You aren't already being disposed
+            Dim streamClosed As Boolean = False
             Try
                 Me.Close()      'Calls Dispose(true) # 1
             Catch ex As Exception
@@ -74,6 +75,7 @@ Public Class DisposableSerialPort
             Try
                 If Not m_SerialStream Is Nothing Then
                     m_SerialStream.Close()
+                    streamClosed = True
                 End If
             Catch ex As Exception
 
@@ -86,9 +88,9 @@ Public Class DisposableSerialPort
 
             End Try
             Try
-                If Not m_SerialStream Is Nothing Then
-                    ' Reverses the SuppressFinalize done in Open, so the stream is finalized again
-                    ' when collected.
+                If Not m_SerialStream Is Nothing AndAlso streamClosed Then
+                    ' Reverses the SuppressFinalize done in Open once the stream closed cleanly, so
+                    ' the stream is finalized again when collected.
                     GC.ReRegisterForFinalize(m_SerialStream)   'You want dispose called " & _
                                                           '"next time the objval is finalized
                 End If
