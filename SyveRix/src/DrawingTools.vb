@@ -74,6 +74,8 @@ Friend Class DrawingTools
 			Select Case DrawingMode
 				Case 3
 					rbDrawCircle.Checked = True
+				Case 4
+					rbDrawRectangle.Checked = True
 				Case 2
 					rbDrawEllipse.Checked = True
 				Case 1
@@ -201,9 +203,14 @@ Friend Class DrawingTools
                     rbDrawCircle.Enabled = True
                     rbDrawLine.Enabled = True
                     rbDrawRectangle.Enabled = True
+                    rbDrawPolygon.Enabled = True
                     rbDrawPOI.Enabled = True
                     rbDrawRoute.Enabled = False
                     ddIcons.Enabled = True
+                    If DrawingMode = 7 Then
+                        DrawingMode = 2
+                        rbDrawEllipse.Checked = True
+                    End If
                 Case 1
                     frmMain.Map1.ActiveLayer("Fences")
                     player = frmMain.Map1.ActiveLayer("Fences")
@@ -218,9 +225,10 @@ Friend Class DrawingTools
                     rbDrawRoute.Enabled = False
                     rbDrawPolygon.Enabled = True
                     ddIcons.Enabled = False
-                    ' Line and POI are disabled on the fence layer, so a mode left over from
+                    ' Line, POI and route are disabled on the fence layer, so a mode left over from
                     ' another layer is switched to ellipse.
-                    If DrawingMode = 5 Or DrawingMode = 1 Then
+                    If DrawingMode = 5 Or DrawingMode = 1 Or DrawingMode = 7 Then
+                        DrawingMode = 2
                         rbDrawEllipse.Checked = True ' fixed ghost problem
                     End If
                 Case 2
