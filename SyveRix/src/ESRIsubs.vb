@@ -23,6 +23,8 @@ Module ESRIsubs
     Sub LoadShapeFile()
         Dim OK As Boolean = True
         Dim Lname As String = "ERSI"
+        Dim shapeFile As GpsShapeNET.ShapeFile = Nothing
+        Dim attached As Boolean = False
         Try
             ' Errors here are ignored so the file dialog still opens.
             frmMain.Map1.ActiveLayer(Lname)
@@ -36,15 +38,16 @@ Module ESRIsubs
         Try
             If (FileDialog.ShowDialog() = Windows.Forms.DialogResult.OK) Then
 
-                Dim shapeFile As New GpsShapeNET.ShapeFile()
+                shapeFile = New GpsShapeNET.ShapeFile()
                 Try
                     shapeFile.Open(FileDialog.FileName, GpsShapeNET.FileMode.ReadOnly)
                 Catch ex As Exception
                     ' Something went wrong opening specified file
                     OK = False
+                    MessageBox.Show("Unable to open shape file: " & ex.Message)
                 End Try
                 ' With no projection stored in the file, one is picked from the bounding box.
-                If shapeFile.DatumGridTemplate Is Nothing Then
+                If OK AndAlso shapeFile.DatumGridTemplate Is Nothing Then
 
                     Dim bbWest, bbEast, bbSouth, bbNorth As Double
                     Dim bbZmin, bbZmax, bbMmin, bbMmax As Double
@@ -63,7 +66,7 @@ Module ESRIsubs
                     Else
                         datumGridTemplate.Grid = GpsToolsNET.Grid.gtUTM
                         datumGridTemplate.Zone = "15"
-                        datumName = datumGridTemplate.Datum.ToString()
+                        datumName = datumGridTemplate.Grid.ToString()
 
                     End If
 
@@ -98,7 +101,7 @@ Module ESRIsubs
                     End Try
 
                     ' A non-numeric font size or column index throws outside the inner handlers;
-                    ' the outer handler swallows it and no layer is added.
+                    ' the outer handler reports it and no layer is added.
                     dt.TextFont.Size = Convert.ToInt16(ConfigForm.ESRIcaptionFontSize.SelectedValue)
                     dt.TextFont.Color = p
 
@@ -110,6 +113,7 @@ Module ESRIsubs
 
                     ' The layer gets the shared name so UnloadShapeFile can find and remove it.
                     Dim mapshpFile = frmMain.Map1.NewMapShapeFile(shapeFile, Lname)
+                    attached = True
                     mapshpFile.LabelTemplate = dt
 
                     Try
@@ -145,7 +149,8 @@ Module ESRIsubs
                 End If
             End If
         Catch ex As Exception
-
+            If shapeFile IsNot Nothing AndAlso OK AndAlso Not attached Then shapeFile.Close()
+            MessageBox.Show("Unable to load shape file: " & ex.Message)
         End Try
     End Sub
 
