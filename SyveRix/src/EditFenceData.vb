@@ -18,12 +18,13 @@ Friend Class EditFenceData
 		Dim myMapLib As GpsViewNET.MapLib
 		If dr IsNot Nothing Then
 
-			' A missing column or null value stops setup here without an error.
+			' A missing column or a null name stops setup here; the error is shown and the fields are cleared.
 			Try
 				myMapLib = frmMain.Map1.MapLib
 
 				TheLayer = dr("Layer")
-				TheIcon = dr("Type")
+				' Only points of interest keep an icon name in Type; drawn fences leave it null.
+				TheIcon = dr("Type").ToString
 				TheFenceID = dr.Item("ID")
 
 				' Option Compare Text makes these matches case-insensitive, so "points" also
@@ -47,6 +48,12 @@ Friend Class EditFenceData
 						Me.ddIcons.SelectedIndex = Me.TheIconIndex
 				End Select
 			Catch ex As Exception
+				TheFenceID = 0
+				Me.Text = ""
+				Me.NameLabel.Text = ""
+				Me.NameBox.Text = ""
+				ddIcons.Visible = False
+				MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 			End Try
 		End If
 

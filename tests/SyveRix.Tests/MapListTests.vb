@@ -65,7 +65,8 @@ Public Class MapListTests
         Configuration.CursorMode = Configuration.C_MODE_INFO
         For Each Shape As String In {"ELLIPSE", "RECTANGE"}
             Dim Centre As GpsToolsNET.Position = At(50, If(Shape = "ELLIPSE", -10, 10))
-            DataBases.dtFences.Rows.Add(-1 - DataBases.dtFences.Rows.Count, Shape, "Fences", Shape, "", 255, 2, True, False, 200000, 200000, 0, "", 0, 0, Centre.Latitude, Centre.Longitude)
+            ' A drawn ellipse keeps no icon name in Type.
+            DataBases.dtFences.Rows.Add(-1 - DataBases.dtFences.Rows.Count, Shape, "Fences", Shape, If(Shape = "ELLIPSE", DBNull.Value, CObj("")), 255, 2, True, False, 200000, 200000, 0, "", 0, 0, Centre.Latitude, Centre.Longitude)
             Sub1.Load_fences()
             Dim Fence As GpsViewNET.IDrawObject = Main.Map1.GetByID(Sub1.FindFenceID(Shape))
             Raise(Main, "Map1_OnObjectDown", MouseButtons.Left, 2S, Centre, Main.Map1.Position2Point(Centre), Fence)
