@@ -19,8 +19,8 @@ Friend Class EditObjectData
     Private Sub Command5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
         ' Staged edits reach SaveUserEdits only here. Clearing dtEdits starts the next session
         ' with none.
-        RememberEdits()
-        If Not dtEdits Is Nothing Then
+        If TheCurrentProgramUser.Admin Or TheCurrentProgramUser.EditObjects Then RememberEdits()
+        If Not dtEdits Is Nothing And (TheCurrentProgramUser.Admin Or TheCurrentProgramUser.EditObjects) Then
             SaveUserEdits(dtEdits)
         End If
         dtEdits = Nothing
@@ -251,9 +251,9 @@ Friend Class EditObjectData
         UserGroupCombo.Items.Add("Everyone")
         For Each ug In TheUserGroups
             ' With Option Compare Text, "Everyone" is skipped in any letter case. It is always
-            ' item 0, the fallback for unknown or null groups. Names FindString already finds are
-            ' not added again.
-            If ug.GroupName <> "" And Not ug.GroupName Is Nothing And ug.GroupName <> "Everyone" And UserGroupCombo.FindString(ug.GroupName) < 0 Then UserGroupCombo.Items.Add(ug.GroupName)
+            ' item 0, the fallback for unknown or null groups. Names FindStringExact already finds
+            ' are not added again.
+            If ug.GroupName <> "" And Not ug.GroupName Is Nothing And ug.GroupName <> "Everyone" And UserGroupCombo.FindStringExact(ug.GroupName) < 0 Then UserGroupCombo.Items.Add(ug.GroupName)
         Next
         UserGroupCombo.SelectedIndex = 0
 
@@ -364,7 +364,7 @@ Friend Class EditObjectData
 
                 Try
                     If Not IsDBNull(.Item("UserGroup")) Then
-                        i = UserGroupCombo.FindString(.Item("UserGroup"))
+                        i = UserGroupCombo.FindStringExact(.Item("UserGroup"))
                         If i >= 0 Then
                             UserGroupCombo.SelectedIndex = i
                         Else
@@ -532,8 +532,6 @@ Friend Class EditObjectData
     Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
         Dim thisDataRow As DataRow = Nothing
         Dim ID As Integer
-        ' Next always stages the current form, while Prev stages it only when ObjectEdited is set.
-        RememberEdits()
         Try
             ID = Val(IDbox.Text)
             thisDataRow = dtObjects.Rows.Find(ID)
@@ -574,7 +572,7 @@ Friend Class EditObjectData
     Private Sub _ObjectField_11_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         DataChange(True)
     End Sub
-    Private Sub EnabledCheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnabledCheck.CheckedChanged
+    Private Sub EnabledCheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnabledCheck.CheckedChanged, TrackDotsCheck.CheckedChanged, RotateIconCheck.CheckedChanged, InputBitsUsed.ItemCheck
         DataChange(True)
     End Sub
     Private Sub DisplayedCheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayedCheck.CheckedChanged
@@ -602,9 +600,10 @@ Friend Class EditObjectData
     Private Sub SelectedColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectedColor.Click
         ColorDialog1.Color = SelectedColor.BackColor
         ' On Cancel the dialog returns the preset colour, so the button keeps its colour, but the
-        ' flag is still set.
+        ' flags are still set.
         ColorDialog1.ShowDialog()
         SelectedColor.BackColor = ColorDialog1.Color
         DotColorChanged = True
+        DataChange(True)
     End Sub
 End Class
