@@ -57,7 +57,7 @@ Public Class ExternalMapPoint2010
 
                     Try
                         MapPointItems.userMPmap = CreateObject("MapPoint.Application").ActiveMap
-                        MapPointItems.userMPmap = New MapPoint.MapClass
+                        If MapPointItems.userMPmap Is Nothing Then MapPointItems.userMPmap = New MapPoint.MapClass
 
                         If MapPointItems.MPApp Is Nothing Or MapPointItems.userMapOK = False Then
                             Try
@@ -106,7 +106,6 @@ Public Class ExternalMapPoint2010
                     End Try
 
                     MapPointItems.MP2010Started = True
-                    MapPointItems.userMapOK = True
                 End If
 
             End If
