@@ -48,11 +48,11 @@ Public Class FenceForm
                     TableViewer.Columns("ID").Visible = False
                     .ReadOnly = Not TheCurrentProgramUser.Admin
                 End With
+                LoadUpView = True
             Catch ex As Exception
             End Try
             ' Non-admins get a read-only, disabled grid, so they can view but not edit.
             TableViewer.Enabled = TheCurrentProgramUser.Admin
-            LoadUpView = True
         End If
     End Function
 
