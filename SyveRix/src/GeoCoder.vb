@@ -108,6 +108,7 @@ Module GeoCoder
                         DataBases.MyDBinfo.ConnectionString = SQLhandler.BuildSQLconnectionString(Configuration.MyObjectsDatabase, DataBases.MyDBinfo.ConnectionInfo)
 
                         Try
+                            SQLConnection1.Dispose()
                             SQLConnection1 = New OleDb.OleDbConnection
                             SQLConnection1.ConnectionString = DataBases.MyDBinfo.ConnectionString
 
@@ -425,9 +426,8 @@ Module GeoCoder
                                         geoTableConnectionOK = False
                                         Threading.Thread.Sleep(100)
                                         ' On failure the pending changes in dtLocation are
-                                        ' accepted, so they drop out of later updates. The main
+                                        ' kept, so a later update writes them. The main
                                         ' loop then exits and reconnects.
-                                        DataBases.dtLocation.AcceptChanges()
                                     End Try
 
                                     Try
