@@ -75,7 +75,7 @@ Module KMLsubs
                             If GetThisBoolean(dr("Displayed"), True) And GetThisBoolean(dr("Enabled"), True) And MyGroupDisplayed(dr("UserGroup")) Then
                                 sw.WriteLine("  <Placemark>")
                                 Parm = GetThisString(dr("Name"))
-                                writeXMLparm(4, Parm, "name", sw)
+                                writeXMLparm(4, System.Security.SecurityElement.Escape(Parm), "name", sw)
                                 Try
                                     ' A blank or whitespace-only Alerts value counts as no
                                     ' alert.
@@ -86,7 +86,7 @@ Module KMLsubs
                                     End If
                                 Catch ex As Exception
                                 End Try
-                                writeXMLparm(4, "ID:" & dr("ID") & " from GaldaVik PC on " & dr("LastUpdateTime"), "description", sw)
+                                writeXMLparm(4, System.Security.SecurityElement.Escape("ID:" & dr("ID") & " from GaldaVik PC on " & dr("LastUpdateTime")), "description", sw)
                                 sw.WriteLine("      <Point>")
                                 ' KML orders coordinates as longitude, latitude, altitude.
                                 Parm = dr("longitude").ToString & "," & dr("latitude").ToString & "," & dr("altitude").ToString
