@@ -403,7 +403,7 @@ BadI:
                          ByVal lat2 As Double, ByVal lon2 As Double, _
                          ByVal unit As String) As Double
         ' Returning early for identical points matters. Otherwise rounding can leave dist at or
-        ' just above 1, and the square root below becomes zero or NaN.
+        ' just above 1, and the square root below becomes zero.
         If lat1 = lat2 And lon1 = lon2 Then
             Return 0
         End If
@@ -412,6 +412,7 @@ BadI:
         Dim dist As Double = Sin(deg2rad(lat1)) * Sin(deg2rad(lat2)) + _
                              Cos(deg2rad(lat1)) * Cos(deg2rad(lat2)) * _
                              Cos(deg2rad(theta))
+        dist = Math.Min(1.0#, Math.Max(-1.0#, dist))
         ' This is the arccosine of dist, because 2 * Atan(1) is pi/2.
         dist = Math.Atan(-dist / Math.Sqrt(-dist * dist + 1)) + 2 * Math.Atan(1)
         dist = rad2deg(dist)
