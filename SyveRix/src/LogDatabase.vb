@@ -22,7 +22,7 @@ Friend Class LogDatabase
         Me.Text = "Manage Log Table    Please wait. Loading information..."
         ' This is the file length in bytes. Divided by 1,000,000 it gives megabytes, so 12,345,678
         ' bytes shows as "12.3".
-        FileHandle = CDbl(FileLen(Configuration.MyLogFile))
+        If My.Computer.FileSystem.FileExists(Configuration.MyLogFile) Then FileHandle = CDbl(FileLen(Configuration.MyLogFile))
         DayCount.Text = "100"
 
         ' Selects the three characters of "100" so the first keystroke replaces the default.
@@ -340,7 +340,7 @@ Friend Class LogDatabase
 
             End Select
         Catch ex As Exception
-            'Do nothing
+            MsgBox("Error. " & ex.Message)
         End Try
 
     End Sub
@@ -445,7 +445,7 @@ Friend Class LogDatabase
         Dim Cnt As Long
         Try
             ' Val returns 0 for non-numeric text. Values above 32767 overflow CShort and are
-            ' swallowed by the Catch, so nothing is deleted.
+            ' caught by the Catch, so nothing is deleted.
             N = CShort(Val(DayCount.Text))
             Cnt = DataBases.ClearLogEntries(N)
             MsgBox("Complete.  Removed " & Cnt.ToString & " entries from the Log table.")
@@ -454,7 +454,7 @@ Friend Class LogDatabase
             UpdateLogInformation()
 
         Catch ex As Exception
-
+            MsgBox("Error. " & ex.Message)
         End Try
     End Sub
 
@@ -669,6 +669,7 @@ Friend Class LogDatabase
                 ' once.
                 DataBaseProcesses.LOGbackupFinished = False
                 LogDatabase_Activated(Me, e)
+                PopulateLogList()
             End If
 
         Catch ex As Exception
@@ -697,7 +698,10 @@ Friend Class LogDatabase
                     DataBaseResponse = SQLhandler.SQLRenameTable(OriginalFileName, Changed)
                 Else
                     MsgBox("Error. Table names must not start with a number.")
+                    e.CancelEdit = True
                 End If
+            Else
+                e.CancelEdit = True
             End If
         End If
 
