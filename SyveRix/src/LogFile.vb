@@ -124,7 +124,7 @@ Module LogFile
             'Fail silently
         End Try
         If TempLongInd > 0 Then TheLastIndex = TempLongInd
-        s = "SELECT MAX(EntryNum) as MinIndex FROM log"
+        s = "SELECT MIN(EntryNum) as MinIndex FROM log"
         DataSet10 = New DataSet()
 
         Try
@@ -141,6 +141,7 @@ Module LogFile
         End Try
         ' TheFirstIndex is only replaced when the second query returns a value above zero.
         If TempFirstInd > 0 Then TheFirstIndex = TempFirstInd
+        GetLogIndexNumbers = 0
     End Function
 
     ''' <summary>
