@@ -71,11 +71,12 @@ Public Class LogReplay
                                     If ArrayIndexFound < 0 Then
                                         'we have not seen this object ID yet in playing, so add it to our list to keep up with
                                         TempStru.RowFound = I
-                                        ObjectArray.Add(TempStru)
+                                        ObjectArray.Insert(CInt(Not ArrayIndexFound), TempStru)
                                     Else
                                         'we are updating the position of this object when it moved so we do not search too many here.
                                         MyRowForMap = CType(ObjectArray.Item(CInt(ArrayIndexFound)), MyStru)
                                         MyRowForMap.RowFound = I
+                                        ObjectArray.Item(CInt(ArrayIndexFound)) = MyRowForMap
                                     End If
                                 Catch ex As Exception
                                     'don't handle
@@ -107,11 +108,12 @@ Public Class LogReplay
                                 If ArrayIndexFound < 0 Then
                                     'we have not seen this object ID yet in playing, so add it to our list to keep up with
                                     TempStru.RowFound = I
-                                    ObjectArray.Add(TempStru)
+                                    ObjectArray.Insert(CInt(Not ArrayIndexFound), TempStru)
                                 Else
                                     'we are updating the object in the tree
                                     MyRowForMap = CType(ObjectArray.Item(CInt(ArrayIndexFound)), MyStru)
                                     MyRowForMap.RowFound = I
+                                    ObjectArray.Item(CInt(ArrayIndexFound)) = MyRowForMap
                                 End If
                             Catch ex As Exception
                                 'don't handle
@@ -131,6 +133,7 @@ Public Class LogReplay
                             If ArrayIndexFound >= 0 Then
                                 MyRowForMap = CType(ObjectArray.Item(CInt(ArrayIndexFound)), MyStru)
                                 MyRowForMap.RowFound = I
+                                ObjectArray.Item(CInt(ArrayIndexFound)) = MyRowForMap
                             End If
                             'do nothing, this has not moved in our past travels
                         Catch ex As Exception
@@ -544,7 +547,7 @@ Public Class LogReplay
                     dgLogView.Rows(CInt(CurrentIndex)).Selected = True
                     ReplayTimeElapsed = TimeSpan.FromMilliseconds(0)
                     CurentPlayTime = BeginningPlayTime
-                    CurrentRowPlaying = CurrentIndex
+                    NewRowSelected(CurrentIndex)
                 End If
             End If
         Catch ex As Exception
