@@ -40,8 +40,8 @@ Public Class MapPoint2010Geocoder
             For Each p In prAr
                 If p.Id = ProcessIDGeocoder Then Exit For
             Next
-            ' After the loop, p is Nothing only when no MapPoint process runs at all; otherwise it
-            ' holds the matching process or the last one listed.
+            If p IsNot Nothing AndAlso p.Id <> ProcessIDGeocoder Then p = Nothing
+            ' After this, p holds the geocoder's own process, or Nothing when it is not running.
             If p IsNot Nothing Then
                 Dim CurrentDT As Date = Now
                 Dim TotProcessTime As TimeSpan = CurrentDT.Subtract(StartTime)
@@ -62,6 +62,8 @@ Public Class MapPoint2010Geocoder
 
             ' Restarts for a missing process stop after 5, and nothing shown resets this count.
             If p Is Nothing And RestartsDueToErrors < 5 Then
+                UnloadMapPoint()
+                IsInitialized = False
                 Threading.Thread.Sleep(2000)
                 Initialize()
                 RestartsDueToErrors = RestartsDueToErrors + 1
@@ -170,6 +172,7 @@ Public Class MapPoint2010Geocoder
         Try
 
             If Not oMap Is Nothing Then
+                oMap.Saved = True
                 oMap.Application.Quit()
             End If
 
@@ -178,8 +181,11 @@ Public Class MapPoint2010Geocoder
             Try
                 If Not MPApp Is Nothing Then
                     ' Marking the map saved keeps Quit from waiting on a save prompt.
-                    MPApp.ActiveMap.Saved = True ' Suppress the "map not saved" message
-                    MPApp.Quit()
+                    Try
+                        MPApp.ActiveMap.Saved = True ' Suppress the "map not saved" message
+                        MPApp.Quit()
+                    Catch ex As Exception
+                    End Try
                     MPApp = Nothing
                 End If
                 GC.Collect()
@@ -377,8 +383,8 @@ Public Class MapPoint2010Geocoder
             Dim i As Integer
             Try
                 ' Offsets are screen pixels at the zoom set above, paired by index in xa and ya.
-                ' The condition stops before the final pair, so at most 18 points are probed.
-                While i < xa.Count - 1 And Not FoundLocation
+                ' The condition covers every pair, so at most 19 points are probed.
+                While i < xa.Count And Not FoundLocation
                     Dim xx As Integer = x + xa.Item(i)
                     Dim yy As Integer = y + ya.Item(i)
 
