@@ -138,8 +138,8 @@ Module MapRoutines
             ' green, and dividing by 65536 gives blue. For Color.Blue, 16711680 gives Red 0, Green
             ' 0, Blue 255.
             MyLinePen.Red = CShort(System.Drawing.ColorTranslator.ToOle(Color.Blue) And &HFF)
-            MyLinePen.Green = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) / 256) And &HFF)
-            MyLinePen.Blue = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) / 65536) And &HFF)
+            MyLinePen.Green = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) \ 256) And &HFF)
+            MyLinePen.Blue = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) \ 65536) And &HFF)
             MyLinePen.Width = 1
             L.Pen = MyLinePen
             MyLinePen = Nothing
@@ -901,16 +901,16 @@ ExitThisRoutine:
 
         ' dotcolor is an OLE colour, split into bytes as in CreateUserline.
         newBrush.Red = dotcolor And &HFF
-        newBrush.Green = (dotcolor / 256) And &HFF
-        newBrush.Blue = (dotcolor / 65536) And &HFF
+        newBrush.Green = (dotcolor \ 256) And &HFF
+        newBrush.Blue = (dotcolor \ 65536) And &HFF
         newBrush.Transparent = True
 
         Dim ne As GpsViewNET.Ellipse
         Dim np As GpsViewNET.Pen = New GpsViewNET.Pen
 
         np.Red = dotcolor And &HFF
-        np.Green = (dotcolor / 256) And &HFF
-        np.Blue = (dotcolor / 65536) And &HFF
+        np.Green = (dotcolor \ 256) And &HFF
+        np.Blue = (dotcolor \ 65536) And &HFF
         np.Width = 3
 
         ne = frmMain.Map1.NewEllipse
@@ -948,15 +948,15 @@ ExitThisRoutine:
         End If
 
         newBrush.Red = dotcolor And &HFF
-        newBrush.Green = (dotcolor / 256) And &HFF
-        newBrush.Blue = (dotcolor / 65536) And &HFF
+        newBrush.Green = (dotcolor \ 256) And &HFF
+        newBrush.Blue = (dotcolor \ 65536) And &HFF
         newBrush.Transparent = True
 
         Dim np As GpsViewNET.Pen = New GpsViewNET.Pen
 
         np.Red = dotcolor And &HFF
-        np.Green = (dotcolor / 256) And &HFF
-        np.Blue = (dotcolor / 65536) And &HFF
+        np.Green = (dotcolor \ 256) And &HFF
+        np.Blue = (dotcolor \ 65536) And &HFF
         np.Width = 3
 
         ne.Pen = np
@@ -1292,8 +1292,7 @@ Finish:
                 Exit Function
             End If
 
-            ' CStr throws on a null Alerts value, which ends the call with no label changed.
-            alert = CStr(dr.Item("Alerts"))
+            alert = Sub1.GetThisString(dr.Item("Alerts"))
             If GetAlertCount(ObjectID) > 0 Then
 
                 ms = Configuration.ObjAlertColor
@@ -1333,8 +1332,8 @@ Finish:
                     Dim newPen As New GpsViewNET.Pen
 
                     newPen.Red = CShort(ms And &HFF)
-                    newPen.Green = CShort((ms / 256) And &HFF)
-                    newPen.Blue = CShort((ms / 65536) And &HFF)
+                    newPen.Green = CShort((ms \ 256) And &HFF)
+                    newPen.Blue = CShort((ms \ 65536) And &HFF)
                     newPen.Width = 2
                     f = l.TextFont
                     f.Color = newPen
@@ -1373,8 +1372,8 @@ Finish:
                 Dim newPen As New GpsViewNET.Pen
 
                 newPen.Red = CShort(ms And &HFF)
-                newPen.Green = CShort((ms / 256) And &HFF)
-                newPen.Blue = CShort((ms / 65536) And &HFF)
+                newPen.Green = CShort((ms \ 256) And &HFF)
+                newPen.Blue = CShort((ms \ 65536) And &HFF)
                 newPen.Width = 2
                 f.Color = newPen
                 l.TextFont = f
@@ -1435,7 +1434,7 @@ Finish:
                 myI = AddTrackedObjectToArray(ID)
             End If
 
-            alert = CStr(dr.Item("Alerts"))
+            alert = Sub1.GetThisString(dr.Item("Alerts"))
             If GetAlertCount(ID) > 0 Then
                 Ac = Configuration.ObjAlertColor
             Else
@@ -1569,10 +1568,19 @@ Finish:
                     Catch ex As Exception
                         IconName = "Default"
                     End Try
+                    Try
+                        dummy = frmMain.Map1.NewIcon(IconName)
+                    Catch ex As Exception
+                        dummy = Nothing
+                    End Try
 
                 End If
 
-                MoveIcon = dummy.ID
+                If dummy IsNot Nothing Then
+                    MoveIcon = dummy.ID
+                Else
+                    MoveIcon = 0
+                End If
             End If
 
             If dummy IsNot Nothing Then
@@ -1630,8 +1638,8 @@ Finish:
                 Dim newPen As New GpsViewNET.Pen
 
                 newPen.Red = CShort(LabelColor And &HFF)
-                newPen.Green = CShort((LabelColor / 256) And &HFF)
-                newPen.Blue = CShort((LabelColor / 65536) And &HFF)
+                newPen.Green = CShort((LabelColor \ 256) And &HFF)
+                newPen.Blue = CShort((LabelColor \ 65536) And &HFF)
                 newPen.Width = 2
                 lfn.Color = newPen
 
@@ -1729,7 +1737,7 @@ Finish:
 
                     ObjectIcon = frmMain.Map1.GetByID(CInt(LII))
 
-                    If ObjectIcon.ObjectType = GpsViewNET.ObjectType.LabelObject Then
+                    If ObjectIcon IsNot Nothing AndAlso ObjectIcon.ObjectType = GpsViewNET.ObjectType.LabelObject Then
                         l = CType(ObjectIcon, GpsViewNET.Label)
                     Else
                         l = frmMain.Map1.NewLabel
@@ -1771,8 +1779,8 @@ Finish:
                 End If
 
                 newPen.Red = CShort(TextColor And &HFF)
-                newPen.Green = CShort((TextColor / 256) And &HFF)
-                newPen.Blue = CShort((TextColor / 65536) And &HFF)
+                newPen.Green = CShort((TextColor \ 256) And &HFF)
+                newPen.Blue = CShort((TextColor \ 65536) And &HFF)
                 newPen.Width = 2
                 lfn.Color = newPen
 
@@ -1841,16 +1849,16 @@ Finish:
         Else
             If dotcolor >= 0 Then
                 newBrush.Red = dotcolor And &HFF
-                newBrush.Green = (dotcolor / 256) And &HFF
-                newBrush.Blue = (dotcolor / 65536) And &HFF
+                newBrush.Green = (dotcolor \ 256) And &HFF
+                newBrush.Blue = (dotcolor \ 65536) And &HFF
                 newBrush.Transparent = True
 
                 ' The pen is used to draw the border of the ellipse
                 ' The brush is used to fill in the ellipse
                 np = New GpsViewNET.Pen
                 np.Red = dotcolor And &HFF
-                np.Green = (dotcolor / 256) And &HFF
-                np.Blue = (dotcolor / 65536) And &HFF
+                np.Green = (dotcolor \ 256) And &HFF
+                np.Blue = (dotcolor \ 65536) And &HFF
                 np.Width = 3
                 ne.Pen = np
                 ne.Brush = newBrush
@@ -2031,8 +2039,8 @@ Finish:
 
             np = New GpsViewNET.Pen
             np.Red = CShort((System.Drawing.ColorTranslator.ToOle(LabelColor)) And &HFF)
-            np.Green = CShort(((System.Drawing.ColorTranslator.ToOle(LabelColor)) / 256) And &HFF)
-            np.Blue = CShort(((System.Drawing.ColorTranslator.ToOle(LabelColor)) / 65536) And &HFF)
+            np.Green = CShort(((System.Drawing.ColorTranslator.ToOle(LabelColor)) \ 256) And &HFF)
+            np.Blue = CShort(((System.Drawing.ColorTranslator.ToOle(LabelColor)) \ 65536) And &HFF)
 
             np.Width = 2
             lfn.Color = np
@@ -2076,8 +2084,8 @@ Finish:
 
         np = New GpsViewNET.Pen
         np.Red = CShort(LabelColor And &HFF)
-        np.Green = CShort((LabelColor / 256) And &HFF)
-        np.Blue = CShort((LabelColor / 65536) And &HFF)
+        np.Green = CShort((LabelColor \ 256) And &HFF)
+        np.Blue = CShort((LabelColor \ 65536) And &HFF)
 
         np.Width = 2
         lfn.Color = np
@@ -2140,6 +2148,7 @@ Finish:
                 End If
 
                 ArrowPosition = Mpos
+                ArrowDirection = Direction
             Else
                 tempInt = DrawingTools.ddIcons.FindString("Arrow-blue") ' find the array element associated with this
 
@@ -2161,6 +2170,7 @@ Finish:
 
                     Configuration.UpdateMap = True
                     ArrowPosition = Mpos
+                    ArrowDirection = Direction
                 End If
             End If
 
@@ -2256,6 +2266,7 @@ Finish:
                 i.Longitude = Lon
                 GpsIcon.Position = i
             Else
+                If GpsIcon IsNot Nothing Then frmMain.Map1.Delete(GpsIcon)
                 GpsIcon = Nothing
             End If
 
@@ -2367,6 +2378,7 @@ Finish:
                 Else
                     frmMain.Map1.Delete(Ac)
                     Ac = Nothing
+                    ID = 0
                 End If
             End If
         Catch ex As Exception
@@ -2581,6 +2593,7 @@ Finish:
             ClosestName = ""
             Do While Not BFound
 
+                Try
                 If ValidatePosition(.Rows(AL).Item("Latitude"), .Rows(AL).Item("Longitude"), 1) Then
 
                     Try
@@ -2603,6 +2616,9 @@ Finish:
                     End If
 
                 End If
+                Catch ex As Exception
+
+                End Try
 
                 AL += 1
 
@@ -2678,7 +2694,7 @@ Finish:
 
                                 ClosestName = CStr(.Rows(AL).Item("Name"))
                                 DXtoPOI = D
-                                HeadingtoPOI = BestPOI.Bearing(POI)
+                                HeadingtoPOI = Here.Bearing(POI)
 
                             End If
 
@@ -2740,6 +2756,7 @@ Finish:
     End Function
     Public Sub LabelMapLatLon(ByRef Lat As Object, ByRef Lon As Object, ByRef LableText As String)
         Dim lfn As New GpsViewNET.TextFont
+        frmMain.Map1.ActiveLayer("Objects")
         Dim L As GpsViewNET.Label = frmMain.Map1.NewLabel
         Dim pos As New GpsToolsNET.Position()
         Dim A As Object
@@ -3042,8 +3059,8 @@ Finish:
                         Configuration.DrawState = 1
 
                         ap.Red = CShort(System.Drawing.ColorTranslator.ToOle(Color.Blue) And &HFF)
-                        ap.Green = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) / 256) And &HFF)
-                        ap.Blue = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) / 65536) And &HFF)
+                        ap.Green = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) \ 256) And &HFF)
+                        ap.Blue = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) \ 65536) And &HFF)
                         ap.Width = 1
                         L.Pen = ap
                         Configuration.LineSegID = L.ID
@@ -3084,8 +3101,8 @@ Finish:
                     Configuration.DrawState = 1
 
                     ap.Red = CShort(System.Drawing.ColorTranslator.ToOle(Color.Blue) And &HFF)
-                    ap.Green = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) / 256) And &HFF)
-                    ap.Blue = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) / 65536) And &HFF)
+                    ap.Green = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) \ 256) And &HFF)
+                    ap.Blue = CShort((System.Drawing.ColorTranslator.ToOle(Color.Blue) \ 65536) And &HFF)
                     ap.Width = 1
                     L.Pen = ap
 
@@ -3125,8 +3142,8 @@ Finish:
             newBrush = New GpsViewNET.Brush
             np = New GpsViewNET.Pen()
             np.Red = CShort(ColorTranslator.ToOle(Configuration.LocateColor) And &HFF)
-            np.Green = CShort((ColorTranslator.ToOle(Configuration.LocateColor) / 256) And &HFF)
-            np.Blue = CShort((ColorTranslator.ToOle(Configuration.LocateColor) / 65536) And &HFF)
+            np.Green = CShort((ColorTranslator.ToOle(Configuration.LocateColor) \ 256) And &HFF)
+            np.Blue = CShort((ColorTranslator.ToOle(Configuration.LocateColor) \ 65536) And &HFF)
             np.Width = 1
             newBrush.Transparent = True
 
@@ -3448,8 +3465,8 @@ Finish:
 
                 np = New GpsViewNET.Pen
                 np.Red = (Ccolor And &HFF)
-                np.Green = ((Ccolor / 256) And &HFF)
-                np.Blue = ((Ccolor / 65536) And &HFF)
+                np.Green = ((Ccolor \ 256) And &HFF)
+                np.Blue = ((Ccolor \ 65536) And &HFF)
                 np.Width = 1
                 GE.Pen = np
 
@@ -3468,8 +3485,8 @@ Finish:
                 GE.Height = 20
                 np = New GpsViewNET.Pen
                 np.Red = (Ccolor And &HFF)
-                np.Green = ((Ccolor / 256) And &HFF)
-                np.Blue = ((Ccolor / 65536) And &HFF)
+                np.Green = ((Ccolor \ 256) And &HFF)
+                np.Blue = ((Ccolor \ 65536) And &HFF)
                 np.Width = 1
                 GE.Pen = np
 
@@ -3483,8 +3500,8 @@ Finish:
                 GE.Height = 40
                 np = New GpsViewNET.Pen
                 np.Red = (Ccolor And &HFF)
-                np.Green = ((Ccolor / 256) And &HFF)
-                np.Blue = ((Ccolor / 65536) And &HFF)
+                np.Green = ((Ccolor \ 256) And &HFF)
+                np.Blue = ((Ccolor \ 65536) And &HFF)
                 np.Width = 1
 
                 GE.Pen = np
@@ -3534,8 +3551,8 @@ Finish:
 
             np = New GpsViewNET.Pen
             np.Red = (Ccolor And &HFF)
-            np.Green = ((Ccolor / 256) And &HFF)
-            np.Blue = ((Ccolor / 65536) And &HFF)
+            np.Green = ((Ccolor \ 256) And &HFF)
+            np.Blue = ((Ccolor \ 65536) And &HFF)
             np.Width = 2
 
             GE.Pen = np
@@ -3558,8 +3575,8 @@ Finish:
 
             np = New GpsViewNET.Pen
             np.Red = (Ccolor And &HFF)
-            np.Green = ((Ccolor / 256) And &HFF)
-            np.Blue = ((Ccolor / 65536) And &HFF)
+            np.Green = ((Ccolor \ 256) And &HFF)
+            np.Blue = ((Ccolor \ 65536) And &HFF)
             np.Width = 1
             GE.Pen = np
 

@@ -44,7 +44,8 @@ Public Class ObjectInfoTests
     <Fact>
     Public Sub AReportLeavesATrackDotThatShowsItsReportUntilTheDotsAreCleared()
         NewMainWindow()
-        PutObject(11, "Truck 11", 33.19, -117.66)
+        ' An object added outside the object editor has no Alerts value.
+        PutObject(11, "Truck 11", 33.19, -117.66)("Alerts") = DBNull.Value
         LoadObjects()
         ZoomedInAtHome()
         Configuration.DrawTrackDots = True
