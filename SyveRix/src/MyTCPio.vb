@@ -466,7 +466,7 @@ Friend Class MyTCPio
         Try
             DataChannel(chan).Connected = e.IsConnected
             DataChannel(chan).TCPconnectionState = e.ClientState
-            DataChannel(chan).ThreadState = e.ServerSub.ThreadState
+            DataChannel(chan).ThreadState = e.ClientSub.ThreadState
         Catch ex As Exception
         End Try
     End Sub
@@ -509,7 +509,7 @@ Friend Class MyTCPio
             ' From here on, Ilen holds the length already waiting in InBuff, not the length of D.
             Ilen = InBuff(Index).Length
 
-            If Ilen > 0 Then
+            If Len(D) > 0 Then
                 DataChannel(Index).NoCommunications = False
                 CHANTimer(Index) = 0
             End If
@@ -769,6 +769,9 @@ Friend Class MyTCPio
                     Catch ex As Exception
                         MyTCPClient.Close()
                     End Try
+                    If Not MyTCPClient Is Nothing Then
+                        MyTCPClient.Close()
+                    End If
                     MyTCPClient = Nothing
                     ObjMyTCPioX.IsConnected = False
                     ObjMyTCPioX.ClientState = SyveRix.TCPIOstates.RESTART
@@ -792,7 +795,7 @@ Friend Class MyTCPio
                     System.Threading.Thread.Sleep(2000)
                     MyTCPClient = Nothing
                     ObjMyTCPioX.IsConnected = False
-                    ObjMyTCPioX.MyState = SyveRix.TCPIOstates.UNUSED
+                    ObjMyTCPioX.ClientState = SyveRix.TCPIOstates.UNUSED
                 End If
             Catch ex As Exception
                 MyTCPClient = Nothing
@@ -807,9 +810,9 @@ Friend Class MyTCPio
             End Try
 
         Loop
-        ' The final STOPPED state is raised on MyTCPioConnected, not ClientConnected.
+        ' The final STOPPED state is raised on ClientConnected.
         ObjMyTCPioX.ClientState = SyveRix.TCPIOstates.STOPPED
-        RaiseEvent MyTCPioConnected(Me, ObjMyTCPioX)
+        RaiseEvent ClientConnected(Me, ObjMyTCPioX)
 
     End Sub
     ''' <summary>
