@@ -152,7 +152,7 @@ Module NMEA
         ExchangedInfo(I).SenderIP = GetCSWord(Aline, 2)
         ExchangedInfo(I).UserName = GetCSWord(Aline, 3)
         ExchangedInfo(I).SoftwareVersion = GetCSWord(Aline, 4)
-        ExchangedInfo(I).ComputerName = GetCSWord(Aline, 5)
+        ExchangedInfo(I).ComputerName = GetCSWord(Aline, 6)
         ExchangedInfo(I).NewInfo = True
 
         Do_PRAVI = True
@@ -172,27 +172,26 @@ Module NMEA
             EraseLastMessage()
             LastMessage.NewMessage = True
             LastMessage.MessageIn = "$WPL"
-            LastMessage.UTCTime = Val(GetCSWord(Aline, 2))
 
             ' Any hemisphere letter other than "N", including an empty field, makes the latitude
             ' negative. The same holds for "E" below.
-            If UCase(GetCSWord(Aline, 4)) = "N" Then
+            If UCase(GetCSWord(Aline, 3)) = "N" Then
                 multiplier = 1
             Else
                 multiplier = -1
             End If
 
-            LastMessage.Lat = Math.Abs(LatLonCalculations.DegMintoDecDeg(Val(GetCSWord(Aline, 3)))) * multiplier
+            LastMessage.Lat = Math.Abs(LatLonCalculations.DegMintoDecDeg(Val(GetCSWord(Aline, 2)))) * multiplier
 
-            If UCase(GetCSWord(Aline, 6)) = "E" Then
+            If UCase(GetCSWord(Aline, 5)) = "E" Then
                 multiplier = 1
             Else
                 multiplier = -1
             End If
 
-            LastMessage.Lon = Math.Abs(LatLonCalculations.DegMintoDecDeg(Val(GetCSWord(Aline, 5)))) * multiplier
+            LastMessage.Lon = Math.Abs(LatLonCalculations.DegMintoDecDeg(Val(GetCSWord(Aline, 4)))) * multiplier
 
-            LastMessage.ID = GetCSWord(Aline, 7)
+            LastMessage.ID = GetCSWord(Aline, 6)
             LastMessage.Quality = 1
 
         Catch ex As Exception
@@ -383,8 +382,11 @@ Module NMEA
 
                         If h1 > 12 Then
                             UTCtoSTRING = Str(h1 - 12) & ":" & Str(m1) & ":" & Str(s1) & "PM"
-                        Else
+                        ElseIf h1 = 12 Then
                             UTCtoSTRING = CStr(Trim(Str(h1))) & ":" & m1.ToString("N0") & ":" & s1.ToString("N0") & "PM"
+                        Else
+                            If h1 = 0 Then h1 = 12
+                            UTCtoSTRING = CStr(Trim(Str(h1))) & ":" & m1.ToString("N0") & ":" & s1.ToString("N0") & "AM"
                         End If
                 End Select
             Else
@@ -767,7 +769,9 @@ ThreadError:
         Try
             degs = CInt(Math.Abs((Math.Truncate(P))))
             mins = (Math.Abs(P) - degs) * 60
-            strMins = Str(Math.Abs(mins)) + "00000"
+            strMins = Str(Math.Abs(mins))
+            If InStr(strMins, ".") = 0 Then strMins = strMins & "."
+            strMins = strMins + "00000"
             strMins = strMins.Trim
 
             secs = InStr(strMins, ".")
