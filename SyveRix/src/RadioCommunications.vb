@@ -176,11 +176,23 @@ Class RadioCommunications : Inherits System.Windows.Forms.Form
                 End If
                 If Pnum <> 0 Then UpdateDataRow(MyObjectsRow)
             Catch ex As UnauthorizedAccessException
+                StoreRowAfterError(MyObjectsRow, Pnum, ex)
             Catch ex As Exception
+                StoreRowAfterError(MyObjectsRow, Pnum, ex)
             End Try
             MyObjectsRow = Nothing
         End If
     End Function
+    '____________________________________________________________________________________
+    Private Sub StoreRowAfterError(ByVal MyObjectsRow As DataRow, ByVal Pnum As Integer, ByVal ex As Exception)
+        System.Diagnostics.Trace.WriteLine("GotNewPositionMessage: " & ex.ToString())
+        Try
+            If Pnum <> 0 Then UpdateDataRow(MyObjectsRow)
+            UpdateAviewer(MyObjectsRow)
+        Catch inner As Exception
+            System.Diagnostics.Trace.WriteLine("GotNewPositionMessage: " & inner.ToString())
+        End Try
+    End Sub
     '____________________________________________________________________________________
     Private Sub UpdateLogArray(ByRef NewReport As POS_MESSAGE)
         Dim idx As Integer
