@@ -184,7 +184,7 @@ Public Class RouteForm
             DeleteButton.Enabled = True
 
             RouteColorButton.Enabled = True
-            RouteBinding.Filter = "RouteName = '" & ListOfRoutes.SelectedItem.ToString & "'"
+            RouteBinding.Filter = "RouteName = '" & ListOfRoutes.SelectedItem.ToString.Replace("'", "''") & "'"
 
             RouteDisplayedCheck.Enabled = True
 
@@ -230,7 +230,7 @@ Public Class RouteForm
         ' The map shapes are found through the route's list row, so they go before it.
         EraseARoute(RouteName)
         Try
-            For Each r As DataRow In dtRouteData.Rows
+            For Each r As DataRow In dtRouteData.Select()
                 ' Catching errors per row means one bad row does not stop the remaining deletions.
                 Try
                     If r.RowState <> DataRowState.Deleted Then
@@ -390,7 +390,7 @@ Public Class RouteForm
             TempDir = My.Application.Info.DirectoryPath & "\" & "data\"
         End If
         CD2Save.InitialDirectory = TempDir
-        CD2Save.ShowDialog()
+        If CD2Save.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         Try
             If CD2Save.FileName.Length > 0 Then lsFileName = CD2Save.FileName
@@ -398,6 +398,7 @@ Public Class RouteForm
             ' the route to export.
             WriteGPXroute(CStr(ListOfRoutes.SelectedItem), lsFileName)
         Catch ex As Exception
+            MsgBox("Export failed: " & ex.Message)
 
         End Try
     End Sub
