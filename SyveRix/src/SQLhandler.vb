@@ -140,7 +140,7 @@ Public Module SQLhandler
         tp = tp.ToUpper.Trim
         Select Case tp
             Case "AUTONUM"
-                reslt = MyDBinfo.AutoNumberField
+                reslt = MyDBinfo.AutoIncrementCommand
             Case "INT"
                 reslt = DATA_INTEGER
             Case "DOUBLE"
@@ -274,7 +274,7 @@ Public Module SQLhandler
                         s1 = Mid(tempd, j)
                         j = InStr(s1, delim)
                         s1 = Mid(s1, 1, j - 1)
-                        s2 = Mid(tempd, s1.Length + 1 + j)
+                        s2 = Mid(tempd, InStr(tempd, delim) + s1.Length + 2)
                         ' The end date is the text between the next pair of delimiters in s2.
                         j = InStr(s2, delim) + 1
                         s2 = Mid(s2, j)
