@@ -229,7 +229,7 @@ Friend Class StatsForm
                                             ChannelGrid.Rows(Row).Cells("CH").Style.BackColor = Color.Red
                                         Else
                                             ChannelGrid.Rows(Row).Cells("CH").Style.BackColor = Color.Yellow
-                                            Status = "Connected - CTS holding"
+                                            Status = "Connected - CTS not holding"
                                         End If
                                     Else
                                         If DataChannel(loopC).NoCommunications Then
@@ -502,6 +502,7 @@ Friend Class StatsForm
                 intSize = CInt(FileLen(TheSystemDatabaseFileName) / 1000000)
                 intRecordCount = dtFences.Rows.Count + dtRules.Rows.Count
             Else
+                intSize = 0
                 intRecordCount = 0
             End If
         Catch expression As System.Exception
@@ -560,9 +561,9 @@ Friend Class StatsForm
             ' Int truncates, so an interval of 60 with the timer at 12.7 shows 47. Str adds a
             ' leading space for positive values.
             NextRefresh.Text = Str(Int(DBrefreshInterval - DatabaseRefreshTimer))
-            ' Milliseconds is only the sub-second part of a TimeSpan (0 to 999), so 1.25 s shows
-            ' as 250.
-            DBrefreshTime.Text = Format(TimeSpanGet.Milliseconds, "##0") & "/" & Format(TimeSpanPut.Milliseconds, "##0") & " Get/Put"
+            ' TotalMilliseconds covers the whole TimeSpan, so 1.25 s shows
+            ' as 1250.
+            DBrefreshTime.Text = Format(TimeSpanGet.TotalMilliseconds, "##0") & "/" & Format(TimeSpanPut.TotalMilliseconds, "##0") & " Get/Put"
 
             If Me.Visible Then
                 PopulateChannels()
@@ -609,7 +610,11 @@ Friend Class StatsForm
                     X = CInt(System.Convert.ToInt64(LoadGraph.Width * (loopC / 100)))
                     g.DrawLine(myPen, X, LOAD_BIT_HEIGHT, X, Y)
                 Next
+                g.Dispose()
+                myPen.Dispose()
+                Dim oldImage As Image = LoadGraph.Image
                 LoadGraph.Image = bit
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             End If
             Dim AVE As Single
             Dim NewTime As Single
@@ -666,18 +671,18 @@ Friend Class StatsForm
     End Sub
     ''' <summary>
     ''' This holds the channel chosen by the last CellClick. It is 0 after a click outside rows 0 to
-    ''' 4, and the context menu reads it.
+    ''' 5, and the context menu reads it.
     ''' </summary>
     Dim ChannelClicked As Integer = 0
 
     Private Sub ChannelGrid_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ChannelGrid.CellClick
         Dim myModifiers As Long = Control.ModifierKeys
-        ' A header click gives RowIndex -1, so MyChannel is 0. The < 6 test accepts only channels
-        ' 1 to 5.
+        ' A header click gives RowIndex -1, so MyChannel is 0. The < 7 test accepts only channels
+        ' 1 to 6.
         Dim MyChannel As Integer = e.RowIndex + 1
 
         Try
-            If (MyChannel > 0) And (MyChannel < 6) Then
+            If (MyChannel > 0) And (MyChannel < 7) Then
                 ChannelClicked = MyChannel
                 ' Ctrl+click opens a terminal only for an enabled channel and an admin user.
                 If ((myModifiers And Keys.Control) = Keys.Control) And (DataChannel(MyChannel).Enabled = True) Then
@@ -718,11 +723,11 @@ Friend Class StatsForm
     End Sub
 
     ''' <summary>
-    ''' This uses the same 1 to 5 channel range and admin check as a Ctrl+click on the grid.
+    ''' This uses the same 1 to 6 channel range and admin check as a Ctrl+click on the grid.
     ''' </summary>
     Public Sub StartTerminal(ByRef I As Integer)
         Try
-            If (I > 0) And (I < 6) Then
+            If (I > 0) And (I < 7) Then
                 Try
                     If TheCurrentProgramUser.Admin Then
                         If Not TerminalForm.CanFocus Then TerminalForm = New Terminal
@@ -748,9 +753,9 @@ Friend Class StatsForm
                     ' ones added in MyContextMenuOpening.
                     Select Case e.ClickedItem.Text
                         Case "Reset Counters"
-                            ' This accepts 0 to 5. A value of 0 is what remains when no channel
+                            ' This accepts 0 to 6. A value of 0 is what remains when no channel
                             ' row was clicked.
-                            If (ChannelClicked >= 0) And (ChannelClicked < 6) Then
+                            If (ChannelClicked >= 0) And (ChannelClicked < 7) Then
                                 DataChannel(ChannelClicked).Messages = 0
                                 DataChannel(ChannelClicked).PRAVEcount = 0
                             End If
