@@ -68,7 +68,7 @@ Friend Module Sub2
                 End Try
             Next
 
-            If Len(AlertString) = 0 Then
+            If AlertString = "List of Active Alerts for this object:" & vbCr Then
                 frmMain.ClickedObject.Visible = False
             Else
                 frmMain.ClickedObject.Visible = True
@@ -138,8 +138,8 @@ Friend Module Sub2
                         ColName = "PolyPoint" & Trim(PointNumber.ToString) & "Lon"
                         If dr(ColName) IsNot Nothing Then
                             If IsDBNull(dr(ColName)) = False Then
+                                P1.Longitude = dr(ColName)
                                 If LatLonCalculations.ValidPosition(P1) = True Then
-                                    P1.Longitude = dr(ColName)
                                     objMapShape.Shape.NewNode(-1)
                                     objMapShape.Shape.Position = P1
                                 End If
