@@ -89,7 +89,7 @@ Module KMLsubs
                                 writeXMLparm(4, System.Security.SecurityElement.Escape("ID:" & dr("ID") & " from GaldaVik PC on " & dr("LastUpdateTime")), "description", sw)
                                 sw.WriteLine("      <Point>")
                                 ' KML orders coordinates as longitude, latitude, altitude.
-                                Parm = dr("longitude").ToString & "," & dr("latitude").ToString & "," & dr("altitude").ToString
+                                Parm = Convert.ToString(dr("longitude"), Globalization.CultureInfo.InvariantCulture) & "," & Convert.ToString(dr("latitude"), Globalization.CultureInfo.InvariantCulture) & "," & Convert.ToString(dr("altitude"), Globalization.CultureInfo.InvariantCulture)
                                 writeXMLparm(8, Parm, "coordinates", sw)
                                 sw.WriteLine("      </Point>")
                                 sw.WriteLine("  </Placemark>")

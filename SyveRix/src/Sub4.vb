@@ -65,7 +65,7 @@ Module Sub4
             EraseARoute(RouteName)
 
             Try
-                For i = 0 To dtRouteData.Rows.Count - 1
+                For i = dtRouteData.Rows.Count - 1 To 0 Step -1
                     Try
                         ' Reading a row already marked Deleted throws, so such rows are skipped;
                         ' the name match ignores case.
@@ -134,13 +134,13 @@ Module Sub4
             OutPut.Write("<?xml version=")
             WriteQuoted("1.0", OutPut)
             OutPut.Write(" encoding=")
-            WriteQuoted("ISO-8859-1", OutPut)
+            WriteQuoted("UTF-8", OutPut)
             OutPut.Write(" standalone=")
             WriteQuoted("yes", OutPut)
             OutPut.WriteLine("?>", OutPut)
 
             OutPut.WriteLine("<gpx")
-            OutPut.Write(" Version=")
+            OutPut.Write(" version=")
             WriteQuoted("1.0", OutPut)
             OutPut.WriteLine("")
 
@@ -198,11 +198,11 @@ Module Sub4
     End Sub
     Public Sub MakeGPXwpt(ByVal WPTName As String, ByVal Lat As Double, ByVal Lon As Double, ByVal mysw As StreamWriter)
         mysw.Write("<wpt lat=")
-        ' N6 gives six decimals with the current culture's separators: 51.5 becomes 51.500000
-        ' where the decimal mark is a point.
-        WriteQuoted(Lat.ToString("N6"), mysw)
+        ' N6 gives six decimals with the invariant culture's separators: 51.5 becomes 51.500000
+        ' whatever the current culture.
+        WriteQuoted(Lat.ToString("N6", System.Globalization.CultureInfo.InvariantCulture), mysw)
         mysw.Write(" lon=")
-        WriteQuoted(Lon.ToString("N6"), mysw)
+        WriteQuoted(Lon.ToString("N6", System.Globalization.CultureInfo.InvariantCulture), mysw)
         mysw.WriteLine(">")
 
         mysw.Write("  <name>")
@@ -241,7 +241,7 @@ Module Sub4
                                     If IsDBNull(DR("ShapeID")) Then DR("ShapeID") = 0
 
                                     If DR("CaptionID") > 0 Then
-                                        EraseARoute(DR("CaptionID"))
+                                        EraseARoute(DR("RouteName"))
                                     End If
                                     If DR("ShapeID") > 0 Then EraseARoute(DR("RouteName"))
 
@@ -694,7 +694,7 @@ Module Sub4
                 End If
 
 
-                dtRouteData.Rows.Add(DataRow)
+                If AddNewRouteWPT <> 0 Then dtRouteData.Rows.Add(DataRow)
 
             End If
             UpdateMap = True
@@ -883,17 +883,21 @@ Module Sub4
         '-------
 
         'dtRouteList = New DataTable, it has these columns;
-        'Nodes, Description, Color, Icon
+        'Nodes, RouteName, Description, Color, Icon, LineWidth, ShapeID, CaptionID, Displayed
 
         If dtRouteList Is Nothing Then
             dtRouteList = New DataTable
             dtRouteList.Columns.Add("Nodes")
+            dtRouteList.Columns.Add("RouteName")
             dtRouteList.Columns.Add("Description")
             dtRouteList.Columns.Add("Color")
             dtRouteList.Columns.Add("Icon")
+            dtRouteList.Columns.Add("LineWidth")
+            dtRouteList.Columns.Add("ShapeID", System.Type.GetType("System.Int32"))
+            dtRouteList.Columns.Add("CaptionID")
             dtRouteList.Columns.Add("Displayed")
             dtRouteList.Columns("Displayed").DataType = System.Type.GetType("System.Boolean")
-            PK(0) = dtRouteList.Columns("Description")
+            PK(0) = dtRouteList.Columns("RouteName")
             dtRouteList.PrimaryKey = PK
 
         End If

@@ -124,6 +124,7 @@ Public Class MapListTests
 
         Dim Read As New Xml.XmlDocument
         Read.Load(Gpx)
+        Assert.Equal("1.0", Read.DocumentElement.GetAttribute("version"))
         Dim Points As Xml.XmlNodeList = Read.GetElementsByTagName("wpt")
         Assert.Equal({"50.000000/0.000000", "52.000000/3.000000", "54.000000/6.000000"}, Points.Cast(Of Xml.XmlElement).Select(Function(Wpt) Wpt.GetAttribute("lat") & "/" & Wpt.GetAttribute("lon")))
         Assert.Null(Main.Map1.GetByID(Shape))
