@@ -88,7 +88,7 @@ Public Class RuleEditForm
             TheRule("RuleType") = CShort(RuleTypeCombo.SelectedIndex)
             TheRule("RuleTypeText") = RuleTypeCombo.Text
             TheRule.EndEdit()
-            SaveRuleTable()
+            If Not SaveRuleTable() Then Throw New ApplicationException("Error saving table " & dtRules.TableName & ".")
             Me.Hide()
         Catch ex As Exception
             TheRule.CancelEdit()

@@ -139,16 +139,17 @@ Public Class TableViewer
     End Sub
 
     Private Sub SaveExitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveExitButton.Click
-        ' The form hides before saving, so a failed save is swallowed with no message.
-        Me.Hide()
+        ' The form hides only after the save succeeds; a failed save is reported and the form stays open.
         Try
             Select Case tvTable.TableName
                 Case DataBases.dtGroups.TableName
-                    SaveGroupTable()
+                    If Not SaveGroupTable() Then Throw New ApplicationException("Error saving table " & tvTable.TableName & ".")
                 Case DataBases.dtFences.TableName
-                    SaveFencesTable()
+                    If Not SaveFencesTable() Then Throw New ApplicationException("Error saving table " & tvTable.TableName & ".")
             End Select
+            Me.Hide()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -173,9 +174,9 @@ Public Class TableViewer
         For Each rowItem In DataGridView.Rows
             If rowItem.Selected Then rCount += 1
         Next
-        ' Shows the delete button whenever any row is selected, whatever ShowDeleteButton was set
-        ' to.
-        If rCount > 0 Then DelButton.Visible = True Else DelButton.Visible = False
+        ' Shows the delete button when a row is selected, ShowDeleteButton is set and the user is
+        ' an admin.
+        If rCount > 0 And ShowDeleteButton And TheCurrentProgramUser.Admin Then DelButton.Visible = True Else DelButton.Visible = False
     End Sub
 
     Private Sub DataGridView_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView.SelectionChanged
