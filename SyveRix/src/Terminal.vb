@@ -45,6 +45,7 @@ Public Class Terminal
                     Next
                 Else
                     RichTextBox1.Text = RichTextBox1.Text + InText
+                    ByteCount += Len(InText)
                 End If
 
             End If
