@@ -10,6 +10,7 @@ Friend Class NearbyObjects
     Friend InfoTabIndex As Integer = 0
     Private bs As BindingSource
     Private WithEvents NearbyWorker As System.ComponentModel.BackgroundWorker
+    Private PendingSearch As Object()
 
 
     ''' <summary>
@@ -22,8 +23,8 @@ Friend Class NearbyObjects
         Dim dtObjects As DataTable = Nothing
         Try
             If DataBases.dtObjects Is Nothing Then Exit Sub
-            ' Only the completion handler clears this. FindNearbyVehicles ignores new requests
-            ' until then.
+            ' Only the completion handler clears this. FindNearbyVehicles keeps the latest new
+            ' request until then.
             IsRunning = True
             dtObjects = s.GetObjectTable
         Catch ex As Exception
@@ -138,6 +139,11 @@ Friend Class NearbyObjects
         If frmMain.NearbyVehicles.Rows.Count > 0 Then frmMain.NearbyVehicles.Rows(0).Selected = True
         ' Cleared even when DoWork exited early, so later requests are not blocked.
         IsRunning = False
+        If PendingSearch IsNot Nothing Then
+            Dim NextSearch As Object() = PendingSearch
+            PendingSearch = Nothing
+            FindNearbyVehicles(NextSearch(0), NextSearch(1), NextSearch(2))
+        End If
     End Sub
 
     Public Sub InitializeNearbyList()
@@ -215,7 +221,8 @@ Friend Class NearbyObjects
 
         If NearbyWorker Is Nothing Then Exit Sub
         Dim StartTime As Date = Now
-        ' While a search is running, further calls are ignored rather than queued.
+        ' While a search is running, the latest further call is kept and started when it completes.
+        If IsRunning Or NearbyWorker.IsBusy Then PendingSearch = New Object() {NotShownID, P1, ListSize} : Exit Sub
         If IsRunning = False Then
             Try
                 NearbyWorker.WorkerSupportsCancellation = True

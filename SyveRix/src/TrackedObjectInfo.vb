@@ -18,11 +18,16 @@ Public Class TrackedObjectInfo
     Public ObjectsName As String = ""
     Public ObjectsID As Integer = 0
     Friend MyRichTectBox As New RichTextBox
+    Private InfoRegularFont As Font = New Font("Verdana", 8, FontStyle.Regular)
+    Private InfoBoldFont As Font = New Font("Verdana", 8, FontStyle.Bold)
+    Private InfoItalFont As Font = New Font("Verdana", 8, FontStyle.Italic)
+    Private InfoTitleFont As Font = New Font("Verdana", 9, FontStyle.Bold)
 
 #End Region
 
 #Region " ---------------------------------------------------------- Thread to Show info, Rich Text --------------------------------------- "
     Dim WithEvents ShowObjectsInfoWorker As System.ComponentModel.BackgroundWorker
+    Private PendingObjectsRow As System.Data.DataRow
 
     Public Sub ShowThisObjectsInfo(ByVal dr As System.Data.DataRow)
         Try
@@ -31,8 +36,8 @@ Public Class TrackedObjectInfo
                 ShowObjectsInfoWorker.WorkerReportsProgress = True
             End If
             ShowObjectsInfoWorker.WorkerSupportsCancellation = True
-            ' A request that arrives while a build is still running is neither stored nor started.
-            ' Only a call made while the worker is idle is shown, and DoWork never checks
+            ' A request that arrives while a build is still running is stored and started when the
+            ' running build completes; only the latest such request is kept. DoWork never checks
             ' CancellationPending.
             If ShowObjectsInfoWorker.IsBusy Then
                 ShowObjectsInfoWorker.CancelAsync()
@@ -48,6 +53,7 @@ Public Class TrackedObjectInfo
             Else
                 Dim EndWaitTime As Date
                 EndWaitTime = Now
+                PendingObjectsRow = dr
             End If
         Catch ex As Exception
 
@@ -82,10 +88,10 @@ Public Class TrackedObjectInfo
         If MyRichTectBox Is Nothing Then
             MyRichTectBox = New RichTextBox
         End If
-        RegularFont = New Font("Verdana", 8, FontStyle.Regular)
-        BoldFont = New Font("Verdana", 8, FontStyle.Bold)
-        ItalFont = New Font("Verdana", 8, FontStyle.Italic)
-        TitleFont = New Font("Verdana", 9, FontStyle.Bold)
+        RegularFont = InfoRegularFont
+        BoldFont = InfoBoldFont
+        ItalFont = InfoItalFont
+        TitleFont = InfoTitleFont
         Try
             Try
                 MyRichTectBox.Visible = False
@@ -150,12 +156,14 @@ Public Class TrackedObjectInfo
             MyRichTectBox.SelectionColor = Color.Red
             MyRichTectBox.ForeColor = Color.Black
             MyRichTectBox.Refresh()
-            ' Any exception above leaves both the stored RTF and the flag at their previous
-            ' values.
+            ' Any exception above stores the plain text instead and still sets the flag.
             Me.ObjectInformationRTF = MyRichTectBox.Rtf  'The RTF further formats the text
             ' This flag is set only after the RTF is stored; nothing in this class resets it.
             Me.NewObjectInformation = True
         Catch ex As Exception
+            'This shows the normal text.
+            Me.ObjectInformationRTF = Results.RichText
+            Me.NewObjectInformation = True
             Exit Try
         End Try
     End Sub
@@ -195,9 +203,9 @@ Public Class TrackedObjectInfo
                         If ValidatePosition(.Item("Latitude"), .Item("Longitude"), 1) Then
                             Pos.Latitude = CType(.Item("Latitude"), Double)
                             Pos.Longitude = CType(.Item("Longitude"), Double)
+                            HasPos = True
                             ' If ValidatePosition fails, Pos keeps its default, Dist stays empty
-                            ' and Lat/Lon stay "?", but the bearing below is still computed from
-                            ' that default Pos.
+                            ' and Lat/Lon stay "?", and the bearing below is shown as "?".
                             Dim DX As Integer = CInt(LatLonCalculations.DXfromHome(Pos))
                             Dist = MakeDistance(DX)
                             Lat = RadToString(.Item("Latitude"), "Lat")  'Shows degrees
@@ -225,9 +233,8 @@ Public Class TrackedObjectInfo
 
                 Try
                     If Not IsDBNull(.Item("BitsUsed")) Then
-                        ' BitsUsed is kept as a decimal integer string. It is later converted with
-                        ' CType to Int16, so a value above 32767 throws and the whole text becomes
-                        ' "?? " plus the message.
+                        ' BitsUsed is kept as a decimal integer string. Its low sixteen bits are
+                        ' later passed on as an Int16.
                         Hex = CType(GetThisInt(.Item("BitsUsed")), String)
                     Else
                         Hex = CStr(0)
@@ -264,7 +271,11 @@ Public Class TrackedObjectInfo
                     ' "###0" rounds the heading, so 123.6 shows as 124.
                     TXT += "Speed: " + CStr(GetThisInt(.Item("Speed"))) + "  Heading: " + Format(GetThisSingle(.Item("Direction")), "###0") + " Alt: " + AltMtr + Chr(13) + "Distance: "
                     TXT += Dist + "  Bearing: "
-                    Bea = MakeBearing(Pos.Bearing(Home, 1))
+                    If HasPos Then
+                        Bea = MakeBearing(Pos.Bearing(Home, 1))
+                    Else
+                        Bea = "?"
+                    End If
                     TXT += Bea + Chr(13)    'Bearing is in radians and defaults to straight line, Bearing(pos_to, pos_from, rhumb)
                     Try
                         ' FullAddress stays Nothing if the lookup above threw before assigning it;
@@ -280,7 +291,7 @@ Public Class TrackedObjectInfo
 
 
                     If Not IsDBNull(.Item("Inputs")) Then
-                        InfoResults.InputText = ListInputs(GetThisInt(.Item("Inputs")), CType(Hex, Int16))
+                        InfoResults.InputText = ListInputs(GetThisInt(.Item("Inputs")), BitConverter.ToInt16(BitConverter.GetBytes(CInt(Hex)), 0))
                     Else
                         InfoResults.InputText = ""
                     End If
@@ -318,6 +329,11 @@ Public Class TrackedObjectInfo
     End Sub
 
     Private Sub ShowObjectsInfoWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles ShowObjectsInfoWorker.RunWorkerCompleted
+        If Not PendingObjectsRow Is Nothing Then
+            Dim NextRow As System.Data.DataRow = PendingObjectsRow
+            PendingObjectsRow = Nothing
+            ShowThisObjectsInfo(NextRow)
+        End If
 
     End Sub
 #End Region
@@ -356,6 +372,7 @@ Public Class TrackedObjectInfo
         Dim Sat As Integer = 0
         ' A new box is made for each call and disposed at the end, so the shared box is never left
         ' behind by this method.
+        If Not MyRichTectBox Is Nothing Then MyRichTectBox.Dispose()
         MyRichTectBox = New RichTextBox
 
         Lat = RadToString(MyGPS.Lat, "Lat")
@@ -380,10 +397,10 @@ Public Class TrackedObjectInfo
         Dim BoldFont As Font
         Dim ItalFont As Font
         Dim TitleFont As Font
-        RegularFont = New Font("Verdana", 8, FontStyle.Regular)
-        BoldFont = New Font("Verdana", 8, FontStyle.Bold)
-        ItalFont = New Font("Verdana", 8, FontStyle.Italic)
-        TitleFont = New Font("Verdana", 9, FontStyle.Bold)
+        RegularFont = InfoRegularFont
+        BoldFont = InfoBoldFont
+        ItalFont = InfoItalFont
+        TitleFont = InfoTitleFont
         Try
             Try
                 MyRichTectBox.Visible = True

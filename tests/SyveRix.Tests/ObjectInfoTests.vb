@@ -90,8 +90,6 @@ Public Class ObjectInfoTests
         PutObject(13, "Boat 13", 34.19, -117.66)
         LoadObjects()
         Configuration.Metric = False
-        ' A search still running from before would have this one ignored.
-        WaitFor(Function() Not Forms.NearbyObjects.IsRunning)
 
         Raise(Main.ObjectView, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
         WaitFor(Function() Main.NearbyVehicles.Rows.Count > 0 AndAlso Main.NearbyVehicles.Rows(0).Cells("Name").Value = "Van 12", 5)
@@ -102,6 +100,13 @@ Public Class ObjectInfoTests
         Assert.Equal("Boat 13", Main.NearbyVehicles.Rows(1).Cells("Name").Value)
         Choose(Main.NearbyVehicles, "Center", 1)
         Assert.Equal(34.19, Main.Map1.Position.Latitude, 4)
+
+        ' An object shown while the info and the list of another are being made follows them.
+        Main.ShowObjInfo_dr(Row(11))
+        Main.ShowObjInfo_dr(Row(13))
+        Assert.True(WaitFor(Function() Main.MyTOinfo.ObjectsID = 13 AndAlso Main.NearbyVehicles.Rows.Count > 1 AndAlso Not Main.NearbyVehicles.Rows.Cast(Of DataGridViewRow).Any(Function(Nearby) "Boat 13".Equals(Nearby.Cells("Name").Value)), 5))
+        Tick()
+        Assert.Equal("Vehicles Info: Boat 13", Main.ObjectInfo.Text)
     End Sub
 
     <Fact>
