@@ -15,7 +15,7 @@ Partial Class frmMain
     ''' <summary>
     ''' Each call builds a fresh PrintDocument. Assigning it to the WithEvents field re-attaches any
     ''' Handles PrintDocument1 handlers to the new instance. Cancelling either dialog ends without
-    ''' printing, and any error is swallowed.
+    ''' printing, and a printing error is shown to the user in a message box.
     ''' </summary>
     Private Sub PrintTheCapture()
         PrintDocument1 = New PrintDocument()
@@ -56,6 +56,7 @@ Partial Class frmMain
 
                     End If
                 Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 End Try
             End If
 
@@ -367,7 +368,7 @@ End Sub
                         End If
 
                     Case "Delete"
-                        If TheCurrentProgramUser.EditBasic Or TheCurrentProgramUser.Admin Then
+                        If TheCurrentProgramUser.EditObjects Or TheCurrentProgramUser.Admin Then
                             If ObjectView.SelectedRows.Count > 0 Then
                                 ' The count is shown in the prompt, e.g. three selected rows give
                                 ' "Do you wish to delete these 3 items?".
