@@ -347,6 +347,7 @@ Partial Class frmMain
             ' behind.
             Me.Refresh()
 
+            If Not bmpScreenshot Is Nothing Then bmpScreenshot.Dispose()
             bmpScreenshot = New Bitmap(System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width, System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 
             gfxScreenshot = Graphics.FromImage(bmpScreenshot)
@@ -354,8 +355,11 @@ Partial Class frmMain
             ' The whole primary screen is captured, not just this form. Other monitors are not
             ' included.
             gfxScreenshot.CopyFromScreen(System.Windows.Forms.Screen.PrimaryScreen.Bounds.X, System.Windows.Forms.Screen.PrimaryScreen.Bounds.Y, 0, 0, System.Windows.Forms.Screen.PrimaryScreen.Bounds.Size, CopyPixelOperation.SourceCopy)
+            gfxScreenshot.Dispose()
             bmpScreenshot.Save(FName, System.Drawing.Imaging.ImageFormat.Png)
 
+        Else
+            SFD.Dispose()
         End If
 
     End Sub
