@@ -247,7 +247,7 @@ Partial Class frmMain
 
         Try
             LoadScreens()
-            If MouseModeListIndex >= 0 And MouseModeListIndex <= MouseModeList.Items.Count Then
+            If MouseModeListIndex >= 0 And MouseModeListIndex < MouseModeList.Items.Count Then
                 MouseModeList.SelectedIndex = MouseModeListIndex
             Else
                 ' Set Default Focus object accessibility at 2=Vehicle/Object
