@@ -63,8 +63,9 @@ Partial Friend Class frmMain
             Try
                 XMLQueue = load_tracked_objects
             Catch ex As Exception
-                ' After an exception XMLQueue stays empty, so the prompt shows only "Try
-                ' Again?" and the loop repeats whichever answer is given.
+                ' After an exception XMLQueue holds the error text, so the prompt shows it and
+                ' No ends the loop.
+                XMLQueue = "Error. " & ex.Message
                 Configuration.SQLdatabase.ConnectedOK = False
             End Try
 
