@@ -43,7 +43,8 @@ Partial Friend Class frmMain
                 HelpForm.Show()
             End If
         Catch ex As Exception
-
+            FileClose(14)
+            VB.MsgBox("Cannot open help file: " & ex.Message)
         End Try
     End Sub
 
@@ -84,7 +85,7 @@ Partial Friend Class frmMain
             ShowUserMode()
             UpdateINI = True
         Catch ex As Exception
-
+            VB.MsgBox("Login failed: " & ex.Message)
         End Try
     End Sub
 	
