@@ -426,6 +426,10 @@ Partial Friend Class frmMain
                         FirstPos = Nothing
                         Configuration.ClickCount = 0
                         Configuration.DrawingNow = False
+                    Case Else
+                        FirstPos = Nothing
+                        Configuration.ClickCount = 0
+                        Configuration.DrawingNow = False
                 End Select
             End If
 
@@ -540,6 +544,14 @@ Partial Friend Class frmMain
                 Configuration.DrawingNow = False
                 Configuration.ClickCount = 0
             End If
+		Catch ex As Exception
+            FirstPos = Nothing
+            Configuration.DrawingNow = False
+            Configuration.ClickCount = 0
+            ObjectInfo.Text = "E9"
+        End Try
+
+		Try
             ' Runs on every click whatever the mode: any pending update is cancelled, then one
             ' asynchronous redraw is queued.
             SetMousePointer()
