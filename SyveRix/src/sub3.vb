@@ -106,12 +106,12 @@ Module sub3
 
                 ' Saved widths and display indexes are read by column position. They override the
                 ' widths set above. A position with no saved entry throws and keeps its current
-                ' settings. A saved display index of 0 leaves the column where it is.
+                ' width and position. A saved display index of 0 leaves the column where it is.
                 For i As Integer = 0 To .Columns.Count - 1
                     Try
-                        .Columns(i).Width = ObjectViewWidth(i)
                         .Columns(i).ReadOnly = True
                         .Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
+                        .Columns(i).Width = ObjectViewWidth(i)
                         If i > 0 Then
                             .Columns(i).Frozen = False
                             If ObjectviewDisplayIndex(i) > 0 Then
@@ -122,7 +122,7 @@ Module sub3
                     End Try
                 Next i
 
-                .Columns("Displayed").ReadOnly = TheCurrentProgramUser.EditBasic Or TheCurrentProgramUser.Admin
+                .Columns("Displayed").ReadOnly = True
             End With
 
         Catch ex As Exception
