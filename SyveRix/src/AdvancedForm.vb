@@ -31,7 +31,7 @@ Friend Class AdvancedForm
         Dim junk As String
         Dim port As Short
         If Combo1.SelectedIndex >= 0 Then
-            CmdString = Configuration.CommandList(Combo1.SelectedIndex).Command_Renamed
+            CmdString = Configuration.CommandList(Combo1.SelectedIndex).Command
             ' For MANUAL the typed text is sent instead. That text, not "MANUAL", is stored in
             ' CurrentCommand so that CleanUp can strip its echo.
             If CmdString = "MANUAL" Then
@@ -48,12 +48,12 @@ Friend Class AdvancedForm
             If Configuration.CommandMode(port) Then
                 PendingCommand = True
                 CommandCount = CommandCount + 1
-                CurrentCommand.Command_Renamed = CmdString
+                CurrentCommand.Command = CmdString
                 CurrentCommand.Description = Configuration.CommandList(Combo1.SelectedIndex).Description
                 CurrentCommand.ParmType = Configuration.CommandList(Combo1.SelectedIndex).ParmType
                 CurrentCommand.Units = Configuration.CommandList(Combo1.SelectedIndex).Units
                 RichTextBox1.Text = ""
-                StatusText.Text = "Waiting for response to: " & Configuration.CommandList(Combo1.SelectedIndex).Command_Renamed
+                StatusText.Text = "Waiting for response to: " & Configuration.CommandList(Combo1.SelectedIndex).Command
 
             Else
                 RichTextBox1.Text = "Error. Unit is not in Command mode."
@@ -92,98 +92,98 @@ Friend Class AdvancedForm
         Dim index As Short
 
         index = 0
-        Configuration.CommandList(index).Command_Renamed = "ATFT"
+        Configuration.CommandList(index).Command = "ATFT"
         Configuration.CommandList(index).Description = "Read Transmit Frequency"
         Configuration.CommandList(index).ParmType = 4
         Configuration.CommandList(index).Units = "MHz"
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "ATFR"
+        Configuration.CommandList(index).Command = "ATFR"
         Configuration.CommandList(index).Description = "Read Receive Frequency"
         Configuration.CommandList(index).ParmType = 4
         Configuration.CommandList(index).Units = "MHz"
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "ATRQ"
+        Configuration.CommandList(index).Command = "ATRQ"
         Configuration.CommandList(index).Description = "Read On-Channel RF noise Level"
         Configuration.CommandList(index).ParmType = 4
         Configuration.CommandList(index).Units = "dBm"
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "ATDT"
+        Configuration.CommandList(index).Command = "ATDT"
         Configuration.CommandList(index).Description = "Read the TOID"
         Configuration.CommandList(index).ParmType = 4
         Configuration.CommandList(index).Units = ""
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "ATMY"
+        Configuration.CommandList(index).Command = "ATMY"
         Configuration.CommandList(index).Description = "Read the MYID"
         Configuration.CommandList(index).ParmType = 4
         Configuration.CommandList(index).Units = ""
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "TDMATIME"
+        Configuration.CommandList(index).Command = "TDMATIME"
         Configuration.CommandList(index).Description = "TDMA Frame Time"
         Configuration.CommandList(index).ParmType = 4
         Configuration.CommandList(index).Units = "Seconds"
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "SLOTTIME"
+        Configuration.CommandList(index).Command = "SLOTTIME"
         Configuration.CommandList(index).Description = "TDMA Slot Time"
         Configuration.CommandList(index).ParmType = 4
         Configuration.CommandList(index).Units = "mS"
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "ATSL"
+        Configuration.CommandList(index).Command = "ATSL"
         Configuration.CommandList(index).Description = "Read Serial Number"
         Configuration.CommandList(index).ParmType = 8
         Configuration.CommandList(index).Units = ""
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "ATVR"
+        Configuration.CommandList(index).Command = "ATVR"
         Configuration.CommandList(index).Description = "Read Firmware Version"
         Configuration.CommandList(index).ParmType = 8
         Configuration.CommandList(index).Units = ""
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "ATPO"
+        Configuration.CommandList(index).Command = "ATPO"
         Configuration.CommandList(index).Description = "Read RF Power Setting"
         Configuration.CommandList(index).ParmType = 4
         Configuration.CommandList(index).Units = "%"
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "GX"
+        Configuration.CommandList(index).Command = "GX"
         Configuration.CommandList(index).Description = "Read GPS Settings"
         Configuration.CommandList(index).ParmType = 8
         Configuration.CommandList(index).Units = ""
 
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "SHOW"
+        Configuration.CommandList(index).Command = "SHOW"
         Configuration.CommandList(index).Description = "Show Radio Settings"
         Configuration.CommandList(index).ParmType = 8
         Configuration.CommandList(index).Units = ""
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "STAT"
+        Configuration.CommandList(index).Command = "STAT"
         Configuration.CommandList(index).Description = "Communication Statistics"
         Configuration.CommandList(index).ParmType = 8
         Configuration.CommandList(index).Units = ""
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "STAT 1"
+        Configuration.CommandList(index).Command = "STAT 1"
         Configuration.CommandList(index).Description = "GPS Statistics"
         Configuration.CommandList(index).ParmType = 8
         Configuration.CommandList(index).Units = ""
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "STAT 2"
+        Configuration.CommandList(index).Command = "STAT 2"
         Configuration.CommandList(index).Description = "Communication Statistics"
         Configuration.CommandList(index).ParmType = 8
         Configuration.CommandList(index).Units = ""
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "STAT 3"
+        Configuration.CommandList(index).Command = "STAT 3"
         Configuration.CommandList(index).Description = "Compile Date"
         Configuration.CommandList(index).ParmType = 8
         Configuration.CommandList(index).Units = ""
         index = index + 1
-        Configuration.CommandList(index).Command_Renamed = "MANUAL"
+        Configuration.CommandList(index).Command = "MANUAL"
         Configuration.CommandList(index).Description = "Manual Command"
         Configuration.CommandList(index).ParmType = 8
         Configuration.CommandList(index).Units = ""
@@ -192,7 +192,7 @@ Friend Class AdvancedForm
         ' The combo index must equal the CommandList index, so Combo1 stays unsorted and the
         ' entries above are filled with no gaps. The loop stops at the first empty command, so
         ' CommandList needs a free slot after the last entry.
-        Do While Len(Configuration.CommandList(index).Command_Renamed) > 0
+        Do While Len(Configuration.CommandList(index).Command) > 0
             Combo1.Items.Insert(index, Configuration.CommandList(index).Description)
             index = index + 1
         Loop
@@ -380,7 +380,7 @@ Friend Class AdvancedForm
         End If
 
         If Len(trimit) > 0 Then
-            i = InStr(trimit, CurrentCommand.Command_Renamed, CompareMethod.Text)
+            i = InStr(trimit, CurrentCommand.Command, CompareMethod.Text)
             ' The echo is stripped only when the command text starts within the first 9 characters
             ' and is not at the last character.
             If i > 0 And i < Len(trimit) And i < 10 Then
@@ -388,7 +388,7 @@ Friend Class AdvancedForm
                 ' first character after the command is dropped as well. For example, "SHOW" CR LF
                 ' "abc" with the echo at 1 gives 9 - 1 - 4 = 4, which keeps LF "abc" for the
                 ' trimming below.
-                tempvar = CStr(Len(trimit) - i - Len(CurrentCommand.Command_Renamed))
+                tempvar = CStr(Len(trimit) - i - Len(CurrentCommand.Command))
                 If tempvar > 0 Then
                     trimit = Strings.Right(trimit, tempvar)
                 End If

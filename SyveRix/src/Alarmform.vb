@@ -329,7 +329,7 @@ Friend Class AlarmForm
 
     End Function
 
-    Private Sub Form_Terminate_Renamed()
+    Private Sub Form_Terminate()
 
         frmMain.Activate()
     End Sub

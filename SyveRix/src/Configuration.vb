@@ -1779,7 +1779,7 @@ Module Configuration
         Dim Sequence As Short
         Dim MessageText As String
         Dim Status As Short
-        Dim Beep_Renamed As Boolean
+        Dim Beep As Boolean
         Dim Priority As Short
         Dim Port As Short
         Dim Response As String
@@ -1850,7 +1850,7 @@ Module Configuration
     Structure RadioCommand
         Dim Index As Short
         Dim Description As String
-        Dim Command_Renamed As String
+        Dim Command As String
         Dim ParmType As Short
         Dim Units As String
     End Structure

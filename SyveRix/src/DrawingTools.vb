@@ -152,7 +152,7 @@ Friend Class DrawingTools
 		
 	End Sub
 	
-	Private Sub Form_Terminate_Renamed()
+	Private Sub Form_Terminate()
 		DrawingMode = 0
 	End Sub
 	

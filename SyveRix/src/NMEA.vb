@@ -3,7 +3,7 @@ Option Compare Text
 Module NMEA
     Function DO_PRAVE(ByRef Aline As String) As Long
 
-        Dim number_Renamed As Integer
+        Dim number As Integer
         Dim range As Double
         Dim cksumresult As Long
         Dim mypos As GpsToolsNET.Position
@@ -40,22 +40,22 @@ Module NMEA
             ' message bad, rather than stopping the parse.
             If Not ValidatePosition(LastMessage.Lat, LastMessage.Lon, 1) Then LastMessage.NewMessage = False
 
-            number_Renamed = GetCSInt(Aline, 7)
+            number = GetCSInt(Aline, 7)
             ' A quality outside 0..5 is replaced by 1 and does not mark the message bad.
-            If number_Renamed > 5 Or number_Renamed < 0 Then number_Renamed = 1
-            LastMessage.Quality = number_Renamed
-            number_Renamed = GetCSInt(Aline, 8)
-            If number_Renamed > 30 Or number_Renamed < 0 Then
-                number_Renamed = 30
+            If number > 5 Or number < 0 Then number = 1
+            LastMessage.Quality = number
+            number = GetCSInt(Aline, 8)
+            If number > 30 Or number < 0 Then
+                number = 30
                 LastMessage.NewMessage = False
             End If
-            LastMessage.Sats = number_Renamed
-            number_Renamed = GetCSInt(Aline, 9)
-            If number_Renamed > 30000 Or number_Renamed < -2000 Then
+            LastMessage.Sats = number
+            number = GetCSInt(Aline, 9)
+            If number > 30000 Or number < -2000 Then
                 LastMessage.NewMessage = False
-                number_Renamed = 0
+                number = 0
             End If
-            LastMessage.Altitude = number_Renamed
+            LastMessage.Altitude = number
             ' 0.30480061 is metres per foot, so 100 m is stored as Int(328.08) = 328 ft.
             If Not Metric Then LastMessage.Altitude = Int(LastMessage.Altitude / 0.30480061)
             'METERS TO FEET
@@ -160,7 +160,7 @@ Module NMEA
     End Function
     Function DO_WPL(ByRef Aline As String) As Long
 
-        Dim number_Renamed As Integer
+        Dim number As Integer
         Dim multiplier As Short
         Dim cksumresult As Long
         Dim mypos As GpsToolsNET.Position
@@ -206,13 +206,13 @@ Module NMEA
         End Try
 
         Try
-            For number_Renamed = 1 To 6
+            For number = 1 To 6
                 ' Each of the first six characters adds a digit step, so "$GPGGA" alone gives
                 ' 4397875, and a UTCTime of 123519 before it gives 123523397875, which fits in a
                 ' Long. A line shorter than six characters makes Asc fail, and the partial value
                 ' is kept.
-                cksumresult = cksumresult * 10 + Asc(Mid(Aline, number_Renamed, 1))
-            Next number_Renamed
+                cksumresult = cksumresult * 10 + Asc(Mid(Aline, number, 1))
+            Next number
         Catch ex As Exception
 
         End Try
@@ -269,7 +269,7 @@ Module NMEA
     End Sub
     Function DO_GPGGA(ByRef Aline As String) As Long
 
-        Dim number_Renamed As Integer
+        Dim number As Integer
         Dim multiplier As Short
         Dim cksumresult As Long
         Dim mypos As GpsToolsNET.Position
@@ -337,9 +337,9 @@ Module NMEA
         cksumresult = 0
         Try
             cksumresult = GetThisInt(LastMessage.UTCTime)
-            For number_Renamed = 1 To 6
-                cksumresult = cksumresult * 10 + Asc(Mid(Aline, number_Renamed, 1))
-            Next number_Renamed
+            For number = 1 To 6
+                cksumresult = cksumresult * 10 + Asc(Mid(Aline, number, 1))
+            Next number
         Catch ex As Exception
 
         End Try
@@ -400,7 +400,7 @@ Module NMEA
 
     End Function
     Function DO_GPGLL(ByRef Aline As String) As Long
-        Dim number_Renamed As Integer
+        Dim number As Integer
         Dim multiplier As Short
         Dim cksumresult As Long
         Dim result As String
@@ -473,9 +473,9 @@ Module NMEA
         End Try
 
         Try
-            For number_Renamed = 1 To 6
-                cksumresult = cksumresult * 10 + Asc(Mid(Aline, number_Renamed, 1))
-            Next number_Renamed
+            For number = 1 To 6
+                cksumresult = cksumresult * 10 + Asc(Mid(Aline, number, 1))
+            Next number
         Catch ex As Exception
 
         End Try
@@ -483,7 +483,7 @@ Module NMEA
         DO_GPGLL = cksumresult
     End Function
     Function DO_GPRMC(ByRef Aline As String) As Long
-        Dim number_Renamed As Integer
+        Dim number As Integer
         Dim multiplier As Short
         Dim cksumresult As Long
         Dim result As String
@@ -567,9 +567,9 @@ Module NMEA
         End Try
 
         Try
-            For number_Renamed = 1 To 6
-                cksumresult = cksumresult * 10 + Asc(Mid(Aline, number_Renamed, 1))
-            Next number_Renamed
+            For number = 1 To 6
+                cksumresult = cksumresult * 10 + Asc(Mid(Aline, number, 1))
+            Next number
         Catch ex As Exception
 
         End Try
@@ -587,7 +587,7 @@ Module NMEA
         Dim endline As Short
         Dim sum As Short
         Dim k As Integer
-        Dim number_Renamed As Integer
+        Dim number As Integer
 
         Dim observedsum As Short
         Dim begline As Boolean
@@ -602,8 +602,8 @@ Module NMEA
         ' result is False.
         If Left(sentence, 1) <> "$" Then k = 0
         If k > 4 Then
-            For number_Renamed = 1 To k
-                cmd = Mid(sentence, number_Renamed, 1)
+            For number = 1 To k
+                cmd = Mid(sentence, number, 1)
                 Select Case cmd
                     Case "$"
                         begline = True
@@ -620,7 +620,7 @@ Module NMEA
                         End If
                 End Select
 
-            Next number_Renamed
+            Next number
             ' When "*" is the last character, no branch returns and the result stays False.
             If endline < Len(sentence) Then
                 Cksum_in = Trim(Right(sentence, Len(sentence) - endline))
@@ -649,28 +649,28 @@ ChecksumError:
 
 
     Function CalcChecksum(ByVal sentence As String) As Short
-        Dim end_Renamed As Short
+        Dim EndPos As Short
         Dim sum As Short
         Dim cmd As String
         Dim i As Object
         ' Begin the message check
-        Dim go_Renamed As Object
+        Dim StarPos As Object
 
         Dim begline As Boolean
         begline = False
         sum = 0
         ' When "*" is at position 4 or earlier, the result stays 0. Only an exception gives -1,
         ' which is the value callers treat as failure.
-        go_Renamed = InStr(sentence, "*", CompareMethod.Text)
+        StarPos = InStr(sentence, "*", CompareMethod.Text)
         Try
-            If go_Renamed > 4 Then
-                For i = 1 To go_Renamed
+            If StarPos > 4 Then
+                For i = 1 To StarPos
                     cmd = Mid(sentence, i, 1)
                     Select Case cmd
                         Case "$"
                             begline = True
                         Case "*"
-                            end_Renamed = go_Renamed
+                            EndPos = StarPos
                             Exit For
                         Case Else
                             If Not begline Then

@@ -3302,7 +3302,7 @@ L0:     Return 0
     End Function
 
 
-    Public Sub PlayAlertWav(ByRef Now_Renamed As Boolean, ByRef SoundFileName As String)
+    Public Sub PlayAlertWav(ByRef PlayNow As Boolean, ByRef SoundFileName As String)
 
         Dim Sfile As String
 
@@ -3314,10 +3314,10 @@ L0:     Return 0
             Sfile = WavDir + SoundFileName
         End If
 
-        ' Sounds are spaced at least 5 s apart unless Now_Renamed forces one, and Timer <
+        ' Sounds are spaced at least 5 s apart unless PlayNow forces one, and Timer <
         ' LastSound catches the reset of Timer at midnight. LastSound is updated even when the
         ' file is absent or the player is busy, so a skipped sound still starts a new 5 s window.
-        If DateAndTime.Timer > (LastSound + 5) Or DateAndTime.Timer < (LastSound) Or Now_Renamed Then
+        If DateAndTime.Timer > (LastSound + 5) Or DateAndTime.Timer < (LastSound) Or PlayNow Then
             If FileExists(Sfile) And frmMain.MySounds.Busy = False Then
                 frmMain.MySounds.PlayThisSound(Sfile)
             End If

@@ -11,7 +11,7 @@ Partial Class AlarmForm
 		If Disposing Then
 			Static Form_Terminating As Boolean
 			If Not Form_Terminating Then
-				Form_Terminate_Renamed()
+				Form_Terminate()
 				Form_Terminating = True
 			End If
 			If Not components Is Nothing Then
