@@ -126,7 +126,7 @@ Friend Class NearbyObjects
     ''' <summary>
     ''' Runs on the thread that started the worker, so the grid can be touched here.
     ''' </summary>
-    Private Sub Nearbyworker_ProgressCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles NearbyWorker.RunWorkerCompleted
+    Private Sub Nearbyworker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles NearbyWorker.RunWorkerCompleted
         frmMain.NearbyVehicles.Refresh()
         frmMain.NearbyVehicles.Update()
         Try
