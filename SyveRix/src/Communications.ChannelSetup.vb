@@ -167,7 +167,7 @@ Partial Friend Class Communications
         'set the locaions of the serial parts of the screen for channels 2-6 to be the same as channel 1
         'these may be moved by other parts of the program
 
-        For I = 2 To 6
+        For I = 2 To MAX_CHANNELS
 
             Channel(I).IPPortNumber.Location = Channel(1).IPPortNumber.Location
             Channel(I).WinSockSelected.Location = Channel(1).WinSockSelected.Location
@@ -268,7 +268,7 @@ Partial Friend Class Communications
         
         ' Handlers are attached only after the loop above has created the controls for channels
         ' 2-6. Moving this earlier would reference controls that do not exist yet.
-        For I = 1 To 6
+        For I = 1 To MAX_CHANNELS
             AddHandler Channel(I).TCPtalkerButton.CheckedChanged, AddressOf ServerType_CheckedChanged
             AddHandler Channel(I).TCPlistenButton.CheckedChanged, AddressOf ServerType_CheckedChanged
             AddHandler Channel(I).IPtextBox.KeyDown, AddressOf IPaddress_ValueChanged
@@ -278,7 +278,7 @@ Partial Friend Class Communications
         'add devices to list
         BuildComList()
 
-        For I = 1 To 6
+        For I = 1 To MAX_CHANNELS
 
             ComTabs.SelectedIndex = I
             Channel(I).EnabledButton.Text = "Enable this channel"
@@ -412,7 +412,7 @@ Partial Friend Class Communications
 
         ' Items are copied from channel 1 rather than read again from the system, so all six lists
         ' come from the same snapshot.
-        For I As Integer = 2 To 6
+        For I As Integer = 2 To MAX_CHANNELS
             Channel(I).ComCombos.Items.Clear()
             For J As Integer = 1 To Channel(1).ComCombos.Items.Count
                 Channel(I).ComCombos.Items.Add(Channel(1).ComCombos.Items(J - 1))
@@ -432,7 +432,7 @@ Partial Friend Class Communications
     Public Sub OpenTheChannels()
         Dim I As Short
         Dim comChosen As String = ""
-        For I = 1 To 6
+        For I = 1 To MAX_CHANNELS
             Try
                 InBuff(I) = ""
                 OpenAChannel(I)

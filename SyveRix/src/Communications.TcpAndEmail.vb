@@ -154,7 +154,7 @@ Partial Friend Class Communications
             ' Channels are numbered 1 to 6 from the selected tab, so tab index 0 maps to channel
             ' 1.
             i = ComTabs.SelectedIndex + 1
-            If i <= 6 Then
+            If i <= MAX_CHANNELS Then
                 DataChannel(i).Enabled = Channel(i).EnabledButton.Checked
                 If DataChannel(i).Enabled = True Then
                 End If
@@ -177,7 +177,7 @@ Partial Friend Class Communications
 
 
         x = ComTabs.SelectedIndex + 1
-        If x <= 6 Then
+        If x <= MAX_CHANNELS Then
             If DataChannel(x).Enabled = True Then
                 ' A listener accepts connections and never dials out, so the remote IP and port
                 ' fields are hidden for it.
@@ -195,7 +195,7 @@ Partial Friend Class Communications
                     Channel(x).RemotePort.Enabled = True
                     Channel(x).IPtextBox.Enabled = True
                 End If
-                If x <= 6 And x > 0 Then
+                If x <= MAX_CHANNELS And x > 0 Then
                 End If
             End If
         End If
@@ -257,7 +257,7 @@ Partial Friend Class Communications
             Case 3
                 'Only use port numbers used by no other devices 
                 'Check for another device using the same port number
-                For i = 1 To 6
+                For i = 1 To MAX_CHANNELS
                     If (DataChannel(i).IPPort = DataChannel(Index).IPPort And Index <> i) And DataChannel(i).Type = 3 Then
                         Err4 = True
                         ErrMsg4 = "Port number already used"
@@ -485,7 +485,7 @@ Partial Friend Class Communications
 
         Try
             i = ComTabs.SelectedIndex + 1
-            If i <= 6 Then
+            If i <= MAX_CHANNELS Then
                 ' The combo index is shifted by one before the comparison, so the fourth entry
                 ' forces the channel into network client mode.
                 ti = Channel(i).DeviceCombo.SelectedIndex + 1
@@ -507,7 +507,7 @@ Partial Friend Class Communications
 
             ' Serial and network selection exclude each other. Checking one clears the other and
             ' disables the controls that belong to the other.
-            If ComChan > 0 And ComChan <= 6 Then
+            If ComChan > 0 And ComChan <= MAX_CHANNELS Then
                 If Channel(ComChan).EnabledButton.Checked = True Then
                     If Channel(ComChan).WinSockSelected.Checked = True Then
                         Channel(ComChan).MyIPcombos.Enabled = True

@@ -486,7 +486,7 @@ Class RadioCommunications : Inherits System.Windows.Forms.Form
     Public Function PutMessageInQueue(ByRef MsgText As String, ByRef ChannelNum As Integer, ByRef UID As Long) As Integer
         ' Offers the message to every Bluetooth channel 1 to 6 whose driver is not TORNETO,
         ' tagging each copy with ChannelNum as its origin port.
-        For I As Integer = 1 To 6
+        For I As Integer = 1 To MAX_CHANNELS
             Try
                 If DataChannel(I).Type = CHANTYPES.BLUETOOTH Then
                     Select Case GpsDevice(DataChannel(I).Device).DeviceDriver
@@ -524,7 +524,7 @@ Class RadioCommunications : Inherits System.Windows.Forms.Form
         Dim FM As Boolean
         FM = False
         If MessageQueue Is Nothing Then Exit Sub
-        For Chan As Integer = 1 To 6
+        For Chan As Integer = 1 To MAX_CHANNELS
             FM = False
             Try
                 ' Only the head slot is handed over, and only when the task's ForwardMessage is

@@ -195,7 +195,7 @@ Friend Class StatsForm
         ChannelGrid.ClearSelection()
         LoadHistory(0) = 0
 
-        For loopC = 1 To 6
+        For loopC = 1 To MAX_CHANNELS
             Try
                 Hint(loopC) = "Port " & Str(loopC) & " "
                 ' Rows are added on demand until one exists for this channel.

@@ -47,7 +47,7 @@ Partial Friend Class frmMain
         Try    'always do this with every timer to keep it from freezing in case of any error
 
             If Configuration.ProgramInitialized = True And Configuration.PauseInputs = False Then
-                For i = 1 To 6
+                For i = 1 To MAX_CHANNELS
                     If Configuration.DataChannel(i).Enabled = True Then
                         If Configuration.InBuff(i).Length > 0 Then
                             ' T1 is reset for each channel, so TimeUsed adds up only the

@@ -288,7 +288,7 @@ Partial Friend Class frmMain
                 Dim LowTime As Single = NoActivityWarning * 2
                 Dim SmallestCommunicationsTimeOut As Single = 0
 
-                For i As Short = 1 To 6                  '<--------------- COMM CHANS chan  comm channel time out
+                For i As Short = 1 To MAX_CHANNELS                  '<--------------- COMM CHANS chan  comm channel time out
                     ' An UnauthorizedAccessException while reopening is swallowed like any other
                     ' error.
                     If (CHANTimer(i) > ComWatchdogTime) And DataChannel(i).Enabled = True Then
@@ -355,7 +355,7 @@ Partial Friend Class frmMain
                         tKey1 = "OFF"
                         ' Shows "ERR" when LastChannel is not positive but some channel is
                         ' enabled, and "OFF" when all six are disabled.
-                        For i As Short = 1 To 6                    'Display Error if the any of the enabled channels encounters an error.
+                        For i As Short = 1 To MAX_CHANNELS                    'Display Error if the any of the enabled channels encounters an error.
                             If DataChannel(i).Enabled = True Then tKey1 = "ERR"
                         Next
                         stCHbutton.Text = tKey1
