@@ -222,11 +222,11 @@ Friend Class NearbyObjects
         If NearbyWorker Is Nothing Then Exit Sub
         Dim StartTime As Date = Now
         ' While a search is running, the latest further call is kept and started when it completes.
-        If IsRunning Or NearbyWorker.IsBusy Then PendingSearch = New Object() {NotShownID, P1, ListSize} : Exit Sub
-        If IsRunning = False Then
+        If IsRunning Or NearbyWorker.IsBusy Then
+            PendingSearch = New Object() {NotShownID, P1, ListSize}
+        Else
             Try
                 NearbyWorker.WorkerSupportsCancellation = True
-                If NearbyWorker.IsBusy Then NearbyWorker.CancelAsync()
                 IDtoHide = NotShownID
                 PositionOfInterest = P1
                 SizeOfList = ListSize
