@@ -677,12 +677,12 @@ Friend Class StatsForm
 
     Private Sub ChannelGrid_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ChannelGrid.CellClick
         Dim myModifiers As Long = Control.ModifierKeys
-        ' A header click gives RowIndex -1, so MyChannel is 0. The < 7 test accepts only channels
-        ' 1 to 6.
+        ' A header click gives RowIndex -1, so MyChannel is 0. The MAX_CHANNELS test accepts only
+        ' channels 1 to 6.
         Dim MyChannel As Integer = e.RowIndex + 1
 
         Try
-            If (MyChannel > 0) And (MyChannel < 7) Then
+            If (MyChannel > 0) And (MyChannel <= MAX_CHANNELS) Then
                 ChannelClicked = MyChannel
                 ' Ctrl+click opens a terminal only for an enabled channel and an admin user.
                 If ((myModifiers And Keys.Control) = Keys.Control) And (DataChannel(MyChannel).Enabled = True) Then
@@ -727,7 +727,7 @@ Friend Class StatsForm
     ''' </summary>
     Public Sub StartTerminal(ByRef I As Integer)
         Try
-            If (I > 0) And (I < 7) Then
+            If (I > 0) And (I <= MAX_CHANNELS) Then
                 Try
                     If TheCurrentProgramUser.Admin Then
                         If Not TerminalForm.CanFocus Then TerminalForm = New Terminal
@@ -755,7 +755,7 @@ Friend Class StatsForm
                         Case "Reset Counters"
                             ' This accepts 0 to 6. A value of 0 is what remains when no channel
                             ' row was clicked.
-                            If (ChannelClicked >= 0) And (ChannelClicked < 7) Then
+                            If (ChannelClicked >= 0) And (ChannelClicked <= MAX_CHANNELS) Then
                                 DataChannel(ChannelClicked).Messages = 0
                                 DataChannel(ChannelClicked).PRAVEcount = 0
                             End If
