@@ -532,9 +532,14 @@ namespace GpsViewNET
         gt_node node;
         
         node = m_get_node_by_handle(handle);
-        // The node reference is read under the lock; the reference count is increased after the
-        // lock is released.
+        // The node reference is read and its reference count increased under the lock.
         oj = node != null ? node.@object : null;
+        
+        if(oj != null)
+        {
+            // The returned object carries an extra reference that the caller must release.
+            oj.AddReference();
+        }
         
         // クリティカルセクションアンロック
         unsafe
@@ -546,11 +551,6 @@ namespace GpsViewNET
         }
         }
         
-        if(oj != null)
-        {
-            // The returned object carries an extra reference that the caller must release.
-            oj.AddReference();
-        }
         return oj;
     }
 
@@ -576,6 +576,13 @@ namespace GpsViewNET
         node = m_get_node_by_index(index);
 
         oj = node != null ? node.@object : null;
+
+        if(oj != null)
+        {
+            // As with GetByHandle, the caller owns the added reference. Out-of-range indexes
+            // return null.
+            oj.AddReference();
+        }
         
         // クリティカルセクションアンロック
         unsafe
@@ -585,13 +592,6 @@ namespace GpsViewNET
         {
             cs.Unlock();
         }
-        }
-
-        if(oj != null)
-        {
-            // As with GetByHandle, the caller owns the added reference. Out-of-range indexes
-            // return null.
-            oj.AddReference();
         }
         return oj;
     }
@@ -1077,6 +1077,12 @@ namespace GpsViewNET
         node = m_current;
         r = node != null ? node.@object : null;
         
+        // Every accessor built on Current hands back an object with one extra reference.
+        if(r != null)
+        {
+            r.AddReference();
+        }
+        
         // クリティカルセクションアンロック
         unsafe
         {
@@ -1085,12 +1091,6 @@ namespace GpsViewNET
         {
             cs.Unlock();
         }
-        }
-        
-        // Every accessor built on Current hands back an object with one extra reference.
-        if(r != null)
-        {
-            r.AddReference();
         }
         
         return r;
@@ -1370,6 +1370,11 @@ namespace GpsViewNET
             m_current = node;
         }
         
+        if(result != null)
+        {
+            result.AddReference();
+        }
+        
         // クリティカルセクションアンロック
         unsafe
         {
@@ -1378,11 +1383,6 @@ namespace GpsViewNET
         {
             cs.Unlock();
         }
-        }
-        
-        if(result != null)
-        {
-            result.AddReference();
         }
         
         return result;

@@ -60,11 +60,10 @@ Partial Friend Class Communications
                 message.Body = body
                 message.IsBodyHtml = True
 
-                ' if you are using SSL (port 465) set EnableSsl to true (false = does not work)
                 smtpClient.Host = Configuration.EmailServerName
                 smtpClient.Port = CInt(Configuration.EmailPortNum)
                 smtpClient.DeliveryMethod = SmtpDeliveryMethod.Network
-                smtpClient.EnableSsl = (False)
+                smtpClient.EnableSsl = Configuration.EmailUseSSL
                 smtpClient.UseDefaultCredentials = False
                 smtpClient.Credentials = New Net.NetworkCredential(Configuration.EmailUserName, Configuration.EmailPassword)
             End If

@@ -132,10 +132,6 @@ Friend Class FileLoad
                         strData = VB.LineInput(10)
                         Try
                             Configuration.FileEntries = Configuration.FileEntries + 1
-                            ' At 8000 the counter wraps to 0, so the loop limit above never ends the
-                            ' read. The 8000th line goes to index 0, later lines overwrite from index
-                            ' 1 on, and FileEntries ends at the position after the last wrap.
-                            If Configuration.FileEntries >= 8000 Then Configuration.FileEntries = 0
                             Configuration.TrackData(Configuration.FileEntries).Lat = GetCSWord(strData, 1)
                             Configuration.TrackData(Configuration.FileEntries).Lon = GetCSWord(strData, 2)
                             Configuration.TrackData(Configuration.FileEntries).Time = GetCSWord(strData, 6) & " " & GetCSWord(strData, 7)
@@ -226,7 +222,6 @@ Friend Class FileLoad
                         If VB.Left(strData, 6) = "$PRAVE" Then
 
                             Configuration.FileEntries = Configuration.FileEntries + 1
-                            If Configuration.FileEntries >= 8000 Then Configuration.FileEntries = 0
                             Configuration.TrackData(Configuration.FileEntries).Lat = DegMintoDecDeg(ValidateDegree(GetCSWord(strData, 4)))
                             Configuration.TrackData(Configuration.FileEntries).Lon = DegMintoDecDeg(ValidateDegree(GetCSWord(strData, 5)))
 
@@ -285,7 +280,6 @@ Friend Class FileLoad
                     Do While Not EOF(10) And OK = True And Configuration.FileEntries < 8000
                         strData = VB.LineInput(10)
                         Configuration.FileEntries = Configuration.FileEntries + 1
-                        If Configuration.FileEntries >= 8000 Then Configuration.FileEntries = 0
                         Try
                             NewPin = frmMain.Map1.NewIcon(CStr(WayPointIconList.SelectedItem))
                             PointNum = GetCSInt(strData, 1)

@@ -1193,8 +1193,8 @@ Finish:
         End Try
     End Sub
 	Public Function EraseObject(ByVal dr As DataRow) As Boolean
-        ' Frees the object's slot and deletes its Objects-layer icon and label. Returns True when
-        ' the deletes did not throw, including when nothing was found.
+        ' Frees the object's slot and deletes its Objects-layer and Filter-layer icons and labels.
+        ' Returns True when the deletes did not throw, including when nothing was found.
         Dim Result As Boolean
         Dim dummy As GpsViewNET.IDrawObject
         Dim pos As New GpsToolsNET.Position
@@ -1202,6 +1202,8 @@ Finish:
         Dim i As Integer
         Dim LabelID As Long
         Dim IconID As Long
+        Dim FilteredLabelID As Long
+        Dim FilteredIconID As Long
         Result = False
 
         Try
@@ -1217,6 +1219,8 @@ Finish:
 
                 IconID = Configuration.ObjectMapInfo(i).IconID
                 LabelID = Configuration.ObjectMapInfo(i).LabelID
+                FilteredIconID = Configuration.ObjectMapInfo(i).FilteredIconID
+                FilteredLabelID = Configuration.ObjectMapInfo(i).FilteredLabelID
                 ' The slot's ID becomes 0, so AddTrackedObjectToArray can give the slot to another
                 ' object.
                 EraseObjectMapInfo(i)
@@ -1236,6 +1240,20 @@ Finish:
             End If
 
             dummy = frmMain.Map1.GetByID(CInt(LabelID))
+            If dummy IsNot Nothing Then
+                If dummy.ObjectType = GpsViewNET.ObjectType.LabelObject Then
+                    frmMain.Map1.Delete(dummy)
+                End If
+            End If
+
+            dummy = frmMain.Map1.GetByID(CInt(FilteredIconID))
+            If dummy IsNot Nothing Then
+                If dummy.ObjectType = GpsViewNET.ObjectType.IconObject Then
+                    frmMain.Map1.Delete(dummy)
+                End If
+            End If
+
+            dummy = frmMain.Map1.GetByID(CInt(FilteredLabelID))
             If dummy IsNot Nothing Then
                 If dummy.ObjectType = GpsViewNET.ObjectType.LabelObject Then
                     frmMain.Map1.Delete(dummy)

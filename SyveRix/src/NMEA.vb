@@ -496,6 +496,7 @@ Module NMEA
             LastMessage.NewMessage = True
             LastMessage.MessageIn = "$GPRMC"
             LastMessage.UTCTime = Val(GetCSWord(Aline, 2))
+            LastMessage.UTCDate = Val(GetCSWord(Aline, 10))
 
             If UCase(GetCSWord(Aline, 5)) = "N" Then
                 multiplier = 1

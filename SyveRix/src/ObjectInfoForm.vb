@@ -33,8 +33,8 @@ Public Class ObjectInfoForm
                 Loc1 = InStr(Loc1, RTFIn, "\fs", vbTextCompare)
                 If Loc1 > 0 Then
                     FontSize = 0
-                    ' Reads at most four digits after \fs. With no digit, CInt of an empty string
-                    ' throws and the input is returned unscaled.
+                    ' Reads at most four digits after \fs. A word with no digit, such as the font
+                    ' family \fswiss, is kept as it is.
                     For Loc3 = Loc1 + 3 To Loc1 + 6
                         If IsNumeric(Mid(RTFIn, Loc3, 1)) = True Then
                             FontSize = FontSize + 1
@@ -45,9 +45,10 @@ Public Class ObjectInfoForm
                     OldFont = Mid(RTFIn, Loc1, FontSize + 3)
                     ' Scales the size by Amount percent and rounds it, so \fs24 at 150 becomes
                     ' \fs36.
-                    NewFont = Mid(RTFIn, Loc1, 3) & CInt(CInt(Mid(RTFIn, Loc1 + 3, FontSize)) * Amount / 100)
+                    NewFont = OldFont
+                    If FontSize > 0 Then NewFont = Mid(RTFIn, Loc1, 3) & CInt(CInt(Mid(RTFIn, Loc1 + 3, FontSize)) * Amount / 100)
                     tempShift = tempShift + Len(NewFont) - Len(OldFont)
-                    NewString = Mid(Replace(RTFIn, OldFont, NewFont), Loc2 + 1, Loc1 + 3 + FontSize - Loc2)
+                    NewString = Replace(Mid(RTFIn, Loc2 + 1, Loc1 + 3 + FontSize - Loc2), OldFont, NewFont)
                     NewRTF = NewRTF + NewString
 
                 End If
@@ -71,7 +72,7 @@ Public Class ObjectInfoForm
 
     Private Sub ObjectInfoForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            RichTextBox.Rtf = frmMain.MyTOinfo.ObjectInformationRTF
+            UpdateTextBox(frmMain.MyTOinfo.ObjectInformationRTF)
             Me.Text = "Information on:  " & frmMain.MyTOinfo.ObjectsName
             ObjectIDlabel.Text = CStr(frmMain.MyTOinfo.ObjectsID)
             ObjectNameLabel.Text = frmMain.MyTOinfo.ObjectsName

@@ -597,7 +597,7 @@ Module RuleProcesses
                             End If
                             If RuleRows("alertoperator") = True Then
                                 Try
-                                    If MyAlertForm Is Nothing Then
+                                    If MyAlertForm Is Nothing OrElse MyAlertForm.IsDisposed Then
                                         MyAlertForm = New AlertForm
                                     End If
                                     ' A single AlertForm is reused for every popup, from here
@@ -1071,7 +1071,7 @@ Module RuleProcesses
                                     ' skips the rest of this unit's actions and its remaining
                                     ' rules.
                                     If RuleRows("alertoperator") = True Then
-                                        If MyAlertForm Is Nothing Then
+                                        If MyAlertForm Is Nothing OrElse MyAlertForm.IsDisposed Then
                                             MyAlertForm = New AlertForm
                                         End If
                                         MyAlertForm.Heading.Text = "The unit ID shown below has triggered a Rule Alert."

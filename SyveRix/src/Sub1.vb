@@ -1100,10 +1100,10 @@ Module Sub1
 
                         If Not IgnitionInput <= 0 Then
 
-                            ' The mask is 2^IgnitionInput, so IgnitionInput 2 tests the bit worth
-                            ' 4. That bit must be set in both the inputs and BitsUsed columns
+                            ' Input n is the bit 2^(n-1), so IgnitionInput 2 tests the bit worth
+                            ' 2. That bit must be set in both the inputs and BitsUsed columns
                             ' before the interval's hours are added.
-                            bitmask = CInt(2 ^ IgnitionInput)
+                            bitmask = CInt(2 ^ (IgnitionInput - 1))
 
                             If bitmask And ObjRow("inputs") And ObjRow("BitsUsed") Then
                                 ObjRow("IgnitionHours") = ObjRow("IgnitionHours") + TI.TotalHours
@@ -1238,18 +1238,18 @@ Module Sub1
                         FoundDot = True
                         FoundTheObject = True
 
-                        TrackData(LastDotNum).LogEntry = LogEntry
-                        TrackData(LastDotNum).Time = PosMessage.Time
-                        TrackData(LastDotNum).Speed = PosMessage.Speed
-                        TrackData(LastDotNum).Inputs = CInt(PosMessage.InputBits)
-                        TrackData(LastDotNum).Altitude = CSng(PosMessage.Altitude)
-                        TrackData(LastDotNum).RSSI = CInt(PosMessage.RSSI)
-                        TrackData(LastDotNum).Voltage = PosMessage.Voltage
+                        TrackData(DotNum).LogEntry = LogEntry
+                        TrackData(DotNum).Time = PosMessage.Time
+                        TrackData(DotNum).Speed = PosMessage.Speed
+                        TrackData(DotNum).Inputs = CInt(PosMessage.InputBits)
+                        TrackData(DotNum).Altitude = CSng(PosMessage.Altitude)
+                        TrackData(DotNum).RSSI = CInt(PosMessage.RSSI)
+                        TrackData(DotNum).Voltage = PosMessage.Voltage
 
-                        TrackData(LastDotNum).Temperature = CInt(PosMessage.Temperature)
-                        TrackData(LastDotNum).Direction = CInt(PosMessage.Direction)
+                        TrackData(DotNum).Temperature = CInt(PosMessage.Temperature)
+                        TrackData(DotNum).Direction = CInt(PosMessage.Direction)
 
-                        TrackData(LastDotNum).Location = ""
+                        TrackData(DotNum).Location = ""
 
                     End If
 
@@ -1415,7 +1415,7 @@ Module Sub1
             Catch ex As Exception
             End Try
 
-            RSSIcolor = Math.Abs(TheLastPos.RSSI)
+            RSSIcolor = Math.Abs(gt.RSSI)
             RSSIcolor = RSSIcolor / 10
 
             If RSSI_dots Then
@@ -2803,7 +2803,7 @@ Module Sub1
                 Try
 
                     x = t.Rows.Find(s)
-                    If dr Is Nothing Then
+                    If x Is Nothing Then
                         UpdateDataRow = False
                     Else
                         UpdateDataRow = True

@@ -347,7 +347,7 @@ Partial Friend Class frmMain
                 ButtonColor = Color.LightYellow
             End If
 
-            If userMapOK Then
+            If MP2010Enabled And Not userMapOK Then
                 MakeErrorText = MakeErrorText & Now.ToString & "  Error with MapPoint map.  GaldaVik cannot communicate with it. " & vbCrLf
                 ButtonCaption = "MAP"
                 ButtonColor = Color.LightYellow

@@ -79,6 +79,23 @@ Public Class ImportTests
     End Sub
 
     ''' <summary>
+    ''' A track or capture file longer than a track holds loads its first 8000 points, each in its own slot.
+    ''' </summary>
+    <Fact>
+    Public Sub ALongFileLoadsItsFirst8000Points()
+        NewMainWindow()
+
+        Import(1, "long.plt", "OziExplorer Track Point File Version 2.1" & vbCrLf & "WGS 84" & vbCrLf & "Altitude is in Feet" & vbCrLf & "Reserved 3" & vbCrLf &
+               "0,2,255,Trip,0,0,2,8421376" & vbCrLf & "8001" & vbCrLf & String.Concat(Enumerable.Range(1, 8001).Select(Function(N) "59.91,10.75," & N & ",100,46000.5,15-Dec-25,12:00:00" & vbCrLf)))
+        Assert.Equal(8000, Configuration.FileEntries)
+        Assert.Equal({1!, 8000!}, {Configuration.TrackData(1).Altitude, Configuration.TrackData(8000).Altitude})
+
+        Import(4, "long.log", String.Concat(Enumerable.Range(1, 8001).Select(Function(N) "$PRAVE," & N & ",0001,3723.4567,-12158.1234,123456,A,12,100,0,0,0,-70,50*5A" & vbCrLf)))
+        Assert.Equal(8000, Configuration.FileEntries)
+        Assert.Equal({1, 8000}, {Configuration.TrackData(1).ID, Configuration.TrackData(8000).ID})
+    End Sub
+
+    ''' <summary>
     ''' An empty file loads no entries and puts nothing on the map or in the database, whether the
     ''' reader reads lines or a GPX document.
     ''' </summary>

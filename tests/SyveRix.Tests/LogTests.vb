@@ -111,6 +111,25 @@ Public Class LogTests
     End Sub
 
     ''' <summary>
+    ''' With the dots coloured by signal, each replayed report's dot takes its own report's colour.
+    ''' </summary>
+    <Fact>
+    Public Sub ReplayedDotsTakeTheColourOfTheirOwnSignal()
+        NewLogFolder({#12/14/2026 10:00:00 AM#, 7, 48.85, 2.35}, {#12/14/2026 10:00:10 AM#, 7, 48.86, 2.37})
+        Call New SyveRix.OleDb.OleDbCommand("UPDATE Log SET Inputs = 0, Altitude = 0, Direction = 0, Speed = 0, Temperature = 0, Voltage = 0, RSSI = -40 - 40 * EntryNum", DataBases.oleLogConn).ExecuteNonQuery()
+        DataBases.LoadTheLogQuery(" WHERE ID = 7", "Log")
+        Configuration.RSSI_dots = True
+        Forms.LogReplay.Show()
+        Forms.LogReplay.BuildUpLogView()
+        Configuration.RSSI_dots = False
+        Forms.LogReplay.Close()
+
+        ' Green for -80 dBm, dark red for -120 dBm.
+        Dim Pens = {Configuration.LastDotNum - 1, Configuration.LastDotNum}.Select(Function(Dot) CType(Main.Map1.GetByID(Configuration.TrackData(Dot).ICONID), GpsViewNET.Ellipse).Pen)
+        Assert.Equal({128, 255, 128, 128, 0, 0}, Pens.SelectMany(Function(Pen) {CInt(Pen.Red), CInt(Pen.Green), CInt(Pen.Blue)}))
+    End Sub
+
+    ''' <summary>
     ''' Paused, the replay stays put; the step buttons move the icon one row or ten, within the rows.
     ''' </summary>
     <Fact>

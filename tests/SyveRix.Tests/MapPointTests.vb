@@ -17,6 +17,8 @@ Public Class MapPointTests
 
         ' The button's handler, as a click on it runs it.
         Raise(Main, "ExternalMap_Click_1", Main.ExternalMap, EventArgs.Empty)
+        ' The system status tells of no map error while the map answers.
+        Assert.DoesNotContain("MapPoint", Main.MakeErrorText("", Nothing))
 
         MapPointItems.MP2010Enabled = False
 

@@ -70,13 +70,38 @@ Public Class ObjectInfoTests
     End Sub
 
     ''' <summary>
+    ''' A report at an object's earlier dot updates that dot, whoever reported since; with the
+    ''' ignition on input 1, the hours since its last report count while that input is on.
+    ''' </summary>
+    <Fact>
+    Public Sub AReportUpdatesItsOwnEarlierDotAndTheIgnitionHours()
+        NewMainWindow()
+        PutObject(11, "Truck 11", 33.19, -117.66)("BitsUsed") = 1
+        PutObject(12, "Van 12", 33.3, -117.5)
+        LoadObjects()
+        Configuration.DrawTrackDots = True
+        Configuration.Dot_distance = 0
+        Configuration.IgnitionInput = 1
+        Row(11)("LastUpdateTime") = Now.AddHours(-2)
+
+        Report(Row(11), 33.2, -117.64, 45, 1)
+        Report(Row(12), 33.31, -117.5, 20)
+        Report(Row(11), 33.2, -117.64, 60)
+        Configuration.IgnitionInput = 0
+
+        Assert.Equal({60!, 20!}, {Configuration.TrackData(Configuration.LastDotNum - 1).Speed, Configuration.TrackData(Configuration.LastDotNum).Speed})
+        Assert.Equal(2, CDbl(Row(11)("IgnitionHours")), 1)
+    End Sub
+
+    ''' <summary>
     ''' A report of the object at this position and speed, as a channel hands it on.
     ''' </summary>
-    Private Sub Report(ByVal dr As DataRow, ByVal Lat As Double, ByVal Lon As Double, ByVal Speed As Single)
+    Private Sub Report(ByVal dr As DataRow, ByVal Lat As Double, ByVal Lon As Double, ByVal Speed As Single, Optional ByVal Inputs As Single = 0)
         Configuration.LastMessage = SyveRix.Sub1.MakePosMessage(dr)
         Configuration.LastMessage.Lat = Lat
         Configuration.LastMessage.Lon = Lon
         Configuration.LastMessage.Speed = Speed
+        Configuration.LastMessage.InputBits = Inputs
         Configuration.LastMessage.Quality = 1
         Configuration.LastMessage.Time = Now.ToString
         Forms.RadioCommunications.GotNewPositionMessage(dr, 1)
@@ -119,9 +144,12 @@ Public Class ObjectInfoTests
         Main.ListOfTrackedObjectsToolStripMenuItem.PerformClick()
         Dim List As DataGridView = Configuration.MainObjectList.DataGridView
         Raise(List, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, 1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+        Dim Filtered As Integer = Configuration.ObjectMapInfo(MapRoutines.FindTrackedObjectArrayIndex(12)).FilteredIconID
+        Assert.NotNull(Main.Map1.GetByID(Filtered))
         Choose(List, "Hide", 1)
         Assert.False(CBool(Row(12)("Displayed")))
         Assert.Null(IconOf(12))
+        Assert.Null(Main.Map1.GetByID(Filtered))
         Raise(List, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
         Assert.Equal(11, Configuration.CurrentObjectShown)
 
@@ -129,6 +157,10 @@ Public Class ObjectInfoTests
         Main.SelectedObjectInformationToolStripMenuItem.PerformClick()
         Assert.Contains("Truck 11", Configuration.MainObjectInfo.Text)
         Assert.Contains("Speed: 30", Configuration.MainObjectInfo.RichTextBox.Text)
+        ' Widened to 450, the window shows the same text half as large again.
+        Configuration.MainObjectInfo.Width = 450
+        Assert.Contains("Speed: 30", Configuration.MainObjectInfo.RichTextBox.Text)
+        Assert.Equal("{\rtf1{\fonttbl{\f0\fswiss Arial;}}\f0\fs12 a\fs36 b\par}", Configuration.MainObjectInfo.ChangeRTFFontSize("{\rtf1{\fonttbl{\f0\fswiss Arial;}}\f0\fs8 a\fs24 b\par}", 150))
         Configuration.MainObjectInfo.Close()
         Configuration.MainObjectList.Close()
     End Sub

@@ -184,6 +184,8 @@ Public Class ReceiveTests
         Assert.Equal(11.516667, Configuration.Home.Longitude, 5)
         Assert.Equal(48.1173, Main.Map1.Position.Latitude, 5)
         Assert.Equal(11.516667, Main.Map1.Position.Longitude, 5)
+        Line.Send("$GPRMC,123519,A,4807.038,N,01131.000,E,022.4,084.4,230394,003.1,W,A*07" & vbCrLf)
+        Assert.True(WaitFor(Function() Configuration.MyGPS.UTCdate = "230394"))
     End Sub
 
     <Fact>

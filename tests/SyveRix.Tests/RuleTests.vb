@@ -354,9 +354,15 @@ Public Class RuleTests
             Dim Popup As AlertForm = Application.OpenForms.OfType(Of AlertForm).Single
             Assert.Equal("Truck 7", Popup.ViolatorName.Text)
             Assert.Equal({"silent"}, Receiving.Lines("shell2"))
-            Popup.Hide()
+            ' Closed with its window's close box, the popup still shows for the next alert.
+            Popup.Close()
             Truck("LastUpdateTime") = Now
             Assert.False(Raised(Truck, Rule))
+            Truck("LastUpdateTime") = Now.AddHours(-3)
+            Assert.True(RuleProcesses.CheckIdleRules())
+            Popup = Application.OpenForms.OfType(Of AlertForm).Single
+            Assert.True(Popup.Visible)
+            Popup.Hide()
         End Using
     End Sub
 

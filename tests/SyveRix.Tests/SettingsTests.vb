@@ -87,8 +87,14 @@ Public Class SettingsTests
             Assert.Contains("Subject: Test Email from GaldaVik PC", Mail)
             Assert.Contains("To: dispatch@localhost", Mail)
             WaitFor(Function() Settings.TestEmailStatus.Text = "Success!", 10)
-            Threading.SynchronizationContext.SetSynchronizationContext(Context)
             Assert.Equal("Success!", Settings.TestEmailStatus.Text)
+            ' With SSL ticked the mail goes out only over a secure connection, which this server does not offer.
+            Settings.SSLBox.Checked = True
+            Settings.TestEmailButton.PerformClick()
+            WaitFor(Function() Settings.TestEmailStatus.Text.StartsWith("Failed."), 10)
+            Threading.SynchronizationContext.SetSynchronizationContext(Context)
+            Assert.StartsWith("Failed.", Settings.TestEmailStatus.Text)
+            Assert.Single(Receiving.Mail)
             Settings.Hide()
         End Using
     End Sub
